@@ -144,7 +144,7 @@ Partial Public Class Form1
     Friend WithEvents ToolTip1 As ToolTip
     Friend WithEvents ToolStripMenuItemFAQ As ToolStripMenuItem
     Friend WithEvents ToolStripMenuItemUpgrade As ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItemInformatik As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItemDaldanor As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator14 As ToolStripSeparator
     Friend WithEvents ToolStripSeparator15 As ToolStripSeparator
     Friend WithEvents Panel3 As Panel

@@ -1,0 +1,42 @@
+namespace pdf4net_symbol03 {
+    using System.IO;
+    using System.IO.Compression;
+
+    /// <summary>
+    /// Writes a zlib stream, as /FlateDecode needs: the header 78 9C, the deflate data from
+    /// DeflateStream, and on pdf4net_symbol00() the Adler-32 of the input, big-endian. The output
+    /// stream is left open.
+    /// </summary>
+    internal class pdf4net_symbol01 : DeflateStream {
+        private Stream output;
+        private int adlerA = 1;
+        private int adlerB = 0;
+
+        internal pdf4net_symbol01(Stream output, global::dallelor.seldenor deflater)
+            : base(WriteHeader(output), deflater.Level, true) {
+            this.output = output;
+        }
+
+        private static Stream WriteHeader(Stream output) {
+            output.WriteByte(0x78);
+            output.WriteByte(0x9C);
+            return output;
+        }
+
+        public override void Write(byte[] buffer, int offset, int count) {
+            for (int i = offset; i < offset + count; i++) {
+                adlerA = (adlerA + buffer[i]) % 65521;
+                adlerB = (adlerB + adlerA) % 65521;
+            }
+            base.Write(buffer, offset, count);
+        }
+
+        /// <summary>
+        /// Ends the deflate data and writes the Adler-32; nothing may be written afterwards.
+        /// </summary>
+        internal void pdf4net_symbol00() {
+            Close();
+            global::GARSALIX.Image2PDF.Utils.BitHelper.WriteBigEndian(output, (adlerB << 16) | adlerA);
+        }
+    }
+}
