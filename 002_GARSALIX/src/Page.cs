@@ -2,6 +2,8 @@ using System;
 using System.Collections;
 using System.IO;
 using System.Text;
+using System.Globalization;
+using pdf4net_symbol03;
 using GARSALIX.Image2PDF;
 
 internal class Page:PDFObject
@@ -128,7 +130,7 @@ internal class Page:PDFObject
 	{			
 		owner = null ;
 
-		contentCollection.Release() ;
+		contentCollection.ReleaseElements() ;
 		contentCollection = null ;
 
 		imageList.Clear() ;
@@ -149,7 +151,7 @@ internal class Page:PDFObject
 		// two numbers per page. For example, page 0 of 3, with next number 10 and no security,
 		// gives 10 + 2*2 + 1 = 15.
 		int	nParentRef = nObjectNumber + 2 * ( owner.Pages.Count - owner.Pages.IndexOfPage( this ) - 1 ) + 1 + nInc ;
-		strBld.AppendFormat( "{0} 0 obj\n<<\n/Type /Page\n/Parent {1} 0 R\n/Resources {2} 0 R\n/MediaBox [0 0 {3:0.000} {4:0.000}]\n/CropBox [0 0 {3:0.000} {4:0.000}]\n/Contents [{5}]\n" ,	ObjectID , nParentRef , nObjectNumber , Width , Height , contentCollection.ContentReferences ) ;
+		strBld.AppendFormat( CultureInfo.InvariantCulture , "{0} 0 obj\n<<\n/Type /Page\n/Parent {1} 0 R\n/Resources {2} 0 R\n/MediaBox [0 0 {3:0.000} {4:0.000}]\n/CropBox [0 0 {3:0.000} {4:0.000}]\n/Contents [{5}]\n" ,	ObjectID , nParentRef , nObjectNumber , Width , Height , contentCollection.ContentReferences ) ;
 		strBld.Append( ">>\nendobj\n" ) ;
 
 		writeStringToStream( writer , strBld.ToString() ) ;
@@ -177,9 +179,9 @@ internal class Page:PDFObject
 		sb.Append( "/XObject << " ) ;
 		// XObject entries from the content come first, then every image in imageList named as
 		// "/Image_" followed by its key.
-		if ( contentCollection.XObjectCount != 0 )
+		if ( contentCollection.ImageCount != 0 )
 		{
-			sb.Append( contentCollection.GetXObjectEntries() ) ;
+			sb.Append( contentCollection.GetImageResources() ) ;
 		}
 		if ( imageList.Count > 0 )
 		{
@@ -187,7 +189,7 @@ internal class Page:PDFObject
 			{
 				PDFImage	img = ( PDFImage )imageList[ x ] ;
 
-				sb.AppendFormat( "/Image_{0} {1} 0 R\n" , img.ImageKey , img.ObjectID ) ;
+				sb.AppendFormat( "/Image_{0} {1} 0 R\n" , img.PDFKey , img.ObjectID ) ;
 			}
 		}
 		sb.Append( ">>\n" ) ;
@@ -222,9 +224,9 @@ internal class Page:PDFObject
 
 	internal virtual	void	AssignImagesToFirstPage( int nObjectContainerID )
 	{
-		for ( int x = 0 ; x < contentCollection.Images.Count ; x ++ )
+		for ( int x = 0 ; x < contentCollection.ImageObjects.Count ; x ++ )
 		{
-			( contentCollection.Images[ x ] as PDFImage ).AssignObjectToFirstPage( nObjectContainerID ) ;
+			( contentCollection.ImageObjects[ x ] as PDFImage ).AssignObjectToFirstPage( nObjectContainerID ) ;
 		}
 	}
 
@@ -244,9 +246,9 @@ internal class Page:PDFObject
 
 	internal virtual void	AssignImageObjectIDs( int nObjectContainerID , ref long nObjectNumber , int type , SaveAreaFilter filter )
 	{
-		for ( int x = 0 ; x < contentCollection.Images.Count ; x ++ )
+		for ( int x = 0 ; x < contentCollection.ImageObjects.Count ; x ++ )
 		{
-			PDFImage	img = contentCollection.Images[ x ] as PDFImage ;
+			PDFImage	img = contentCollection.ImageObjects[ x ] as PDFImage ;
 
 			if ( img.MatchesFilter( filter ) )
 			{
@@ -281,7 +283,7 @@ internal class Page:PDFObject
 		// Despite the name, this holds the content stream references that are placed in /Contents.
 		string				resDictionary = GetContentReferences() ;
 
-		sb.AppendFormat( "{0} 0 obj\n<<\n/Type /Page\n/Parent {1} 0 R\n/Resources {2} 0 R\n/MediaBox [0 0 {3:0.####} {4:0.####}]\n/CropBox [0 0 {3:0.####} {4:0.####}]\n/Contents [{5}]\n" , 
+		sb.AppendFormat( CultureInfo.InvariantCulture , "{0} 0 obj\n<<\n/Type /Page\n/Parent {1} 0 R\n/Resources {2} 0 R\n/MediaBox [0 0 {3:0.####} {4:0.####}]\n/CropBox [0 0 {3:0.####} {4:0.####}]\n/Contents [{5}]\n" , 
 						objectID , 
 						doc.Pages.ObjectID , 
 						resourceObjectNumber , 
@@ -322,9 +324,9 @@ internal class Page:PDFObject
 	/// </summary>
 	internal virtual	void	SaveImages( PDFDocument doc , Stream writer , SaveAreaFilter filter )
 	{
-		for ( int x = 0 ; x < contentCollection.Images.Count ; x ++ )
+		for ( int x = 0 ; x < contentCollection.ImageObjects.Count ; x ++ )
 		{
-			PDFImage	img = contentCollection.Images[ x ] as PDFImage ;
+			PDFImage	img = contentCollection.ImageObjects[ x ] as PDFImage ;
 			if ( img.MatchesFilter( filter ) )
 			{
 				img.SaveObject( doc , writer ) ;

@@ -10,7 +10,7 @@ namespace dallelor {
         protected bool locked=false;
         protected ArrayList imageObjects;
         protected ArrayList elements;
-        protected global::pdf4net_symbol00.g pageSize;
+        protected Page pageSize;
         protected int pageNumber = 1;
         protected int index = -1;
         protected float offsetX = 0.0f;
@@ -74,17 +74,17 @@ namespace dallelor {
             get { return elements; }
         }
 
-        internal global::pdf4net_symbol00.g PageSize {
+        internal Page PageSize {
             get { return pageSize; }
             set { pageSize = value; }
         }
 
         internal float Width {
-            get { return pageSize.pdf4net_symbol00(); }
+            get { return pageSize.Width; }
         }
 
         internal float Height {
-            get { return pageSize.pdf4net_symbol01(); }
+            get { return pageSize.Height; }
         }
 
         internal int PageNumber {
@@ -107,13 +107,13 @@ namespace dallelor {
             set { offsetY = value; }
         }
 
-        internal global::seldenor.seldenor FindImage(String fileName, String key, Stream stream, Image image, int frame) {
-            global::seldenor.seldenor found=null;
+        internal PDFImage FindImage(String fileName, String key, Stream stream, Image image, int frame) {
+            PDFImage found=null;
             for (int i = 0; i < elements.Count; i++) {
                 global::pdf4net_symbol02.pdf4net_symbol00 element = elements[i] as global::pdf4net_symbol02.pdf4net_symbol00;
-                if (element != null && element.gk()!=null) {
-                    found = element.gk();
-                    if (found.pdf4net_symbol00(fileName, key, stream, image, frame)) return found ;
+                if (element != null && element.ImageElement!=null) {
+                    found = element.ImageElement;
+                    if (found.CheckImage(fileName, key, stream, image, frame)) return found ;
                 }
             }
             return null;
@@ -133,9 +133,9 @@ namespace dallelor {
                 global::pdf4net_symbol06.pdf4net_symbol00 element = (global::pdf4net_symbol06.pdf4net_symbol00)elements[i];
                 if (element.GetType() == typeof(global::pdf4net_symbol02.pdf4net_symbol00)) {
                     global::pdf4net_symbol02.pdf4net_symbol00 imageElement = (global::pdf4net_symbol02.pdf4net_symbol00)element;
-                    if (written.IndexOf("|"+imageElement.gk().pdf4net_symbol00() + "|") == -1) {
-                        resources.AppendFormat("/Image_{0} {1} 0 R\n", imageElement.gk().pdf4net_symbol00(), imageElement.gk().pdf4net_symbol00());
-                        written += imageElement.gk().pdf4net_symbol00() + "|";
+                    if (written.IndexOf("|"+imageElement.ImageElement.ObjectID + "|") == -1) {
+                        resources.AppendFormat("/Image_{0} {1} 0 R\n", imageElement.ImageElement.PDFKey, imageElement.ImageElement.ObjectID);
+                        written += imageElement.ImageElement.ObjectID + "|";
                     }
                 }
             }
@@ -148,15 +148,15 @@ namespace dallelor {
         protected internal override void SaveObject(PDFDocument doc, Stream pdfStream) {
             StringBuilder content = new StringBuilder(32);
             content.Append("q\n");
-            if (doc.pdf4net_symbol00() == global::pdf4net_symbol02.pdf4net_symbol06.RGB)
+            if (doc.GrayscaleOutput == ColorFormat.RGB)
             {
                 content.Append("/DeviceRGB CS\n/DeviceRGB cs\n");
             }
-            if (doc.pdf4net_symbol00() == global::pdf4net_symbol02.pdf4net_symbol06.CMYK) 
+            if (doc.GrayscaleOutput == ColorFormat.CMYK) 
             {
                 content.Append("/DeviceCMYK CS\n/DeviceCMYK cs\n");
             }
-            if (doc.pdf4net_symbol00() == global::pdf4net_symbol02.pdf4net_symbol06.Grayscale)
+            if (doc.GrayscaleOutput == ColorFormat.Grayscale)
             {
                 content.Append("/DeviceGray CS\n/DeviceGray cs\n"); 
             }
@@ -187,40 +187,38 @@ namespace dallelor {
         /// imageObjects, and the element is then bound to that object.
         /// </summary>
         internal void InsertElement(int position, global::pdf4net_symbol06.pdf4net_symbol00 element) {
-            element.dallelor(this);
+            element.Owner = this;
             elements.Insert(position, element);
             if (element.GetType() == typeof(global::pdf4net_symbol02.pdf4net_symbol00)) {
-                global::seldenor.seldenor imageObject = null;
+                PDFImage imageObject = null;
                 global::pdf4net_symbol02.pdf4net_symbol00 imageElement = (global::pdf4net_symbol02.pdf4net_symbol00)element;
                 // A masked image first gets its own mask object at quality 100, added before the
                 // main image object.
-                if (imageElement.gk() != null && imageElement.gk() is global::seldenor.pdf4net_symbol02) {
-                    global::seldenor.pdf4net_symbol02 mask = (global::seldenor.pdf4net_symbol02)imageElement.gk();
+                if (imageElement.ImageElement != null && imageElement.ImageElement.SMask is PDFObjectMask) {
+                    PDFObjectMask mask = (PDFObjectMask)imageElement.ImageElement.SMask;
                     if (imageObject == null) {
-                        imageObject = new global::seldenor.seldenor(this.pdf4net_symbol00().pdf4net_symbol00(), mask.pdf4net_symbol00(), mask.pdf4net_symbol00(), mask.pdf4net_symbol00(), null, null, null);
-                        imageObject.dallelor(0);
-                        imageObject.pdf4net_symbol00(100L);
-                        imageObject.pdf4net_symbol06(true);
+                        imageObject = new PDFImage(this.PageSize.Owner, mask.MaskObject.FileName, mask.MaskObject.InputStream, mask.MaskObject.InputImage, null, null, null);
+                        imageObject.TiffSelectFrame = 0;
+                        imageObject.JPEGQuality = 100L;
+                        imageObject.MaskImage = true;
                         imageObjects.Add(imageObject);
                     }
-                    imageObject.pdf4net_symbol01(imageElement.gk() is global::pdf4net_symbol00.pdf4net_symbol01);
-                    mask.pdf4net_symbol00(imageObject);
+                    imageObject.Grayscale = mask is PDFSoftMask;
+                    mask.MaskObject = imageObject;
                 }
-                imageObject = FindImage("", imageElement.gk(), imageElement.gk(), (Image)imageElement.pdf4net_symbol01(), imageElement.pdf4net_symbol03());
-                if (imageObject == null || imageObject.pdf4net_symbol00() != imageElement.gk()) {
-                    imageObject = new global::seldenor.seldenor(null, imageElement.gk(), imageElement.gk(), imageElement.gk(), null, null, null);
-                    imageObject.pdf4net_symbol00(imageElement.gk());
-                    imageObject.pdf4net_symbol01(imageElement.pdf4net_symbol01());
-                    imageObject.dallelor(imageElement.pdf4net_symbol03());
-                    imageObject.pdf4net_symbol00(imageElement.gk());
-                    imageObject.hz(imageElement.pdf4net_symbol03());
-                    imageObject.dallelor(imageElement.pdf4net_symbol01());
-                    imageObject.pdf4net_symbol00(imageElement.gk());
-                    imageObject.pdf4net_symbol00(imageElement.gk());
+                imageObject = FindImage("", imageElement.Filename, imageElement.Stream, (Image)imageElement.ImageFromBitmap, imageElement.MinValue);
+                if (imageObject == null || imageObject.JPEGQuality != imageElement.Quality) {
+                    imageObject = new PDFImage(null, imageElement.Filename, imageElement.Stream, imageElement.ThisBitmap, null, null, null);
+                    imageObject.JPEGQuality = imageElement.Quality;
+                    imageObject.Interpolate = imageElement.Renderable;
+                    imageObject.TiffSelectFrame = imageElement.MinValue;
+                    imageObject.ImageCompression = imageElement.Compression;
+                    imageObject.CCITTImageWidth = imageElement.ImageWidth;
+                    imageObject.CCITTImageHeight = imageElement.ImageHeight;
+                    imageObject.InputBitmap = imageElement.ImageFromBitmap;
                     imageObjects.Add(imageObject);
                 }
-                imageObject.pdf4net_symbol00(imageElement.gk());
-                imageElement.gk(imageObject);
+                imageElement.ImageElement = imageObject;
             }
         }
 
@@ -230,21 +228,21 @@ namespace dallelor {
         /// </summary>
         public void AddImage(global::pdf4net_symbol02.pdf4net_symbol00 source, float x, float y, float width, float height) {
             global::pdf4net_symbol02.pdf4net_symbol00 copy = new global::pdf4net_symbol02.pdf4net_symbol00("");
-            copy.pdf4net_symbol00(x);
-            copy.pdf4net_symbol01(y);
-            copy.dallelor(width);
-            copy.seldenor(height);
-            copy.gk(source.gk());
-            copy.gk(source.gk());
-            copy.gk(source.gk());
-            copy.gk(source.gk());
-            copy.gk(source.gk());
-            copy.gk(source.gk());
-            copy.pdf4net_symbol03(source.pdf4net_symbol03());
-            copy.gk(source.gk());
-            copy.gk(source.gk());
-            copy.pdf4net_symbol01(source.pdf4net_symbol01());
-            copy.gk(source.gk());
+            copy.Left = x;
+            copy.Top = y;
+            copy.Width = width;
+            copy.Height = height;
+            copy.Filename = source.Filename;
+            copy.Stream = source.Stream;
+            copy.ThisBitmap = source.ThisBitmap;
+            copy.Quality = source.Quality;
+            copy.Compression = source.Compression;
+            copy.Fit = source.Fit;
+            copy.MinValue = source.MinValue;
+            copy.Angle = source.Angle;
+            copy.KeepLowerLeftPosition = source.KeepLowerLeftPosition;
+            copy.ImageFromBitmap = source.ImageFromBitmap;
+            copy.Renderable = source.Renderable;
             this.AddElement(copy);
         }
 

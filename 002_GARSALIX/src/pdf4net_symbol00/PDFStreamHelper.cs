@@ -134,18 +134,18 @@ namespace pdf4net_symbol00 {
         /// </summary>
         public static byte[] Encrypt(PDFSecurityManager security, int objectNumber, int generation, byte[] data) {
             if (security == null || data == null)return data;
-            byte[] key=security.pdf4net_symbol00(objectNumber,generation);
-            security.pdf4net_symbol00(key,0,key.Length);
+            byte[] key=security.getObjectKey(objectNumber,generation);
+            security.prepareKey(key,0,key.Length);
             byte[] result=new byte[data.Length];
-            security.pdf4net_symbol00(data,0,data.Length,result);
+            security.arc4(data,0,data.Length,result);
             return result;
         }
         public static String EncryptToHex(PDFSecurityManager security, int objectNumber, int generation, byte[] data) {
             if (security == null)return ToHexString(data);
-            byte[] key=security.pdf4net_symbol00(objectNumber,generation);
-            security.pdf4net_symbol00(key,0,key.Length);
+            byte[] key=security.getObjectKey(objectNumber,generation);
+            security.prepareKey(key,0,key.Length);
             byte[] result=new byte[data.Length];
-            security.pdf4net_symbol00(data,0,data.Length,result);
+            security.arc4(data,0,data.Length,result);
             return ToHexString(result);
         }
 

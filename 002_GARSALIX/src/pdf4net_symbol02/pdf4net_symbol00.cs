@@ -16,7 +16,7 @@ namespace pdf4net_symbol02
     #region Private fields
     private bool ft = false;
 
-    private global::seldenor.seldenor fu = null;
+    private PDFImage fu = null;
     private bool fy = true;
 
     private RectangleF fv;
@@ -31,7 +31,7 @@ namespace pdf4net_symbol02
     private Bitmap gf;
     private long gg;
     private Int32 gh;
-    private global::pdf4net_symbol00.pdf4net_symbol00 gi;
+    private ImageSizeMode gi;
     private ImageCompression gj;
     #endregion
     #region Public constructors
@@ -43,7 +43,7 @@ namespace pdf4net_symbol02
     {
       gc = "";
       ga = 0;
-      gi = global::pdf4net_symbol00.pdf4net_symbol00.KeepNone;
+      gi = ImageSizeMode.KeepNone;
       // Default quality is 93. This bypasses the Quality setter, so the 1..100 clamp only applies
       // to later assignments.
       gg = 93;
@@ -63,7 +63,7 @@ namespace pdf4net_symbol02
     {
       gc = fileName;
       ga = 0;
-      gi = global::pdf4net_symbol00.pdf4net_symbol00.KeepNone;
+      gi = ImageSizeMode.KeepNone;
       gg = 93;
       gh = 0;
       ge = null;
@@ -81,7 +81,7 @@ namespace pdf4net_symbol02
     {
       gc = "";
       ga = 0;
-      gi = global::pdf4net_symbol00.pdf4net_symbol00.KeepNone;
+      gi = ImageSizeMode.KeepNone;
       gg = 93;
       gh = 0;
       ge = null;
@@ -99,7 +99,7 @@ namespace pdf4net_symbol02
     {
       gc = "";
       ga = 0;
-      gi = global::pdf4net_symbol00.pdf4net_symbol00.KeepNone;
+      gi = ImageSizeMode.KeepNone;
       gg = 93;
       gh = 0;
       gd = null;
@@ -145,7 +145,7 @@ namespace pdf4net_symbol02
     /// <summary>
     /// Internal reference to image Element
     /// </summary>
-    internal global::seldenor.seldenor ImageElement
+    internal PDFImage ImageElement
     {
       get
       {
@@ -335,7 +335,7 @@ namespace pdf4net_symbol02
       }
     }
     /// <summary>
-    /// Minimum color value passed to the image element.
+    /// Frame of a multi-frame image passed to the image element.
     /// </summary>
     public int MinValue
     {
@@ -351,7 +351,7 @@ namespace pdf4net_symbol02
     /// <summary>
     /// Defines the fit mode of Image 
     /// </summary>
-    public global::pdf4net_symbol00.pdf4net_symbol00 Fit
+    public ImageSizeMode Fit
     {
       get
       {
@@ -425,13 +425,13 @@ namespace pdf4net_symbol02
         }
         // Calculate proportions
         float x = this.Width;
-        if (this.Fit == global::pdf4net_symbol00.pdf4net_symbol00.KeepHeight)
+        if (this.Fit == ImageSizeMode.KeepHeight)
         {
           x = this.Height * aspectRatio;
         }
         // KeepBoth scales to the box width first and falls back to the box height only if the
         // resulting height overflows.
-        if (this.Fit == global::pdf4net_symbol00.pdf4net_symbol00.KeepBoth)
+        if (this.Fit == ImageSizeMode.KeepBoth)
         {
           x = this.Width;
           float newHeight = this.Width / aspectRatio;
@@ -489,11 +489,11 @@ namespace pdf4net_symbol02
         }
         // Calculate proportions
         float x = this.Height;
-        if (this.Fit == global::pdf4net_symbol00.pdf4net_symbol00.KeepWidth)
+        if (this.Fit == ImageSizeMode.KeepWidth)
         {
           x = this.Width / aspectRatio;
         }
-        if (this.Fit == global::pdf4net_symbol00.pdf4net_symbol00.KeepBoth)
+        if (this.Fit == ImageSizeMode.KeepBoth)
         {
           x = this.Height;
           float newWidth = this.Height * aspectRatio;
@@ -536,24 +536,24 @@ namespace pdf4net_symbol02
     private void SetImageSize(float aspectRatio, ref float xOffset, ref float yOffset)
     {
       // Read image size
-      float imageAspectRatio = this.ImageElement.GetAspectRatio();
+      float imageAspectRatio = this.ImageElement.AspectRation;
 
       xOffset = this.Width;
       yOffset = this.Height;
 
-      if (this.Fit == global::pdf4net_symbol00.pdf4net_symbol00.KeepWidth)
+      if (this.Fit == ImageSizeMode.KeepWidth)
       {
         yOffset = this.Width / imageAspectRatio;
       }
 
-      if (this.Fit == global::pdf4net_symbol00.pdf4net_symbol00.KeepHeight)
+      if (this.Fit == ImageSizeMode.KeepHeight)
       {
         xOffset = this.Height * imageAspectRatio;
       }
 
       // For example, with aspect 2 in a 100 x 40 box, width 100 gives height 50, which exceeds 40,
       // so the size becomes 80 x 40.
-      if (this.Fit == global::pdf4net_symbol00.pdf4net_symbol00.KeepBoth)
+      if (this.Fit == ImageSizeMode.KeepBoth)
       {
         xOffset = this.Width;
         yOffset = this.Width / imageAspectRatio;
@@ -582,43 +582,40 @@ namespace pdf4net_symbol02
 
       float scaleFactorW = 0f;
       float scaleFactorH = 0f;
-      SetImageSize(this.ImageElement.GetAspectRatio(), ref scaleFactorW, ref scaleFactorH);
+      SetImageSize(this.ImageElement.AspectRation, ref scaleFactorW, ref scaleFactorH);
 
       // A rotation matrix is followed by a scale to the fitted size, because the image XObject
       // fills a unit square. The translation is shifted by the rotated fitted height, so the
       // picture hangs down from Top; orientation factors flip the axes. The save and restore (q/Q)
       // keep the transform local to this picture.
-      ret.AppendFormat("q\n{0:0.####} {1:0.####} {2:0.####} {3:0.####} {4:0.####} {5:0.####} cm\n{6:0.####} 0 0 {7:0.####} 0 0 cm\n/Image_{8} Do\nQ\n",
+      ret.AppendFormat(System.Globalization.CultureInfo.InvariantCulture, "q\n{0:0.####} {1:0.####} {2:0.####} {3:0.####} {4:0.####} {5:0.####} cm\n{6:0.####} 0 0 {7:0.####} 0 0 cm\n/Image_{8} Do\nQ\n",
         cos, sin, -sin, cos,
          orientation.HorizontalFactor * (base.Left + orientation.HorizontalFactor * scaleFactorH * sin),
          orientation.VerticalFactor * (base.Top - orientation.VerticalFactor * scaleFactorH * cos),
         scaleFactorW, scaleFactorH,
-        this.ImageElement.ImageID);
+        this.ImageElement.PDFKey);
 
       writeStringToStream(stream, ret.ToString());
 
       // ImageBounds is only valid after this element has been written.
-      fv = this.ImageElement.Bounds;
+      fv = this.ImageElement.ImageBounds;
     }
     /// <summary>
     /// Creates an PDFImage object from this Image class 
     /// </summary>
     /// <returns></returns>
-    internal global::seldenor.seldenor GetImageElement()
+    internal PDFImage GetImageElement()
     {
-      // The new element is built from the current source fields, so later changes to Filename,
-      // Stream or ThisBitmap do not reach it. Cell spacing and floating are reset, so the copy is
-      // positioned absolutely.
-      global::seldenor.seldenor newImage = new global::seldenor.seldenor(null, this.Filename, this.Stream, this.ThisBitmap, null, null, null);
-      newImage.ImageFromBitmap = this.ImageFromBitmap;
-      newImage.ImageHeight = this.ImageHeight;
-      newImage.ImageWidth = this.ImageWidth;
-      newImage.MinValue = this.MinValue;
-      newImage.Quality = this.Quality;
-      newImage.KeepLowerLeftPosition = this.KeepLowerLeftPosition;
-      newImage.CellSpacing = null; 
-      newImage.Floating = false;
-      newImage.Renderable = this.Renderable;
+      // The new image object is built from the current source fields, so later changes to
+      // Filename, Stream or ThisBitmap do not reach it.
+      PDFImage newImage = new PDFImage(null, this.Filename, this.Stream, this.ThisBitmap, null, null, null);
+      newImage.InputBitmap = this.ImageFromBitmap;
+      newImage.CCITTImageHeight = this.ImageHeight;
+      newImage.CCITTImageWidth = this.ImageWidth;
+      newImage.TiffSelectFrame = this.MinValue;
+      newImage.JPEGQuality = this.Quality;
+      newImage.ImageCompression = this.Compression;
+      newImage.Interpolate = this.Renderable;
 
       return newImage;
     }

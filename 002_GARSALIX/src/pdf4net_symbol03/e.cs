@@ -4,13 +4,13 @@ using System;
 using System.IO;
 using System.Collections;
 using System.Text;
+using System.Globalization;
 
 using GARSALIX.Image2PDF;
 
 using dallelor;
 using seldenor;
 using pdf4net_symbol06;
-using pdf4net_symbol07;
 
 using pdf4net_symbol00;
 
@@ -23,13 +23,13 @@ namespace pdf4net_symbol03
 	/// PDFContents objects represent a page's contents.
 	/// </summary>
 	/// 
-	internal sealed class e : global::dallelor.pdf4net_symbol03
+	internal sealed class PageContentCollection : global::dallelor.PDFPageContent
 	{
 		#region Fields
 
 		/// <summary>
-		/// Holds either content-stream objects (filled by yp) or three-int records {object number,
-		/// byte offset, flag} (filled by pdf4net_symbol02). Each reader casts to one kind only, so
+		/// Holds either content-stream objects (filled by FinishContent) or three-int records {object number,
+		/// byte offset, flag} (filled by WriteObject). Each reader casts to one kind only, so
 		/// a reader must follow the fill that produced that kind.
 		/// </summary>
 		private ArrayList pdfContentsArray = new ArrayList();
@@ -38,40 +38,40 @@ namespace pdf4net_symbol03
 
 		#region Constructor(s)
 
-		internal e(g page)
+		internal PageContentCollection(Page page)
         {
-			Page = page;
+			PageSize = page;
 		}
 
 		#endregion
 
 		#region Properties
-		internal ArrayList pdf4net_symbol00()
+		internal ArrayList Streams
 		{
-			return pdfContentsArray;
+			get { return pdfContentsArray; }
 		}
 
 		#endregion		
 
 		#region Overrided Methods of PDFContents
 
-		internal override void dallelor()          
+		internal override void ReleaseElements()          
         {
-			base.dallelor();
+			base.ReleaseElements();
 		}
 
 		#endregion
 
         /// <summary>
-        /// Streams with an empty pdf4net_symbol03 come first, then the rest. The ID and save
+        /// Streams with an empty ObjectType come first, then the rest. The ID and save
         /// methods use the same split, so references line up with the objects written.
         /// </summary>
-        internal string yo()
+        internal string GetContentReferences()
 		{
 			return pdf4net_symbol01()+pdf4net_symbol03();
 		}
 		/// <summary>
-		/// Emits "N 0 R " for each stream whose pdf4net_symbol03 is empty. Returns an empty string
+		/// Emits "N 0 R " for each stream whose ObjectType is empty. Returns an empty string
 		/// if there are none.
 		/// </summary>
 		internal string pdf4net_symbol01()
@@ -80,9 +80,9 @@ namespace pdf4net_symbol03
 
             for (int i = 0; i < pdfContentsArray.Count; ++i)
             {
-                pdf4net_symbol07.pdf4net_symbol01 stream = pdfContentsArray[i] as pdf4net_symbol07.pdf4net_symbol01;
-                if(stream.pdf4net_symbol03().Length==0)
-                    result.AppendFormat("{0} 0 R ", ((PDFBaseObject)stream).pdf4net_symbol00());
+                PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
+                if(stream.ObjectType.Length==0)
+                    result.AppendFormat("{0} 0 R ", ((PDFBaseObject)stream).ObjectID);
             }
 
             return result.ToString();
@@ -90,7 +90,7 @@ namespace pdf4net_symbol03
         }		
 
 		/// <summary>
-		/// Counterpart of the method above, for streams whose pdf4net_symbol03 is non-empty.
+		/// Counterpart of the method above, for streams whose ObjectType is non-empty.
 		/// </summary>
 		internal string pdf4net_symbol03()
 		{
@@ -98,9 +98,9 @@ namespace pdf4net_symbol03
 
 			for(int i=0; i<pdfContentsArray.Count;++i)
 			{
-				pdf4net_symbol07.pdf4net_symbol01 stream = pdfContentsArray[i] as pdf4net_symbol07.pdf4net_symbol01;
-				if (stream.pdf4net_symbol03().Length > 0)
-					result.AppendFormat("{0} 0 R ", ((PDFBaseObject)stream).pdf4net_symbol00());
+				PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
+				if (stream.ObjectType.Length > 0)
+					result.AppendFormat("{0} 0 R ", ((PDFBaseObject)stream).ObjectID);
 			}
 
 			return result.ToString();			
@@ -110,11 +110,11 @@ namespace pdf4net_symbol03
 		/// Every stored entry is cast to a stream. An int[] record yields null from the cast and
 		/// throws here.
 		/// </summary>
-		internal void pdf4net_symbol00(int pageID)
+		internal void AssignToFirstPage(int pageID)
         {
             for (int i = 0; i < pdfContentsArray.Count; ++i)
             {
-                pdf4net_symbol07.pdf4net_symbol01 stream = pdfContentsArray[i] as pdf4net_symbol07.pdf4net_symbol01;
+                PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
 
                 stream.AssignObjectToFirstPage(pageID);        
             }
@@ -122,10 +122,10 @@ namespace pdf4net_symbol03
 
         
         /// <summary>
-        /// IDs are assigned in two passes, in the same order as yo and the save methods.
+        /// IDs are assigned in two passes, in the same order as GetContentReferences and the save methods.
         /// offsetIndex is passed by ref so it keeps advancing across both passes.
         /// </summary>
-        internal void pdf4net_symbol00(int objID, ref long offsetIndex, int index)
+        internal void AssignObjectIDs(int objID, ref long offsetIndex, int index)
         {
             pdf4net_symbol01(objID, ref offsetIndex, index);
 			pdf4net_symbol03(objID, ref offsetIndex, index);
@@ -135,8 +135,8 @@ namespace pdf4net_symbol03
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
-				pdf4net_symbol07.pdf4net_symbol01 stream = pdfContentsArray[i] as pdf4net_symbol07.pdf4net_symbol01;
-				if (stream.pdf4net_symbol03().Length == 0)
+				PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
+				if (stream.ObjectType.Length == 0)
 					stream.AssignObjectID(objID, ref offsetIndex, index);
 			}
 		}
@@ -145,34 +145,34 @@ namespace pdf4net_symbol03
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
-				pdf4net_symbol07.pdf4net_symbol01 stream = pdfContentsArray[i] as pdf4net_symbol07.pdf4net_symbol01;
-				if (stream.pdf4net_symbol03().Length>0)
+				PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
+				if (stream.ObjectType.Length>0)
 					stream.AssignObjectID(objID, ref offsetIndex, index);
 			}
 		}
 
-		internal void pdf4net_symbol00(PDFDocument doc, Stream pdfStream)
+		internal void Save(PDFDocument doc, Stream pdfStream)
         {
 			pdf4net_symbol01(doc, pdfStream);
 			pdf4net_symbol03(doc, pdfStream);
         }
 
 		/// <summary>
-		/// Saves only the empty-pdf4net_symbol03 group. The other group is written by
+		/// Saves only the empty-ObjectType group. The other group is written by
 		/// pdf4net_symbol03 so the file order matches the ID order.
 		/// </summary>
 		internal void pdf4net_symbol01(PDFDocument doc, Stream pdfStream)
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
-                pdf4net_symbol07.pdf4net_symbol01 stream = pdfContentsArray[i] as pdf4net_symbol07.pdf4net_symbol01;
+                PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
 
-				if (stream.pdf4net_symbol03().Length == 0)
+				if (stream.ObjectType.Length == 0)
 				{
-					if (stream.pdf4net_symbol00().Length == 0 && stream.pdf4net_symbol00() != null && stream.pdf4net_symbol00().Length > 16 && doc.pdf4net_symbol00())
+					if (stream.Filter.Length == 0 && stream.Data != null && stream.Data.Length > 16 && doc.CompressContent)
 					{
-						stream.pdf4net_symbol00(global::pdf4net_symbol00.pdf4net_symbol02.pdf4net_symbol00(stream.pdf4net_symbol00(), null, (int)((PDFBaseObject)stream).pdf4net_symbol00()));
-						stream.pdf4net_symbol00("/FlateDecode");
+						stream.Data = global::pdf4net_symbol00.PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
+						stream.Filter = "/FlateDecode";
 					}
 
 					stream.SaveObject(doc, pdfStream);
@@ -184,14 +184,14 @@ namespace pdf4net_symbol03
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
-                pdf4net_symbol07.pdf4net_symbol01 stream = pdfContentsArray[i] as pdf4net_symbol07.pdf4net_symbol01;
+                PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
 
-				if (stream.pdf4net_symbol03().Length > 0)
+				if (stream.ObjectType.Length > 0)
 				{
-					if (stream.pdf4net_symbol00().Length == 0 && stream.pdf4net_symbol00() != null && stream.pdf4net_symbol00().Length > 16 && doc.pdf4net_symbol00())
+					if (stream.Filter.Length == 0 && stream.Data != null && stream.Data.Length > 16 && doc.CompressContent)
 					{
-						stream.pdf4net_symbol00(global::pdf4net_symbol00.pdf4net_symbol02.pdf4net_symbol00(stream.pdf4net_symbol00(), null, (int)((PDFBaseObject)stream).pdf4net_symbol00()));
-						stream.pdf4net_symbol00("/FlateDecode");
+						stream.Data = global::pdf4net_symbol00.PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
+						stream.Filter = "/FlateDecode";
 					}
 
 					stream.SaveObject(doc, pdfStream);
@@ -205,7 +205,7 @@ namespace pdf4net_symbol03
 		/// Rebuilds the page's single content stream from its components, replacing any streams
 		/// left from the previous save.
 		/// </summary>
-		internal void yp()
+		internal void FinishContent()
 		{
 			// Reset the array list as this is constructed afresh after each save
 			pdfContentsArray.Clear();
@@ -216,35 +216,35 @@ namespace pdf4net_symbol03
 			WriteObjectToStream(pdfStream,PageTreeobjInfo);
 			PageTreeobjInfo.Remove(0,PageTreeobjInfo.Length);
 
-			if (pdfComponents.Count>0) 
+			if (elements.Count>0) 
 			{
 				// "q" and the closing "Q" save and restore graphics state, so the translation and
 				// clipping stay inside this page's content.
 				PageTreeobjInfo.Append("q\n");
 				// Translates the origin vertically by the returned value. For example, 792 gives
 				// "1 0 0 1 0 792.0000 cm".
-				PageTreeobjInfo.AppendFormat("1 0 0 1 0 {0:0.0000} cm\n",((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol01());
-				base.pdf4net_symbol00(1);
-				pdf4net_symbol01(-1);
-				pdf4net_symbol01(0f);
-				graphicsClipping(((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol01());
+				PageTreeobjInfo.AppendFormat(CultureInfo.InvariantCulture, "1 0 0 1 0 {0:0.0000} cm\n", PageSize.Height);
+				base.PageNumber = 1;
+				Index = -1;
+				OffsetX = 0f;
+				OffsetY = PageSize.Height;
 
 				WriteObjectToStream(pdfStream,PageTreeobjInfo);
 				// Each component starts from objIndex 0 here, so no numbering is carried from one
 				// component to the next.
-				for (index = 0; index<pdfComponents.Count;++index)
+				for (index = 0; index<elements.Count;++index)
 				{
 					int objIndex = 0;
-					((global::pdf4net_symbol06.pdf4net_symbol00)pdfComponents[index]).pdf4net_symbol02(pdfStream, ref objIndex);
+					((global::pdf4net_symbol06.pdf4net_symbol00)elements[index]).pdf4net_symbol02(pdfStream, ref objIndex);
 				}
 				WriteObjectToStream(pdfStream, "\nQ");
 			}
-			// A page with no output gets no content stream, so yo and the ID methods produce
-			// nothing for it.
+			// A page with no output gets no content stream, so GetContentReferences and the ID
+			// methods produce nothing for it.
 			if (pdfStream.Length>0)
 			{
-				pdf4net_symbol07.pdf4net_symbol01 subStream = new pdf4net_symbol07.pdf4net_symbol01();
-				subStream.pdf4net_symbol00(pdfStream.ToArray());
+				PDFStreamObject subStream = new PDFStreamObject();
+				subStream.Data = pdfStream.ToArray();
 				pdfContentsArray.Add(subStream);
 			}
 			pdfStream.Close();
@@ -256,25 +256,25 @@ namespace pdf4net_symbol03
         /// Writes the content straight into pdfStream and records {objIndex, start offset, 0}.
         /// objIndex advances only when a stream was actually produced.
         /// </summary>
-        internal override void pdf4net_symbol02(Stream pdfStream, ref int objIndex)
+        internal override void WriteObject(Stream pdfStream, ref int objIndex)
         {
             int index;
             pdfContentsArray.Clear();
 
             MemoryStream stream = new MemoryStream();
             StringBuilder PageTreeobjInfo = new StringBuilder(32);
-            if (pdfComponents.Count > 0)
+            if (elements.Count > 0)
             {
                 PageTreeobjInfo.Append("q\n");
-                PageTreeobjInfo.AppendFormat("1 0 0 1 0 {0:0.0000} cm\n", ((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol01());
-                base.pdf4net_symbol00(1);
-                pdf4net_symbol01(-1);
-                pdf4net_symbol01(0f);
-                graphicsClipping(((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol01());
+                PageTreeobjInfo.AppendFormat(CultureInfo.InvariantCulture, "1 0 0 1 0 {0:0.0000} cm\n", PageSize.Height);
+                base.PageNumber = 1;
+                Index = -1;
+                OffsetX = 0f;
+                OffsetY = PageSize.Height;
 
                 writeStringToStream(stream, PageTreeobjInfo.ToString());
-                for (index = 0; index < pdfComponents.Count; ++index)
-                     ((global::pdf4net_symbol06.pdf4net_symbol00)pdfComponents[index]).pdf4net_symbol02(stream, ref objIndex);
+                for (index = 0; index < elements.Count; ++index)
+                     ((global::pdf4net_symbol06.pdf4net_symbol00)elements[index]).pdf4net_symbol02(stream, ref objIndex);
                 writeStringToStream(stream,"\nQ");
             }
             if (stream.Length>0)
@@ -287,8 +287,10 @@ namespace pdf4net_symbol03
                 objInfo[1] = (int)pdfStream.Position;
                 
                 pdfContentsArray.Add(objInfo);
-                Page.pdf4net_symbol00().pdf4net_symbol00(stream, pdfStream, objIndex);
-                ++objIndex;
+                PDFStreamObject contentStream = new PDFStreamObject();
+                contentStream.Data = stream.ToArray();
+                contentStream.Document = PageSize.Owner;
+                contentStream.WriteObject(pdfStream, ref objIndex);
             }
         }
 
@@ -296,25 +298,28 @@ namespace pdf4net_symbol03
         /// <summary>
         /// Lists references only for records whose flag is 0.
         /// </summary>
-        internal String pdf4net_symbol06()
+        internal String ContentReferences
         {
-            int index;
-            StringBuilder result = new StringBuilder("");
-            for (index = 0; index < pdfContentsArray.Count; ++index)
+            get
             {
-                int[] objInfo = (int[])pdfContentsArray[index];
-                if (objInfo[2] == 0)
-                    result.AppendFormat("{0} 0 R ", objInfo[0]);
-            }
+                int index;
+                StringBuilder result = new StringBuilder("");
+                for (index = 0; index < pdfContentsArray.Count; ++index)
+                {
+                    int[] objInfo = (int[])pdfContentsArray[index];
+                    if (objInfo[2] == 0)
+                        result.AppendFormat("{0} 0 R ", objInfo[0]);
+                }
 
-            return result.ToString();
+                return result.ToString();
+            }
         }
 
         /// <summary>
         /// Emits cross-reference lines with a 10-digit offset, generation 00000 and "n". For
         /// example, offset 1234 gives "0000001234 00000 n \n", 20 bytes.
         /// </summary>
-        internal void pdf4net_symbol00(Stream pdfStream)
+        internal void WriteCrossReferenceEntries(Stream pdfStream)
         {
             int index;
             StringBuilder objInfo = new StringBuilder();
@@ -337,10 +342,10 @@ namespace pdf4net_symbol03
 		/// Image components are matched against the document's image collection, so an image
 		/// already there is reused instead of added again.
 		/// </summary>
-		internal override void seldenor(global::pdf4net_symbol06.pdf4net_symbol00 compBase)
+		internal override void AddElement(global::pdf4net_symbol06.pdf4net_symbol00 compBase)
 		{
-			compBase.dallelor(this);
-			pdfComponents.Add(compBase);
+			compBase.Owner = this;
+			elements.Add(compBase);
 
 			if (compBase.GetType() == typeof(global::pdf4net_symbol02.pdf4net_symbol00))
 				image((compBase as global::pdf4net_symbol02.pdf4net_symbol00));
@@ -348,96 +353,92 @@ namespace pdf4net_symbol03
 
 		private void image(global::pdf4net_symbol02.pdf4net_symbol00 imageBlock)
 		{
-			global::seldenor.seldenor image = null;
+			PDFImage image = null;
 			string name = "";
-            if (imageBlock.gk() != null && imageBlock.gk() is global::seldenor.pdf4net_symbol02)
+            if (imageBlock.ImageElement != null && imageBlock.ImageElement.SMask is PDFObjectMask)
 			{
-				global::seldenor.pdf4net_symbol02 cImage = (global::seldenor.pdf4net_symbol02)imageBlock.gk();
+				PDFObjectMask cImage = (PDFObjectMask)imageBlock.ImageElement.SMask;
 
-				if (cImage.pdf4net_symbol00() != null)
+				if (cImage.MaskObject != null)
 				{
-					name = cImage.pdf4net_symbol00().pdf4net_symbol00();
+					name = cImage.MaskObject.PDFKey;
 				}
 
 				// A null result means no matching image exists in the document yet.
-				image = ((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol00().pdf4net_symbol00(name ,
-                                                                 cImage.pdf4net_symbol00(),
-                                                                 cImage.pdf4net_symbol00(),
-                                                                 cImage.pdf4net_symbol00(),
+				image = PageSize.Owner.FindImage(name ,
+                                                                 cImage.MaskObject.FileName,
+                                                                 cImage.MaskObject.InputStream,
+                                                                 cImage.MaskObject.InputImage,
                                                                  0);
 
 				// If it was not found add it to the document as a new image.
 				if (image == null)
 				{
-					image = new global::seldenor.seldenor(((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol00(), 
-						cImage.pdf4net_symbol00(),
-						cImage.pdf4net_symbol00(),
-						cImage.pdf4net_symbol00(),
+					image = new PDFImage(PageSize.Owner, 
+						cImage.MaskObject.FileName,
+						cImage.MaskObject.InputStream,
+						cImage.MaskObject.InputImage,
 						null,
 						null,
 						null);
 
 					// Defaults for a newly created image before it is added to the document and
 					// the page.
-					image.dallelor(0);
-                    image.pdf4net_symbol00(100L);
-					image.pdf4net_symbol06(true);					
-					((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol00().pdf4net_symbol00().Add(image);
-                    ImagesArray.Add(image);
+					image.TiffSelectFrame = 0;
+                    image.JPEGQuality = 100L;
+					image.MaskImage = true;					
+					PageSize.Owner.Images.Add(image);
+                    ImageObjects.Add(image);
 				}
 
-				image.pdf4net_symbol01(imageBlock.gk() is global::pdf4net_symbol00.pdf4net_symbol01);
+				image.Grayscale = cImage is PDFSoftMask;
 
 				// Now assign the image that was found
-				cImage.pdf4net_symbol00(image);
+				cImage.MaskObject = image;
 			}
 
 			name="";
 
-			if(imageBlock.gk()!=null)
-				name=imageBlock.gk().pdf4net_symbol00();
+			if(imageBlock.ImageElement!=null)
+				name=imageBlock.ImageElement.PDFKey;
 
-			image = ((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol00().pdf4net_symbol00(
+			image = PageSize.Owner.FindImage(
 				name,
-                imageBlock.gk(),
-                imageBlock.gk(),
-				(System.Drawing.Image)imageBlock.pdf4net_symbol01(),
-				imageBlock.pdf4net_symbol03());
+                imageBlock.Filename,
+                imageBlock.Stream,
+				(System.Drawing.Image)imageBlock.ImageFromBitmap,
+				imageBlock.MinValue);
 
 			// If the image was not found in our collection, then create a new image.
-			if (image == null || image.pdf4net_symbol00() != imageBlock.gk())
+			if (image == null || image.JPEGQuality != imageBlock.Quality)
 			{
-				image = new global::seldenor.seldenor(((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol00(),
-                    imageBlock.gk(),
-                    imageBlock.gk(),
-                    imageBlock.gk(),
+				image = new PDFImage(PageSize.Owner,
+                    imageBlock.Filename,
+                    imageBlock.Stream,
+                    imageBlock.ThisBitmap,
 					null,
 					null,
 					null);
-				image.pdf4net_symbol00(imageBlock.pdf4net_symbol01());
-                image.pdf4net_symbol00(imageBlock.gk());
-                image.pdf4net_symbol01(imageBlock.pdf4net_symbol01());
-                image.dallelor(imageBlock.pdf4net_symbol03());
-				image.pdf4net_symbol00(imageBlock.gk());
-				image.hz(imageBlock.pdf4net_symbol03());
+				image.InputBitmap = imageBlock.ImageFromBitmap;
+                image.JPEGQuality = imageBlock.Quality;
+                image.Interpolate = imageBlock.Renderable;
+                image.TiffSelectFrame = imageBlock.MinValue;
+				image.ImageCompression = imageBlock.Compression;
+				image.CCITTImageWidth = imageBlock.ImageWidth;
 				
-				image.pdf4net_symbol00(imageBlock.gk());
-				image.dallelor(imageBlock.pdf4net_symbol01());				
-			
-				image.pdf4net_symbol00(imageBlock.gk());
+				image.CCITTImageHeight = imageBlock.ImageHeight;				
 
-				((global::dallelor.pdf4net_symbol03)this).pdf4net_symbol00().pdf4net_symbol00().pdf4net_symbol00().Add(image);
-				ImagesArray.Add(image);
+				PageSize.Owner.Images.Add(image);
+				ImageObjects.Add(image);
 			}
             
-			image.pdf4net_symbol00(imageBlock.gk());
             // The block is pointed at the shared image, whether found or new.
-            imageBlock.gk(image);
+            imageBlock.ImageElement = image;
 		}
 
         public void pdf4net_symbol00(global::pdf4net_symbol06.pdf4net_symbol00 cComponent)
         {
-            this.seldenor(cComponent);
+            this.AddElement(cComponent);
         }
 		#endregion
 	}

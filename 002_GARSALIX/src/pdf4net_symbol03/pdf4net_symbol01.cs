@@ -11,6 +11,7 @@ namespace pdf4net_symbol03 {
         private Stream output;
         private int adlerA = 1;
         private int adlerB = 0;
+        private bool written = false;
 
         internal pdf4net_symbol01(Stream output, global::dallelor.seldenor deflater)
             : base(WriteHeader(output), deflater.Level, true) {
@@ -28,6 +29,7 @@ namespace pdf4net_symbol03 {
                 adlerA = (adlerA + buffer[i]) % 65521;
                 adlerB = (adlerB + adlerA) % 65521;
             }
+            written = written || count > 0;
             base.Write(buffer, offset, count);
         }
 
@@ -36,6 +38,11 @@ namespace pdf4net_symbol03 {
         /// </summary>
         internal void pdf4net_symbol00() {
             Close();
+            // DeflateStream writes no block for empty input, and zlib needs an empty final one.
+            if (!written) {
+                output.WriteByte(0x03);
+                output.WriteByte(0x00);
+            }
             global::GARSALIX.Image2PDF.Utils.BitHelper.WriteBigEndian(output, (adlerB << 16) | adlerA);
         }
     }

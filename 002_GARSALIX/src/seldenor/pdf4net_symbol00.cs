@@ -5,7 +5,7 @@ using GARSALIX.Image2PDF;
 
 namespace seldenor
 {
-  internal class pdf4net_symbol00 :  PDFBaseObject
+  internal class PDFImageData :  PDFBaseObject
   {
     #region Public Properties
     /// <summary>
@@ -151,7 +151,7 @@ namespace seldenor
     /// <summary>
     /// Soft mask image
     /// </summary>
-    public pdf4net_symbol00 SoftMask
+    public PDFImageData SoftMask
     {
       get
       {
@@ -250,7 +250,7 @@ namespace seldenor
 
       // The data is encrypted using the object number and generation 0, which must match the
       // numbers in the object header above.
-      byte[] bytes = global::pdf4net_symbol00.pdf4net_symbol02.EncryptData(document.SecurityManager, objID, 0, this.gw);
+      byte[] bytes = global::pdf4net_symbol00.PDFStreamHelper.Encrypt(document.SecurityManager, objID, 0, this.gw);
 
       // The size is measured from the stream position, so targetStream must be seekable or at
       // least report its Position.
@@ -263,7 +263,7 @@ namespace seldenor
       long endPos = targetStream.Position;
 
       // The recorded size covers the dictionary, the data and the endstream/endobj trailer.
-      document.SetObjectSize((long)objID, endPos - startPos);
+      document.AddCrossReferenceEntry((long)objID, endPos - startPos);
     }
     #endregion
 
@@ -278,7 +278,7 @@ namespace seldenor
     private string gs = "";
     private bool gt;
     private bool gu;
-    private pdf4net_symbol00 gv;
+    private PDFImageData gv;
     private byte[] gw;
     #endregion
 

@@ -2,6 +2,7 @@ using System;
 using System.Globalization;
 using System.Text;
 using System.IO;
+using pdf4net_symbol00;
 
 namespace GARSALIX.Image2PDF
 {
@@ -41,7 +42,7 @@ namespace GARSALIX.Image2PDF
         /// <summary>
         /// Gets creation time of the document.
         /// </summary>
-        private DateTime creationTime = DateTime.Now;
+        private DateTime creationTime = DateTime.UtcNow;
 
         /// <summary>
         /// Returns <b>PDFDocumentInformation</b> object initialized
@@ -163,32 +164,32 @@ namespace GARSALIX.Image2PDF
             {
                 objBuilder.AppendFormat("{0} 0 obj{1}<<{1}", this.objectID, "\n");
 
-                // PDFTools.IsString decides per field whether Unicode encoding is used, so each
+                // PDFStreamHelper.NeedsUnicode decides per field whether Unicode encoding is used, so each
                 // entry can differ from its neighbours.
-                encodeUnicode = PDFTools.IsString(this.title);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.title);
                 // The U+FEFF character is put in front of a Unicode text so a reader can tell it
                 // from a single-byte string; non-Unicode text gets no prefix.
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Title <{0}>{1}", this.encodeStringUnicode(standardHeader + this.title, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.author);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.author);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Author <{0}>{1}", this.encodeStringUnicode(standardHeader + this.author, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.keywords);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.keywords);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Keywords <{0}>{1}", this.encodeStringUnicode(standardHeader + this.keywords, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.subject);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.subject);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Subject <{0}>{1}", this.encodeStringUnicode(standardHeader + 
                     this.subject, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.creator);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.creator);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Creator <{0}>{1}", this.encodeStringUnicode(standardHeader + this.creator, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.producer);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.producer);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Producer <{0}>{1}", this.encodeStringUnicode(standardHeader + this.producer, encodeUnicode), "\n");
 
@@ -205,24 +206,24 @@ namespace GARSALIX.Image2PDF
                 // Non-Unicode text is turned into bytes with windows-1252, one byte per character,
                 // before encryption.
                 Encoding encoding = Encoding.GetEncoding("windows-1252");
-                encodeUnicode = PDFTools.IsString(this.title);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.title);
                 // Unicode text becomes two bytes per character with the U+FEFF marker first, so an
                 // empty title that still counts as Unicode yields two bytes rather than none.
                 byte[] title = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.title) : encoding.GetBytes(this.title);
 
-                encodeUnicode = PDFTools.IsString(this.author);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.author);
                 byte[] author = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.author) : encoding.GetBytes(this.author);
 
-                encodeUnicode = PDFTools.IsString(this.subject);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.subject);
                 byte[] subject = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.subject) : encoding.GetBytes(this.subject);
 
-                encodeUnicode = PDFTools.IsString(this.keywords);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.keywords);
                 byte[] keywords = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.keywords) : encoding.GetBytes(this.keywords);
 
-                encodeUnicode = PDFTools.IsString(this.creator);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.creator);
                 byte[] creator = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.creator) : encoding.GetBytes(this.creator);
 
-                encodeUnicode = PDFTools.IsString(this.producer);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.producer);
                 byte[] producer = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.producer) : encoding.GetBytes(this.producer);
 
                 // The date is built as plain ASCII because it holds only digits, "D:", the sign
@@ -232,35 +233,35 @@ namespace GARSALIX.Image2PDF
                 // The key is derived from the real object ID and generation 0, matching the "0
                 // obj" header written below; a different ID or generation would yield bytes a
                 // reader cannot decrypt.
-                byte[] tempKey = this.pdfDocument.SecurityManager.createObjectKey((int)this.getRealObjectID(), 0);
+                byte[] tempKey = this.pdfDocument.SecurityManager.getObjectKey((int)this.getRealObjectID(), 0);
 
                 // This call is repeated before every string so that each one starts from the same
                 // key state; dropping one would make the following string depend on the one before
                 // it.
-                this.pdfDocument.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
+                this.pdfDocument.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
                 // Encrypts in place: the input array is also the output, so the plain bytes are
                 // gone after this call.
-                this.pdfDocument.SecurityManager.encryptData(title, 0, title.Length, title);
+                this.pdfDocument.SecurityManager.arc4(title, 0, title.Length, title);
 
-                this.pdfDocument.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                this.pdfDocument.SecurityManager.encryptData(author, 0, author.Length, author);
+                this.pdfDocument.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                this.pdfDocument.SecurityManager.arc4(author, 0, author.Length, author);
 
-                this.pdfDocument.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                this.pdfDocument.SecurityManager.encryptData(subject, 0, subject.Length, subject);
+                this.pdfDocument.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                this.pdfDocument.SecurityManager.arc4(subject, 0, subject.Length, subject);
 
-                this.pdfDocument.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                this.pdfDocument.SecurityManager.encryptData(keywords, 0, keywords.Length, keywords);
+                this.pdfDocument.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                this.pdfDocument.SecurityManager.arc4(keywords, 0, keywords.Length, keywords);
 
-                this.pdfDocument.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                this.pdfDocument.SecurityManager.encryptData(creator, 0, creator.Length, creator);
+                this.pdfDocument.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                this.pdfDocument.SecurityManager.arc4(creator, 0, creator.Length, creator);
 
-                this.pdfDocument.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                this.pdfDocument.SecurityManager.encryptData(producer, 0, producer.Length, producer);
+                this.pdfDocument.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                this.pdfDocument.SecurityManager.arc4(producer, 0, producer.Length, producer);
 
-                this.pdfDocument.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
+                this.pdfDocument.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
                 // The date is encrypted once and the same bytes serve both CreationDate and
                 // ModDate.
-                this.pdfDocument.SecurityManager.encryptData(creationTime, 0, creationTime.Length, creationTime);
+                this.pdfDocument.SecurityManager.arc4(creationTime, 0, creationTime.Length, creationTime);
 
                 // The entries are written in a different order from the one used for encryption;
                 // this holds only because every string is encrypted from a fresh key state.
@@ -286,7 +287,7 @@ namespace GARSALIX.Image2PDF
         {
             // Returns early when this object was already written in the current save pass, so the
             // dictionary is written only once per save.
-            if (this.IsSaved(doc.GetSaveID())) return;
+            if (this.IsSaved(doc.SaveSessionId)) return;
 
             // The base runs before the body is built, as in the other overload, so its bookkeeping
             // precedes the written bytes.
@@ -305,27 +306,27 @@ namespace GARSALIX.Image2PDF
             {
                 objBuilder.AppendFormat("{0} 0 obj{1}<<{1}", this.objectID, "\n");
 
-                encodeUnicode = PDFTools.IsString(this.title);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.title);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Title <{0}>{1}", this.encodeStringUnicode(standardHeader + this.title, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.author);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.author);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Author <{0}>{1}", this.encodeStringUnicode(standardHeader + this.author, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.keywords);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.keywords);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Keywords <{0}>{1}", this.encodeStringUnicode(standardHeader + this.keywords, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.subject);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.subject);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Subject <{0}>{1}", this.encodeStringUnicode(standardHeader + this.subject, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.creator);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.creator);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Creator <{0}>{1}", this.encodeStringUnicode(standardHeader + this.creator, encodeUnicode), "\n");
 
-                encodeUnicode = PDFTools.IsString(this.producer);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.producer);
                 standardHeader = encodeUnicode ? ((char)0xfeff).ToString() : "";
                 objBuilder.AppendFormat("/Producer <{0}>{1}", this.encodeStringUnicode(standardHeader + this.producer, encodeUnicode), "\n");
 
@@ -340,50 +341,50 @@ namespace GARSALIX.Image2PDF
                 // Same byte preparation as the other overload; the two must stay in step so both
                 // save paths give the same output.
                 Encoding encoding = Encoding.GetEncoding("windows-1252");
-                encodeUnicode = PDFTools.IsString(this.title);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.title);
                 byte[] title = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.title) : encoding.GetBytes(this.title);
 
-                encodeUnicode = PDFTools.IsString(this.author);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.author);
                 byte[] author = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.author) : encoding.GetBytes(this.author);
 
-                encodeUnicode = PDFTools.IsString(this.subject);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.subject);
                 byte[] subject = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.subject) : encoding.GetBytes(this.subject);
 
-                encodeUnicode = PDFTools.IsString(this.keywords);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.keywords);
                 byte[] keywords = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.keywords) : encoding.GetBytes(this.keywords);
 
-                encodeUnicode = PDFTools.IsString(this.creator);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.creator);
                 byte[] creator = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.creator) : encoding.GetBytes(this.creator);
 
-                encodeUnicode = PDFTools.IsString(this.producer);
+                encodeUnicode = PDFStreamHelper.NeedsUnicode(this.producer);
                 byte[] producer = encodeUnicode ? Encoding.Unicode.GetBytes((char)0xfeff + this.producer) : encoding.GetBytes(this.producer);
 
                 byte[] creationTime = Encoding.ASCII.GetBytes("D:" + this.CreationTime.ToString("F", dtfi) + "-00'00'");
 
-                byte[] tempKey = this.pdfDocument.SecurityManager.createObjectKey((int)this.getRealObjectID(), 0);
+                byte[] tempKey = this.pdfDocument.SecurityManager.getObjectKey((int)this.getRealObjectID(), 0);
 
                 // Key state is reset before each field, as in the other overload, so each string
                 // is encrypted on its own.
-                doc.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                doc.SecurityManager.encryptData(title, 0, title.Length, title);
+                doc.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                doc.SecurityManager.arc4(title, 0, title.Length, title);
 
-                doc.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                doc.SecurityManager.encryptData(author, 0, author.Length, author);
+                doc.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                doc.SecurityManager.arc4(author, 0, author.Length, author);
 
-                doc.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                doc.SecurityManager.encryptData(subject, 0, subject.Length, subject);
+                doc.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                doc.SecurityManager.arc4(subject, 0, subject.Length, subject);
 
-                doc.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                doc.SecurityManager.encryptData(keywords, 0, keywords.Length, keywords);
+                doc.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                doc.SecurityManager.arc4(keywords, 0, keywords.Length, keywords);
 
-                doc.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                doc.SecurityManager.encryptData(creator, 0, creator.Length, creator);
+                doc.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                doc.SecurityManager.arc4(creator, 0, creator.Length, creator);
 
-                doc.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                doc.SecurityManager.encryptData(producer, 0, producer.Length, producer);
+                doc.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                doc.SecurityManager.arc4(producer, 0, producer.Length, producer);
 
-                doc.SecurityManager.encryptData(tempKey, 0, tempKey.Length);
-                doc.SecurityManager.encryptData(creationTime, 0, creationTime.Length, creationTime);
+                doc.SecurityManager.prepareKey(tempKey, 0, tempKey.Length);
+                doc.SecurityManager.arc4(creationTime, 0, creationTime.Length, creationTime);
 
                 objBuilder.AppendFormat("{0} 0 obj{1}<<{1}", this.objectID, "\n");
                 objBuilder.AppendFormat("/Title <{0}>{1}", this.encodeByteArrayAsHex(title), "\n");
@@ -405,7 +406,7 @@ namespace GARSALIX.Image2PDF
             this.WriteObjectToStream(pdfStream, objBuilder);
             long endPosition = pdfStream.Position;
             // Records the written length under this object's ID for use elsewhere in the document.
-            doc.SetObjectSize(this.objectID, endPosition - startPosition);
+            doc.AddCrossReferenceEntry(this.objectID, endPosition - startPosition);
         }
     }
 }

@@ -4,6 +4,10 @@ using System.Drawing.Imaging;
 using System.IO;
 using System.Text;
 using System.Runtime.InteropServices;
+using System.Globalization;
+using GARSALIX.Image2PDF.Colors;
+using pdf4net_symbol00;
+using seldenor;
 
 
 namespace GARSALIX.Image2PDF
@@ -232,7 +236,7 @@ namespace GARSALIX.Image2PDF
 
 			string colorDeviceString = "/DeviceRGB";
 			string decodeString = "[0.0 1.0 0.0 1.0 0.0 1.0]";
-			if(pdfDocument.GrayscaleOutput == GrayscaleOutput.CMYK)
+			if(pdfDocument.GrayscaleOutput == ColorFormat.CMYK)
 			{
 				colorDeviceString = "/DeviceCMYK";
 				if( InvertCCITTImage )
@@ -240,7 +244,7 @@ namespace GARSALIX.Image2PDF
 				else
 					decodeString = "[0.0 1.0 0.0 1.0 0.0 1.0 0.0 1.0]";
 			}
-			if(pdfDocument.GrayscaleOutput == GrayscaleOutput.Grayscale)
+			if(pdfDocument.GrayscaleOutput == ColorFormat.Grayscale)
 			{
 				colorDeviceString = "/DeviceGray";
 				decodeString = "[0.0 1.0]";
@@ -352,7 +356,7 @@ namespace GARSALIX.Image2PDF
 
 				// JPEG data is always three-channel, so gray output still has to declare an RGB
 				// color space here.
-				if(pdfDocument.GrayscaleOutput == GrayscaleOutput.Grayscale)
+				if(pdfDocument.GrayscaleOutput == ColorFormat.Grayscale)
 				{
 					colorDeviceString = "/DeviceRGB";
 					decodeString = "[0.0 1.0 0.0 1.0 0.0 1.0]";
@@ -438,17 +442,17 @@ namespace GARSALIX.Image2PDF
 					{
 						string s2 = "[{0} {1}]";
 						// Gray key levels are scaled from 0..1 to 0..255 for an 8 bit component.
-						object[] aobj2 = new object[2] {colorKeyMask.LowColor.GrayLevel * 255f, colorKeyMask.HighColor.GrayLevel * 255f};
-						b10 = string.Format(s2, aobj2);
+						object[] aobj2 = new object[2] {colorKeyMask.LowColor.Gray * 255f, colorKeyMask.HighColor.Gray * 255f};
+						b10 = string.Format(CultureInfo.InvariantCulture, s2, aobj2);
 					}
 					if(colorDeviceString == "/DeviceCMYK")
 					{
 						string s3 = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
-						object[] aobj3 = new object[8] {colorKeyMask.LowColor.Red * 255f, colorKeyMask.HighColor.Red * 255f,
-						colorKeyMask.LowColor.Green * 255f, colorKeyMask.HighColor.Green * 255f,
-						colorKeyMask.LowColor.Blue * 255f, colorKeyMask.HighColor.Blue * 255f,
-						colorKeyMask.LowColor.Alpha * 255f, colorKeyMask.HighColor.Alpha * 255f};
-						b10 = string.Format(s3, aobj3);
+						object[] aobj3 = new object[8] {colorKeyMask.LowColor.Cyan * 255f, colorKeyMask.HighColor.Cyan * 255f,
+						colorKeyMask.LowColor.Magenta * 255f, colorKeyMask.HighColor.Magenta * 255f,
+						colorKeyMask.LowColor.Yellow * 255f, colorKeyMask.HighColor.Yellow * 255f,
+						colorKeyMask.LowColor.Black * 255f, colorKeyMask.HighColor.Black * 255f};
+						b10 = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
 					}
 				}
 				if(smask is PDFObjectMask)
@@ -495,7 +499,7 @@ namespace GARSALIX.Image2PDF
 
 			// The stream is encrypted with this object's own number and generation 0, so the
 			// object ID must be settled before this call.
-			imageData = PDFSecurity.Encrypt(pdfDocument.SecurityManager, (int)ObjectID, 0, imageData);
+			imageData = PDFStreamHelper.Encrypt(pdfDocument.SecurityManager, (int)ObjectID, 0, imageData);
 			outStream.Write(imageData, 0, imageData.Length);
 			writeStringToStream(outStream, "\nendstream\nendobj\n");
 
@@ -567,7 +571,7 @@ namespace GARSALIX.Image2PDF
 						if(createImageMask && A == 0 && this.smask == null && this.currentImageSMaskObjectID < 0)
 						{
 							//Create Image Mask with transparent color.
-							PDFColorRGB thisShadeColor = new PDFColorRGB(R,G,B);
+							PDFColor thisShadeColor = new PDFColor(R,G,B);
 							this.smask = new PDFColorKeyMask(thisShadeColor, thisShadeColor);
 						}
 
@@ -735,7 +739,7 @@ namespace GARSALIX.Image2PDF
 							if(shadecolor.A == 0 && smask == null)
 							{
 								//Handle transparency in image.
-								PDFColorRGB thisShadeColor = new PDFColorRGB(shadecolor);
+								PDFColor thisShadeColor = new PDFColor(shadecolor);
 								smask = new PDFColorKeyMask(thisShadeColor, thisShadeColor);
 							}
 						}
@@ -807,7 +811,7 @@ namespace GARSALIX.Image2PDF
 								if(shadecolor.A == 0 && smask == null)
 								{
 									//Handle transparency in image.
-									PDFColorRGB thisShadeColor = new PDFColorRGB(shadecolor);
+									PDFColor thisShadeColor = new PDFColor(shadecolor);
 									smask = new PDFColorKeyMask(thisShadeColor, thisShadeColor);
 								}
 							}
@@ -889,9 +893,9 @@ namespace GARSALIX.Image2PDF
 			bitmapImage.UnlockBits(bmpData);
 			bmpData = null;
 
-			// The pixel bytes pass through PDFSecurity.Encrypt with no security manager before
+			// The pixel bytes are deflated by PDFStreamHelper.DeflateAndEncrypt with no security manager before
 			// being returned, while the Flate filter is already named by the caller.
-			byte[] encData = PDFSecurity.Encrypt(imageData, null, 0);
+			byte[] encData = PDFStreamHelper.DeflateAndEncrypt(imageData, null, 0);
 			imageData = null;
 			return encData;
 		}
@@ -937,7 +941,7 @@ namespace GARSALIX.Image2PDF
 			byte[] imageData = GetAlphaChannel(bitmapImage);
 			// The alpha bytes are encrypted with the soft mask's own object number, not the
 			// image's.
-			imageData = PDFSecurity.Encrypt(imageData, pdfDocument.SecurityManager, currentImageSMaskObjectID);
+			imageData = PDFStreamHelper.DeflateAndEncrypt(imageData, pdfDocument.SecurityManager, currentImageSMaskObjectID);
 
 			Stream strm = outStream;
 			string imgObjStr = "{0} 0 obj\n<</Type /XObject\n/Subtype /Image\n/Width {1}\n/Height {2}\n/Filter /FlateDecode\n/BitsPerComponent 8\n/Length {3}\n/Decode [0 1]\n/ColorSpace /DeviceGray\n>>\nstream\n";
@@ -964,13 +968,13 @@ namespace GARSALIX.Image2PDF
 
 			if(pdfDocument.SecurityManager != null)
 			{
-				// The object key is passed through EncryptStream before the data is encrypted in
+				// The object key is passed through prepareKey before the data is encrypted in
 				// place.
-				byte[] keyBytes = this.pdfDocument.SecurityManager.GetObjectKey((int)ObjectID, 0);
-				this.pdfDocument.SecurityManager.EncryptStream(keyBytes, 0, keyBytes.Length);
+				byte[] keyBytes = this.pdfDocument.SecurityManager.getObjectKey((int)ObjectID, 0);
+				this.pdfDocument.SecurityManager.prepareKey(keyBytes, 0, keyBytes.Length);
 				// The CCITT buffer is encrypted in place, so saving a second time would encrypt it
 				// twice.
-				this.pdfDocument.SecurityManager.EncryptStream(ccittImage, 0, ccittImage.Length, ccittImage);
+				this.pdfDocument.SecurityManager.arc4(ccittImage, 0, ccittImage.Length, ccittImage);
 			}
 
 			outStream.Write(ccittImage, 0, ccittImage.Length);
@@ -982,7 +986,7 @@ namespace GARSALIX.Image2PDF
 			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 	
 			base.SaveInDocument (outStream, ref currentObjID);	
-			byte[] rawImgData = PDFSecurity.Encrypt(this.rawImage, this.pdfDocument.SecurityManager, (int)ObjectID);			
+			byte[] rawImgData = PDFStreamHelper.DeflateAndEncrypt(this.rawImage, this.pdfDocument.SecurityManager, (int)ObjectID);			
 			StringBuilder imgSectionObjStr = new StringBuilder(64);
 			imgSectionObjStr.AppendFormat("{0} 0 obj\n<</Type /XObject\n/Subtype /Image\n/Width {1}\n/Height {2}\n/Filter /FlateDecode\n/BitsPerComponent 8\n/Length {3}\n/Decode [0 1 0 1 0 1]\n/ColorSpace /DeviceRGB\n>>\nstream\n",
 				ObjectID,
@@ -999,7 +1003,7 @@ namespace GARSALIX.Image2PDF
 			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 	
 			base.SaveInDocument (outStream, ref currentObjID);	
-			byte[] rawImgData = PDFSecurity.Encrypt(this.pdfDocument.SecurityManager, (int)ObjectID, 0, this.jpegRawImage);			
+			byte[] rawImgData = PDFStreamHelper.Encrypt(this.pdfDocument.SecurityManager, (int)ObjectID, 0, this.jpegRawImage);			
 			StringBuilder imgSectionObjStr = new StringBuilder(64);
 			imgSectionObjStr.AppendFormat("{0} 0 obj\n<</Type /XObject\n/Subtype /Image\n/Width {1}\n/Height {2}\n/Filter /DCTDecode\n/BitsPerComponent 8\n/Length {3}\n/Decode [0 1 0 1 0 1]\n/ColorSpace /DeviceRGB\n>>\nstream\n",
 				ObjectID,
@@ -1119,11 +1123,11 @@ namespace GARSALIX.Image2PDF
 
 				if(pdfDocument.SecurityManager != null)
 				{
-					byte[] keyBytes = this.pdfDocument.SecurityManager.GetObjectKey((int)ObjectID, 0);
-					this.pdfDocument.SecurityManager.EncryptStream(keyBytes, 0, keyBytes.Length);
+					byte[] keyBytes = this.pdfDocument.SecurityManager.getObjectKey((int)ObjectID, 0);
+					this.pdfDocument.SecurityManager.prepareKey(keyBytes, 0, keyBytes.Length);
 					// The encoded page is encrypted in place, after the dictionary has been
 					// written with its length.
-					this.pdfDocument.SecurityManager.EncryptStream(ccittData, 0, ccittData.Length, ccittData);
+					this.pdfDocument.SecurityManager.arc4(ccittData, 0, ccittData.Length, ccittData);
 				}
 
 				outStream.Write(ccittData, 0, ccittData.Length);
@@ -1236,7 +1240,7 @@ namespace GARSALIX.Image2PDF
 
 		protected internal override void SaveObject(PDFDocument doc, Stream pdfStream)
 		{
-			if(IsSaved(doc.SaveSessionID))
+			if(IsSaved(doc.SaveSessionId))
 				return;
 
 			base.SaveObject(doc, pdfStream);
@@ -1254,7 +1258,7 @@ namespace GARSALIX.Image2PDF
 					maskObjectID = (int)objectMask.MaskObject.ObjectID;
 			}
 
-			pdfImageData.Save((int)objectID, maskObjectID, smaskObjectID, doc, pdfStream);
+			pdfImageData.WriteToStream((int)objectID, maskObjectID, smaskObjectID, doc, pdfStream);
 		}
 
 		internal void PrepareImageData(PDFDocument document)
@@ -1262,7 +1266,7 @@ namespace GARSALIX.Image2PDF
 			pdfImageData = CreateImageData(document.GrayscaleOutput);
 		}
 
-		internal PDFImageData CreateImageData(GrayscaleOutput grayscaleOutput)
+		internal PDFImageData CreateImageData(ColorFormat grayscaleOutput)
 		{
 			if(imageFile.Trim().ToLower().EndsWith(".dcx"))
 				return CreateDCXImageData();
@@ -1279,7 +1283,7 @@ namespace GARSALIX.Image2PDF
 			PDFImageData imageData = new PDFImageData();
 			imageData.ColorSpace = "/DeviceRGB";
 			imageData.Decode = "[0.0 1.0 0.0 1.0 0.0 1.0]";
-			if(grayscaleOutput == GrayscaleOutput.CMYK)
+			if(grayscaleOutput == ColorFormat.CMYK)
 			{
 				imageData.ColorSpace = "/DeviceCMYK";
 				if( InvertCCITTImage )
@@ -1287,7 +1291,7 @@ namespace GARSALIX.Image2PDF
 				else
 					imageData.Decode = "[0.0 1.0 0.0 1.0 0.0 1.0 0.0 1.0]";
 			}
-			if(grayscaleOutput == GrayscaleOutput.Grayscale)
+			if(grayscaleOutput == ColorFormat.Grayscale)
 			{
 				imageData.ColorSpace = "/DeviceGray";
 				imageData.Decode = "[0.0 1.0]";
@@ -1327,7 +1331,7 @@ namespace GARSALIX.Image2PDF
 			if(createImageMask)
 			{
 				if(bitmapImage.PixelFormat == PixelFormat.Format32bppArgb)
-					imageData.SMask = CreateSMaskImageData(bitmapImage);
+					imageData.SoftMask = CreateSMaskImageData(bitmapImage);
 			}
 
 			MemoryStream strm = new MemoryStream();
@@ -1355,9 +1359,9 @@ namespace GARSALIX.Image2PDF
 					bitmapImage.Save(strm, encoder, encoderParams);
 				}
 
-				imageData.Data = strm.ToArray();
+				imageData.ImageBytes = strm.ToArray();
 
-				if(grayscaleOutput == GrayscaleOutput.Grayscale)
+				if(grayscaleOutput == ColorFormat.Grayscale)
 				{
 					imageData.ColorSpace = "/DeviceRGB";
 					imageData.Decode = "[0.0 1.0 0.0 1.0 0.0 1.0]";
@@ -1397,7 +1401,7 @@ namespace GARSALIX.Image2PDF
 				string decodeString = imageData.Decode;
 				string decodeParams = imageData.DecodeParms;
 				int bitsPerComponent = imageData.BitsPerComponent;
-				imageData.Data = BitmapToByteArray(bitmapImage, ref imageFilter, ref bitsPerComponent, ref colorDeviceString, ref decodeString, ref decodeParams);
+				imageData.ImageBytes = BitmapToByteArray(bitmapImage, ref imageFilter, ref bitsPerComponent, ref colorDeviceString, ref decodeString, ref decodeParams);
 				imageData.Filter = imageFilter;
 				imageData.ColorSpace = colorDeviceString;
 				imageData.Decode = decodeString;
@@ -1405,9 +1409,9 @@ namespace GARSALIX.Image2PDF
 				imageData.BitsPerComponent = bitsPerComponent;
 			}
 
-			imageData.Width = bitmapImage.Width;
-			imageData.Height = bitmapImage.Height;
-			aspectRation = (float)imageData.Width / (float)imageData.Height;
+			imageData.ImageWidth = bitmapImage.Width;
+			imageData.ImageHeight = bitmapImage.Height;
+			aspectRation = (float)imageData.ImageWidth / (float)imageData.ImageHeight;
 
 			// A color key mask found while converting pixels becomes the /Mask range, in the units
 			// of the final color space.
@@ -1425,16 +1429,16 @@ namespace GARSALIX.Image2PDF
 				}
 				if(imageData.ColorSpace == "/DeviceGray")
 				{
-					maskValue = string.Format("[{0} {1}]", colorKeyMask.LowColor.GrayLevel * 255f, colorKeyMask.HighColor.GrayLevel * 255f);
+					maskValue = string.Format(CultureInfo.InvariantCulture, "[{0} {1}]", colorKeyMask.LowColor.Gray * 255f, colorKeyMask.HighColor.Gray * 255f);
 				}
 				if(imageData.ColorSpace == "/DeviceCMYK")
 				{
 					string s3 = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
-					object[] aobj3 = new object[8] {colorKeyMask.LowColor.Red * 255f, colorKeyMask.HighColor.Red * 255f,
-					colorKeyMask.LowColor.Green * 255f, colorKeyMask.HighColor.Green * 255f,
-					colorKeyMask.LowColor.Blue * 255f, colorKeyMask.HighColor.Blue * 255f,
-					colorKeyMask.LowColor.Alpha * 255f, colorKeyMask.HighColor.Alpha * 255f};
-					maskValue = string.Format(s3, aobj3);
+					object[] aobj3 = new object[8] {colorKeyMask.LowColor.Cyan * 255f, colorKeyMask.HighColor.Cyan * 255f,
+					colorKeyMask.LowColor.Magenta * 255f, colorKeyMask.HighColor.Magenta * 255f,
+					colorKeyMask.LowColor.Yellow * 255f, colorKeyMask.HighColor.Yellow * 255f,
+					colorKeyMask.LowColor.Black * 255f, colorKeyMask.HighColor.Black * 255f};
+					maskValue = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
 				}
 				imageData.Mask = maskValue;
 			}
@@ -1541,14 +1545,14 @@ namespace GARSALIX.Image2PDF
 				}
 
 				dcxImageData = new PDFImageData();
-				dcxImageData.Width = linewidth;
-				dcxImageData.Height = lineheight;
+				dcxImageData.ImageWidth = linewidth;
+				dcxImageData.ImageHeight = lineheight;
 				dcxImageData.Filter = "/CCITTFaxDecode";
 				dcxImageData.BitsPerComponent = 1;
 				dcxImageData.Decode = "[0 1]";
 				dcxImageData.ColorSpace = "/DeviceGray";
 				dcxImageData.DecodeParms = string.Format("<</K -1 /Columns {0} /Rows {1} /BlackIs1 false>>", linewidth, lineheight);
-				dcxImageData.Data = CCITTEncoder.Encode(rawfilebytes, linewidth, lineheight);
+				dcxImageData.ImageBytes = CCITTEncoder.Encode(rawfilebytes, linewidth, lineheight);
 			}
 			dcxStream.Close();
 			return dcxImageData;
@@ -1559,14 +1563,14 @@ namespace GARSALIX.Image2PDF
 			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 
 			PDFImageData ccittImageData = new PDFImageData();
-			ccittImageData.Width = this.ccittImageWidth;
-			ccittImageData.Height = this.ccittImageHeight;
+			ccittImageData.ImageWidth = this.ccittImageWidth;
+			ccittImageData.ImageHeight = this.ccittImageHeight;
 			ccittImageData.Filter = "/CCITTFaxDecode";
 			ccittImageData.BitsPerComponent = 1;
 			ccittImageData.Decode = "[0 1]";
 			ccittImageData.ColorSpace = "/DeviceGray";
 			ccittImageData.DecodeParms = string.Format("<</K -1 /Columns {0} /Rows {1} /BlackIs1 false>>", this.ccittImageWidth, this.ccittImageHeight);
-			ccittImageData.Data = this.ccittImage;
+			ccittImageData.ImageBytes = this.ccittImage;
 			return ccittImageData;
 		}
 
@@ -1575,13 +1579,13 @@ namespace GARSALIX.Image2PDF
 			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 
 			PDFImageData rawImageData = new PDFImageData();
-			rawImageData.Width = this.ccittImageWidth;
-			rawImageData.Height = this.ccittImageHeight;
+			rawImageData.ImageWidth = this.ccittImageWidth;
+			rawImageData.ImageHeight = this.ccittImageHeight;
 			rawImageData.Filter = "/FlateDecode";
 			rawImageData.BitsPerComponent = 8;
 			rawImageData.Decode = "[0 1 0 1 0 1]";
 			rawImageData.ColorSpace = "/DeviceRGB";
-			rawImageData.Data = PDFSecurity.Encrypt(this.rawImage, null, (int)ObjectID);
+			rawImageData.ImageBytes = PDFStreamHelper.DeflateAndEncrypt(this.rawImage, null, (int)ObjectID);
 			return rawImageData;
 		}
 
@@ -1590,13 +1594,13 @@ namespace GARSALIX.Image2PDF
 			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 
 			PDFImageData jpegImageData = new PDFImageData();
-			jpegImageData.Width = this.ccittImageWidth;
-			jpegImageData.Height = this.ccittImageHeight;
+			jpegImageData.ImageWidth = this.ccittImageWidth;
+			jpegImageData.ImageHeight = this.ccittImageHeight;
 			jpegImageData.Filter = "/DCTDecode";
 			jpegImageData.BitsPerComponent = 8;
 			jpegImageData.Decode = "[0 1 0 1 0 1]";
 			jpegImageData.ColorSpace = "/DeviceRGB";
-			jpegImageData.Data = this.jpegRawImage;
+			jpegImageData.ImageBytes = this.jpegRawImage;
 			return jpegImageData;
 		}
 
@@ -1605,13 +1609,13 @@ namespace GARSALIX.Image2PDF
 			byte[] alphaData = GetAlphaChannel(bitmapImage);
 
 			PDFImageData smaskImageData = new PDFImageData();
-			smaskImageData.Width = bitmapImage.Width;
-			smaskImageData.Height = bitmapImage.Height;
+			smaskImageData.ImageWidth = bitmapImage.Width;
+			smaskImageData.ImageHeight = bitmapImage.Height;
 			smaskImageData.Filter = "/FlateDecode";
 			smaskImageData.BitsPerComponent = 8;
 			smaskImageData.Decode = "[0 1]";
 			smaskImageData.ColorSpace = "/DeviceGray";
-			smaskImageData.Data = PDFSecurity.Encrypt(alphaData, null, 0);
+			smaskImageData.ImageBytes = PDFStreamHelper.DeflateAndEncrypt(alphaData, null, 0);
 			// This only marks that an alpha soft mask exists; the later ID assignment replaces it
 			// with a real object number.
 			this.currentImageSMaskObjectID = 1;

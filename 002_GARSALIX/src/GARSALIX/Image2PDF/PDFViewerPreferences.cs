@@ -177,7 +177,7 @@ namespace GARSALIX.Image2PDF
             startIndex = pdfStream.Position;
             WriteObjectToStream(pdfStream, objectInfo);
             endIndex = pdfStream.Position;
-            doc.pdf4net_symbol00(objectID, endIndex - startIndex);
+            doc.AddCrossReferenceEntry(objectID, endIndex - startIndex);
         }
 
 	}

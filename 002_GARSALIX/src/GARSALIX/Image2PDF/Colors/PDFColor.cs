@@ -29,7 +29,7 @@ namespace GARSALIX.Image2PDF.Colors
             this.red = color.Red;
             this.green = color.Green;
             this.blue = color.Blue;
-            this.gray = color.Magenta;
+            this.gray = color.gray;
             this.cyan = color.Cyan;
             this.magenta = color.Magenta;
             this.yellow = color.Yellow;
@@ -141,7 +141,6 @@ namespace GARSALIX.Image2PDF.Colors
                 if (value < 0f)
                 {
                     this.yellow = 0f;
-                    return;
                 }
                 else if (value > 1f)
                 {
@@ -315,7 +314,7 @@ namespace GARSALIX.Image2PDF.Colors
 
             if ((((((this.red == _color.Red) && (this.green == _color.Green)) && ((this.blue == _color.Blue)
                 && (this.cyan == _color.Cyan))) && ((this.magenta == _color.Magenta) && (this.yellow == _color.Yellow)))
-                && ((this.black == _color.Black) && (this.gray == _color.Gray))))
+                && ((this.black == _color.Black) && (this.gray == _color.gray))))
             {
                 return true;
             }

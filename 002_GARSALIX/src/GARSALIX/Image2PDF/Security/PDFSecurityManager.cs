@@ -555,7 +555,7 @@ namespace GARSALIX.Image2PDF.Security
 		/// <param name="pdfStream">the pdf stream to save the object to</param>
 		override protected internal void SaveObject(PDFDocument doc, Stream pdfStream)
 		{
-			if (IsSaved(doc.GetNextAvailableObjectId()))
+			if (IsSaved(doc.SaveSessionId))
 				return;
 
 			//call the base SavePDFObject function - essential
@@ -590,7 +590,7 @@ namespace GARSALIX.Image2PDF.Security
 			long startPos = pdfStream.Position;
 			WriteObjectToStream(pdfStream, objPdf);
 			long endPos = pdfStream.Position;
-			doc.SetLocationForObject(this.objectID, (endPos - startPos));
+			doc.AddCrossReferenceEntry(this.objectID, (endPos - startPos));
 		}
 		#endregion
 	}

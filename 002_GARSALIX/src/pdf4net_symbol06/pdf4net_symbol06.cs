@@ -1,0 +1,59 @@
+using System.IO;
+
+namespace pdf4net_symbol06
+{
+  /// <summary>
+  /// An element placed in a box: Left and Top are measured from the page's top left corner,
+  /// downward, which orientation turns into PDF's upward axis.
+  /// </summary>
+  internal class pdf4net_symbol06 : pdf4net_symbol00
+  {
+    private float left, top, width, height;
+    protected ElementOrientation orientation = new ElementOrientation();
+
+    public pdf4net_symbol06()
+    {
+    }
+
+    public pdf4net_symbol06(float left, float top, float width, float height)
+    {
+      this.left = left;
+      this.top = top;
+      this.width = width;
+      this.height = height;
+    }
+
+    public float Left
+    {
+      get { return left; }
+      set { left = value; }
+    }
+
+    public float Top
+    {
+      get { return top; }
+      set { top = value; }
+    }
+
+    public float Width
+    {
+      get { return width; }
+      set { width = value; }
+    }
+
+    public float Height
+    {
+      get { return height; }
+      set { height = value; }
+    }
+
+    internal override void pdf4net_symbol02(Stream stream, ref int offset)
+    {
+      writeInternalBytes(stream, ref offset);
+    }
+
+    internal virtual void writeInternalBytes(Stream stream, ref int mcid)
+    {
+    }
+  }
+}
