@@ -209,7 +209,7 @@ Partial Public Class Form1
 		End Try
 	End Sub
 
-	Private Sub ButtonDemo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub ButtonDemo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegistrationToolStrip.Click
 		register()
 	End Sub
 
@@ -242,8 +242,9 @@ Partial Public Class Form1
 		Try
 			TextBoxInfo.Text = ""
 			' k is the 1-based number shown to the user, and the points row read is k - 1. Column
-			' 1 of points is the start and column 2 the end.
-			k = r + 1
+			' 1 of points is the start and column 2 the end. r is the screen row, so the scroll
+			' offset is added.
+			k = r + VScrollBar1.Value + 1
 
 			drawmap_prepare(False, True, False)
 			Application.DoEvents()
@@ -431,8 +432,9 @@ Partial Public Class Form1
 			' Each value in column 5 is tripled and rounded, and rows 0 to 3 only are checked. A
 			' value of "2.5" gives 7.5, which rounds to 8 and counts. A value of "0.1" gives 0.3,
 			' which rounds to 0 and counts as empty, as does anything that triples to 0.5 or less,
-			' because CInt rounds half to even.
-			x = CInt(Val(arr(i, 5)) + Val(arr(i, 5)) + CDbl(arr(i, 5)))
+			' because CInt rounds half to even. An empty distance (a chord-only curve, a tag row)
+			' counts as 0.
+			x = CInt(Val(arr(i, 5)) + Val(arr(i, 5)) + Val(arr(i, 5)))
 			If Math.Abs(x) > 0 Then first = True
 		Next
 		' The map and conversion items stay disabled until one of the first four rows has a
@@ -461,8 +463,9 @@ Partial Public Class Form1
 	Private Sub ContextMenuEdit_Opening(ByVal eventSender As Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles ContextMenuEdit.Opening
 		Dim iData As IDataObject = Clipboard.GetDataObject()
 
-		' Paste is offered only when the clipboard holds text.
-		If (iData.GetDataPresent(DataFormats.Text)) Then
+		' Paste is offered only when the clipboard holds text. Under Mono an empty clipboard gives
+		' no data object at all.
+		If iData IsNot Nothing AndAlso (iData.GetDataPresent(DataFormats.Text)) Then
 			PasteToolStripMenu.Enabled = True
 		Else
 			PasteToolStripMenu.Enabled = False
@@ -479,7 +482,7 @@ Partial Public Class Form1
 
 		For i = 0 To 3
 			' This uses the same column-5 test as the map menu. It gates the coordinate listing.
-			x = CInt(Val(arr(i, 5)) + Val(arr(i, 5)) + CDbl(arr(i, 5)))
+			x = CInt(Val(arr(i, 5)) + Val(arr(i, 5)) + Val(arr(i, 5)))
 			If Math.Abs(x) > 0 Then first = True
 		Next
 		If first = True Then
@@ -609,7 +612,7 @@ Partial Public Class Form1
 		End Try
 	End Sub
 
-	Private Sub OpenDataFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OpenDataFile.Click
+	Private Sub OpenDataFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OpenDataFile.Click, OpenToolStripMenuItem.Click
 		openfile()
 	End Sub
 
@@ -721,9 +724,9 @@ Partial Public Class Form1
 			RecentFile4.Visible = False
 
 			For x = 0 To 3
-				' Entries beginning with "Recent" are placeholders, and they are blanked in
-				' recentfiles itself, not just hidden.
-				If recentfiles(x).StartsWith("Recent") Then recentfiles(x) = ""
+				' Entries beginning with "Recent" are placeholders, and they (and slots still empty on
+				' the first run) are blanked in recentfiles itself, not just hidden.
+				If recentfiles(x) Is Nothing OrElse recentfiles(x).StartsWith("Recent") Then recentfiles(x) = ""
 			Next
 
 			If recentfiles(0) = "" Then

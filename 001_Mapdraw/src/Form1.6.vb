@@ -35,13 +35,13 @@ Partial Public Class Form1
                 'calculate has to end here if validation fails
                 Return False
             End If
-            Array.Clear(temp, 0, 999)
-            Array.Clear(points, 0, 999)
-            Array.Clear(arr_sections, 0, 999)
-            Array.Clear(curves, 0, 999)
-            Array.Clear(temp, 0, 999)
-            Array.Clear(pens_color, 0, 999)
-            Array.Clear(dashstyle, 0, 999)
+            Array.Clear(temp, 0, temp.Length)
+            Array.Clear(points, 0, points.Length)
+            Array.Clear(arr_sections, 0, arr_sections.Length)
+            Array.Clear(curves, 0, curves.Length)
+            Array.Clear(temp, 0, temp.Length)
+            Array.Clear(pens_color, 0, pens_color.Length)
+            Array.Clear(dashstyle, 0, dashstyle.Length)
 
             Dim angle, bearing0 As Single
 
@@ -117,7 +117,7 @@ Partial Public Class Form1
                             ElseIf c = "+" Then
                                 angle += bearing0
                             ElseIf c = "-" Then
-                                angle -= bearing0
+                                angle = bearing0 - angle
                             Else
                                 angle += 0
                             End If
@@ -548,11 +548,11 @@ Partial Public Class Form1
 
         'check if a tag is on a blank row
         If marker <> "" Then
-            ' Tags C, N and G... must sit on a row whose cells 0 to 8 are empty. The on-screen row
-            ' is checked, not rcd.
+            ' Tags C, N and G... must sit on a row whose cells 0 to 8 are empty, read from the
+            ' record rcd.
             If marker = "C" Or marker = "N" Or marker.StartsWith("G") Then
                 For i = 0 To 8
-                    If f(i, currentrow).Text <> "" Then
+                    If arr(rcd, i) <> "" Then
                         errortext = " The tag must be on a blank row"
                         frmMain.helpmessage(errortext, 1)
                         Return 1

@@ -20,10 +20,10 @@ Partial Public Class Form1
         arclength = radius * 3.14159265 * 2
         segarclength = arclength / 360 * angle1
         Dim c(1) As Single
+        ' The half-angle arc is doubled to the full arc. For "R" the bearing is turned back by
+        ' half the central angle, wrapping below 0.
+        segarclength = segarclength * 2
         If direction = "R" Then
-            ' For "R" the half-angle arc is doubled to the full arc, and the bearing is turned
-            ' back by half the central angle, wrapping below 0.
-            segarclength = segarclength * 2
             angle1 = angle - angle1
             If angle1 < 0 Then angle1 = angle1 + 360
         ElseIf direction = "L" Then
@@ -54,11 +54,11 @@ Partial Public Class Form1
             PictureBoxHelp.Refresh()
             TextBoxRotation.Text = CStr(0)
             LabelRecordNr.Text = "Map data"
-            Array.Clear(arr, 0, 999)
-            Array.Clear(arr_sections, 0, 999)
-            Array.Clear(curves, 0, 999)
-            Array.Clear(points, 0, 999)
-            Array.Clear(temp, 0, 999)
+            Array.Clear(arr, 0, arr.Length)
+            Array.Clear(arr_sections, 0, arr_sections.Length)
+            Array.Clear(curves, 0, curves.Length)
+            Array.Clear(points, 0, points.Length)
+            Array.Clear(temp, 0, temp.Length)
             VScrollBar1.Value = 0
             ' f is indexed (column, row), so r walks columns 0 to nr_columns and c walks the 10
             ' visible rows.
@@ -507,19 +507,19 @@ Partial Public Class Form1
             setup = New XmlTextWriter(setup2, System.Text.Encoding.UTF8)
             setup.WriteStartDocument()
             setup.WriteStartElement("Setup")
-            ' Element names are zero-based, RecentFile0 to RecentFile3, while the menu items run 1
-            ' to 4. Whatever reads the setup must use these names.
+            ' Element names are zero-based, RecentFile0 to RecentFile3, like recentfiles. Whatever
+            ' reads the setup must use these names.
             setup.WriteStartElement("RecentFile0")
-            setup.WriteString(Me.RecentFile1.Text)
+            setup.WriteString(recentfiles(0))
             setup.WriteEndElement()
             setup.WriteStartElement("RecentFile1")
-            setup.WriteString(Me.RecentFile2.Text)
+            setup.WriteString(recentfiles(1))
             setup.WriteEndElement()
             setup.WriteStartElement("RecentFile2")
-            setup.WriteString(Me.RecentFile3.Text)
+            setup.WriteString(recentfiles(2))
             setup.WriteEndElement()
             setup.WriteStartElement("RecentFile3")
-            setup.WriteString(Me.RecentFile4.Text)
+            setup.WriteString(recentfiles(3))
             setup.WriteEndElement()
 
             setup.WriteStartElement("InitdirData")

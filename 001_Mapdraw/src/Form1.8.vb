@@ -21,7 +21,7 @@ Partial Public Class Form1
 
 
 
-    Sub savefile()
+    Sub savefile() Handles SaveMapData.Click, SaveToolStripMenuItem.Click
 
         TextBoxUtility.Focus()
 
@@ -259,7 +259,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Sub go2Help()
+    Sub go2Help() Handles HelpToolStripMenu.Click, ButtonHelp.Click
 
         Dim fs As String = Application.StartupPath & "\Mapdraw_user_guide.pdf"
 
@@ -355,7 +355,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub MenuItemFinalize_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemFinalize_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles FinishmapToolStripMenuItem.Click
         realize()
 
     End Sub
@@ -736,7 +736,7 @@ Partial Public Class Form1
 
     End Function
 
-    Private Sub MenuItemMapEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemMapEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
 
         realize()
 

@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private Sub MenuItemConvertDecimal_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemConvertDecimal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ConvertDecAngle.Click
 
         Dim stringforinput As String
         Dim angle_in_decimals As Single
@@ -35,7 +35,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub MenuItemConvertAzimuth_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemConvertAzimuth_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ConvertAzimuth2NS.Click
         Dim input As String
         Dim azimuth As Single
         Dim reciprocal As String
@@ -86,7 +86,6 @@ Partial Public Class Form1
                     degrees = Math.Abs(return_value(0))
                     minutes = return_value(1)
                     seconds = return_value(2)
-                    degrees = Math.Abs(degrees - 90)
                 Case Is <= 270
                     north_south = "South"
                     east_west = "West"
@@ -105,12 +104,13 @@ Partial Public Class Form1
                     total_seconds = (total_seconds - degrees * 3600)
                     minutes = CInt(total_seconds \ 60)
                     seconds = CInt(total_seconds - minutes * 60)
-                    ' convert to south-north
+                    ' convert to south-north: the reciprocal is negative here (300 gives -120, 300 30'
+                    ' gives -121 + 30'), so 180 less its degrees is 360 minus the azimuth (N 60 W)
                     return_value = convert_reciprocal(degrees, minutes, seconds)
                     degrees = Math.Abs(return_value(0))
                     minutes = return_value(1)
                     seconds = return_value(2)
-                    degrees = Math.Abs(degrees - 270)
+                    degrees = 180 - degrees
             End Select
 
             reciprocal = azimuth & " = " & north_south & " " & degrees & Chr(176) & " " & minutes & "' " & seconds & "'' " & east_west
@@ -120,7 +120,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub MenuItemConvertNorthSouth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemConvertNorthSouth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConvertNX2Aximuth.Click
         Dim responds As String
         Dim message As String
         Try
@@ -205,19 +205,19 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub MenuItemRecentFile0_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemRecentFile0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile1.Click
         openfile2(recentfiles(0))
     End Sub
 
-    Private Sub MenuItemRecentFile1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemRecentFile1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile2.Click
         openfile2(recentfiles(1))
     End Sub
 
-    Private Sub MenuItemRecentFile2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemRecentFile2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile3.Click
         openfile2(recentfiles(2))
     End Sub
 
-    Private Sub MenuItemRecentFile3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemRecentFile3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile4.Click
         openfile2(recentfiles(3))
     End Sub
 
@@ -336,28 +336,28 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub MenuItemHelpSample1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemHelpSample1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Sample1ToolStripMenu.Click
         opensample(1)
     End Sub
 
-    Private Sub MenuItemHelpSample2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemHelpSample2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Sample2ToolStripMenu.Click
         opensample(2)
     End Sub
 
-    Private Sub MenuItemHelpSample3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemHelpSample3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Sample3ToolStripMenu.Click
         opensample(3)
     End Sub
 
-    Private Sub MenuItemHelpSample4_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MenuItemHelpSample4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Sample4ToolStripMenu.Click
         opensample(4)
     End Sub
 
 
-    Private Sub ButtonFinalize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonFinalize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRealize.Click
         Me.realize()
     End Sub
 
-    Private Sub TextBoxRotation_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TextBoxRotation_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TextBoxRotation.Validating
 
         Me.TextBoxRotation.Text = Val(Me.TextBoxRotation.Text)
 
@@ -375,7 +375,7 @@ Partial Public Class Form1
         realize()
     End Sub
 
-    Private Sub ButtonRedraw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRedraw.Click
+    Private Sub ButtonRedraw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRedraw.Click, RefreshmapToolStripMenuItem.Click
         drawmap_prepare(False, False, False)
     End Sub
 
@@ -425,7 +425,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Sub GiveMeArc()
+    Sub GiveMeArc() Handles CalcArcLengthgivenChord.Click
         Dim distance As Single
         Dim radius As Single
         Dim angle As Single
@@ -495,7 +495,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Sub GiveMeArc_CentralAngle()
+    Sub GiveMeArc_CentralAngle() Handles CalcArcLengthgivenCentralAngle.Click
         Dim angle As Single
         Dim length As Single
         Dim str As String
@@ -553,7 +553,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Sub GiveMeChord()
+    Sub GiveMeChord() Handles CalcChord.Click
         Dim distance As Single
         Dim radius As Single
         Dim angle As Single

@@ -1,8 +1,13 @@
-' Placeholder until the issue "Map window: the missing dialogs FormSections, FormNumbering and FormColor" writes this form.
+''' <summary>
+''' Colour choice of the edit panel. A click on a swatch or on Other passes that control's Tag
+''' ("red", "blue", "green", "black", "white", "yellow" or "other") on as this form's Tag and
+''' closes; Cancel leaves Tag empty.
+''' </summary>
 Public Class FormColor
-    Inherits System.Windows.Forms.Form
-    Friend WithEvents PictureBox6 As New PictureBox
-    Private Sub FormColor_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Throw New NotImplementedException("FormColor: issue 'Map window: the missing dialogs FormSections, FormNumbering and FormColor'")
+
+    Private Sub PictureBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click, PictureBox2.Click, PictureBox3.Click, PictureBox4.Click, PictureBox5.Click, PictureBox6.Click, ButtonOther.Click
+        Me.Tag = CType(sender, Control).Tag
+        Me.Close()
     End Sub
+
 End Class

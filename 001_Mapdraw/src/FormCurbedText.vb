@@ -45,7 +45,7 @@ Public Class FormCurbedText
     Private Sub FormCurbedText_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Paste is enabled only if the clipboard holds text when the form loads.
-            If Clipboard.GetDataObject().GetDataPresent(System.Windows.Forms.DataFormats.Text) Then
+            If Clipboard.ContainsText() Then
                 ButtonPaste.Enabled = True
             Else
                 ButtonPaste.Enabled = False

@@ -73,7 +73,7 @@ Partial Public Class FormImage
                     frmsections.TextBox1.ForeColor = Color.Black
 
                 Else
-                    ColorDialog1.Color = paths_color(i)
+                    frmsections.ColorDialog1.Color = paths_color(i)
                     frmsections.TextBox1.ForeColor = paths_color(i)
 
                 End If

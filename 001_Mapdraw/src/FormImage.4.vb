@@ -65,7 +65,8 @@ Partial Public Class FormImage
                         ' half a pixel in either direction gives size zero. Bitmap rejects that
                         ' with an exception, and the outer handler then stops the paint for all
                         ' remaining items.
-                        Dim bmp As Bitmap = New Bitmap(bound.Width, bound.Height, PixelFormat.Format24bppRgb)
+                        ' 32 bpp, because under Mono MakeTransparent below leaves a 24 bpp copy opaque.
+                        Dim bmp As Bitmap = New Bitmap(bound.Width, bound.Height, PixelFormat.Format32bppArgb)
                         Dim g1 As Graphics = Graphics.FromImage(bmp)
                         g1.Clear(Color.White)
                         g1.DrawImage(Mapdraw.bmp, New Rectangle(0, 0, bound.Width, bound.Height), bound, GraphicsUnit.Pixel)
@@ -654,11 +655,11 @@ Partial Public Class FormImage
                                 swap = True
                             Case 360
                                 If mArray(index, 16) = 0 Then
-                                    altrect.X = path_bounds.X - path_bounds.Width
+                                    altrect.X = path_bounds.X
                                 ElseIf mArray(index, 16) = 1 Then
                                     altrect.X = path_bounds.X - (path_bounds.Width / 2)
                                 ElseIf mArray(index, 16) = 2 Then
-                                    altrect.X = path_bounds.Y - path_bounds.Width
+                                    altrect.X = path_bounds.X - path_bounds.Width
                                 End If
                                 altrect.Y = path_bounds.Y
                                 altrect.Width = path_bounds.Width

@@ -192,9 +192,9 @@ Partial Public Class FormImage
                                         Next
 
                                     Case Is = 6
-                                        ' Draws anti-diagonals x + y = xy, running up to the
-                                        ' larger bitmap side.
-                                        For xy As Integer = 0 To Math.Max(bmp.Height, bmp.Width) Step 5 * ratiox
+                                        ' Draws anti-diagonals x + y = xy, running up to width
+                                        ' plus height so they cross the whole bitmap.
+                                        For xy As Integer = 0 To bmp.Height + bmp.Width Step 5 * ratiox
                                             gt.DrawLine(ppp, New Point(0, xy), New Point(xy, 0))
                                         Next
                                 End Select
@@ -344,7 +344,7 @@ Partial Public Class FormImage
                                     Next
 
                                 Case Is = 6
-                                    For xy As Integer = 0 To Math.Max(bmp.Height, bmp.Width) Step 5 * ratiox
+                                    For xy As Integer = 0 To bmp.Height + bmp.Width Step 5 * ratiox
                                         gt.DrawLine(ppp, New Point(0, xy), New Point(xy, 0))
                                     Next
                             End Select
@@ -622,6 +622,8 @@ Partial Public Class FormImage
 
                 End If 'end validation code
                 gt.ResetTransform()
+                ' A hatch fill clips to its shape; the clip must not carry over to later markups.
+                gt.ResetClip()
             Next i
 
 

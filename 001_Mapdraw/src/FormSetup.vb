@@ -32,6 +32,7 @@ Public Class FormSetup
         ComboBoxMetrics.Items.Add("Meters")
         ComboBoxMetrics.Items.Add("Chains/Links")
         ComboBoxMetrics.Items.Add("Varas")
+        ComboBoxMetrics.Items.Add("Rods/Perches")
         ComboBoxLabels.Items.Add("Numbered course labels")
         ComboBoxLabels.Items.Add("Text-only course cabels")
         ComboBoxLabels.Items.Add("Numbers-only course labels")
@@ -61,7 +62,7 @@ Public Class FormSetup
         TextBoxFontname.Text = DefaultFontname
         TextBoxFontsize.Text = DefaultFontsize
         CheckBoxDisclaimer.Checked = disclaimer
-        ' metrics must be 0 to 3 to match the four units added above.
+        ' metrics must be 0 to 4 to match the five units added above.
         ComboBoxMetrics.SelectedIndex = metrics
         TextBoxFontname.Text = DefaultFontname
         TextBoxFontsize.Text = DefaultFontsize

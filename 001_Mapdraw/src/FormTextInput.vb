@@ -14,7 +14,7 @@ Public Class FormTextInput
     End Sub
     Private Sub MyInputboxSmall_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
-            If Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
+            If Clipboard.ContainsText() Then
                 ButtonPaste.Enabled = True
             Else
                 ButtonPaste.Enabled = False
@@ -31,9 +31,9 @@ Public Class FormTextInput
                 multilinetext = False
             End If
 
-            ' A visible OK button means an existing item is being edited; otherwise new text
-            ' starts in mainfont and black.
-            If ButtonOK.Visible Then
+            ' Only new text arms the "text" tool (draw_text); otherwise an existing item is being
+            ' edited and keeps its font and colour. New text starts in mainfont and black.
+            If operationtype <> "text" Then
                 oldfontsize = mFonts(currentitem).size
                 oldtext = mText(currentitem)
             Else
@@ -102,7 +102,7 @@ Public Class FormTextInput
 		End Try
 	End Sub
 
-	Private Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click
+	Friend Sub ButtonOK_Click(sender As Object, e As EventArgs) Handles ButtonOK.Click
 		Try
 			' Blank text is refused and the dialog stays open.
 			If TextBox1.Text = "" Then
@@ -124,8 +124,8 @@ Public Class FormTextInput
 			Dim r As RectangleF = mPaths(currentitem).GetBounds()
 
 			Dim size As New SizeF
-			size = gpb.MeasureString(mText(mCount), mfont)
-			mPaths(mCount) = New GraphicsPath
+			size = gpb.MeasureString(mText(currentitem), mfont)
+			mPaths(currentitem) = New GraphicsPath
 			' Scales from screen measure to bitmap pixels: a 300 dpi bitmap gives res 3, so text
 			' measured at 40 x 12 gets a 120 x 36 box.
 			Dim res As Single = bmp.HorizontalResolution / 100

@@ -109,9 +109,9 @@ Public Module ModuleMain
 
     End Sub
     ''' <summary>
-    ''' Sets conversionfactor from metrics 0 to 3; for metrics 2, a value of 10 scaled by the factor
-    ''' gives 165. Any other metrics value leaves the factor as it was, which is 0 before the first
-    ''' call.
+    ''' Sets conversionfactor (feet per unit) from metrics 0 to 4, the order of the unit lists; for
+    ''' metrics 2 (chains), a value of 10 scaled by the factor gives 660. Any other metrics value
+    ''' leaves the factor as it was, which is 0 before the first call.
     ''' </summary>
     Public Sub feetconversion()
 
@@ -121,9 +121,11 @@ Public Module ModuleMain
             Case 1
                 conversionfactor = 3.2808332
             Case 2
-                conversionfactor = 16.5
+                conversionfactor = 66
             Case 3
                 conversionfactor = 2.7778
+            Case 4
+                conversionfactor = 16.5
         End Select
     End Sub
 End Module

@@ -445,8 +445,9 @@ Module ModuleMarkup
     End Function
     ''' <summary>
     ''' Builds curved text from the frmcurb panel and stores it as an item. With locx and locy both
-    ''' 0 a new slot is taken; otherwise slot mCount is overwritten. The item is placed at locx,
-    ''' locy only when both are positive, and at pt otherwise. tr goes into mArray slot 4.
+    ''' 0 a new slot is taken; otherwise slot currentitem, the item being edited, is overwritten.
+    ''' The item is placed at locx, locy only when both are positive, and at pt otherwise. tr goes
+    ''' into mArray slot 4.
     ''' </summary>
     Public Sub completecurvedtext(ByVal locx As Integer, ByVal locy As Integer, ByVal tr As Integer, ByVal pt As Point)
         Dim tcbd As Color
@@ -460,55 +461,54 @@ Module ModuleMarkup
                 Exit Sub
             End If
             chordlength = 0
-            frmmain.PictureBox1.Cursor = Cursors.Default
+            frmImage.PictureBox1.Cursor = Cursors.Default
 
             ' This runs before a slot is taken, so a failure here leaves mCount unchanged.
             If Not create_curbedtext() Then
                 Exit Sub
             End If
 
-            If locx = 0 And locy = 0 Then mcount_increase()
+            If locx = 0 And locy = 0 Then mcount_increase() : currentitem = mCount
 
             Try
 
                 ' The item keeps its own copy; the module-level work bitmap is disposed.
-                mImage(mCount) = CType(bmpcurbedtext.Clone, Bitmap)
+                mImage(currentitem) = CType(bmpcurbedtext.Clone, Bitmap)
                 bmpcurbedtext.Dispose()
 
-                mOptions(mCount) = "curved text"
-                mPaths(mCount) = New System.Drawing.Drawing2D.GraphicsPath
+                mOptions(currentitem) = "curved text"
+                mPaths(currentitem) = New System.Drawing.Drawing2D.GraphicsPath
                 ' Display size in base-bitmap pixels is image pixels / image dpi * base dpi. For
                 ' example, 600 px at 600 dpi on a 300 dpi base gives 300.
-                wid = CInt(mImage(mCount).Width / mImage(mCount).HorizontalResolution * bmp.HorizontalResolution)
-                heigh = CInt(mImage(mCount).Height / mImage(mCount).VerticalResolution * bmp.VerticalResolution)
+                wid = CInt(mImage(currentitem).Width / mImage(currentitem).HorizontalResolution * bmp.HorizontalResolution)
+                heigh = CInt(mImage(currentitem).Height / mImage(currentitem).VerticalResolution * bmp.VerticalResolution)
                 rectcb = New Rectangle With {.X = pt.X, .Y = pt.Y, .Width = wid, .Height = heigh}
 
                 If locx > 0 And locy > 0 Then
                     rectcb.X = locx
                     rectcb.Y = locy
                 End If
-                mPaths(mCount) = New System.Drawing.Drawing2D.GraphicsPath
-                mPaths(mCount).AddRectangle(rectcb)
+                mPaths(currentitem) = New System.Drawing.Drawing2D.GraphicsPath
+                mPaths(currentitem).AddRectangle(rectcb)
 
-                mColors(mCount) = frmcurb.Textbox1.ForeColor
-                mText(mCount) = CType(frmcurb.Textbox1.Text, String)
-                mFonts(mCount) = frmcurb.Textbox1.Font
+                mColors(currentitem) = frmcurb.Textbox1.ForeColor
+                mText(currentitem) = CType(frmcurb.Textbox1.Text, String)
+                mFonts(currentitem) = frmcurb.Textbox1.Font
                 ' Diameter and angle are stored as typed, before the cm division and the defaults.
                 ' CSng throws on non-numeric text where Val gave 0 above, and that goes to the
                 ' Catch.
-                mArray(mCount, 10) = CSng(frmcurb.TextBoxDiameter.Text)
+                mArray(currentitem, 10) = CSng(frmcurb.TextBoxDiameter.Text)
 
                 ' Negative angles are stored as 360 plus the value, so -45 becomes 315.
-                If CDbl(frmcurb.TextBoxLocation.Text) < 0 Then mArray(mCount, 11) = CSng(360 + CDbl(frmcurb.TextBoxLocation.Text)) Else mArray(mCount, 11) = CSng(frmcurb.TextBoxLocation.Text)
+                If CDbl(frmcurb.TextBoxLocation.Text) < 0 Then mArray(currentitem, 11) = CSng(360 + CDbl(frmcurb.TextBoxLocation.Text)) Else mArray(currentitem, 11) = CSng(frmcurb.TextBoxLocation.Text)
 
                 ' CInt(True) is -1 in Visual Basic, so counterclockwise is stored as -1 and
                 ' clockwise as 0.
-                mArray(mCount, 12) = CSng(CInt(frmcurb.CheckBoxCounterclock.Checked))
-                mArray(mCount, 4) = tr
-                mArray(mCount, 8) = 1
-                mvalidate(mCount) = True
-                currentitem = mCount
-                newinsert = mCount
+                mArray(currentitem, 12) = CSng(CInt(frmcurb.CheckBoxCounterclock.Checked))
+                mArray(currentitem, 4) = tr
+                mArray(currentitem, 8) = 1
+                mvalidate(currentitem) = True
+                newinsert = currentitem
                 Application.DoEvents()
 
                 tcbd = Color.FromArgb(255, 128, 128, 127)
@@ -517,7 +517,7 @@ Module ModuleMarkup
 
             Catch ex As Exception
                 Beep()
-                mCount -= 1
+                If locx = 0 And locy = 0 Then mCount -= 1
                 frmcurb.Hide()
             End Try
     End Sub
@@ -719,7 +719,7 @@ Module ModuleMarkup
             mRegions(it) = Nothing
             currentitem = 0
 
-            frmMain.PictureBox1.Cursor = Cursors.Default
+            frmImage.PictureBox1.Cursor = Cursors.Default
 
             If it = mCount Then
                 mCount -= 1
