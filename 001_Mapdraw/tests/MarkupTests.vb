@@ -82,10 +82,16 @@ Public Class MarkupTests
     ' Saves the marked-up map through File > Save map as image, answering its save dialog and message.
     ' The folder holds no other image: Mono's file dialog can deadlock with its thumbnail thread.
     Private Shared Function SavePng() As Bitmap
+        Using saved As New Bitmap(SaveMap("map.png"))
+            Return New Bitmap(saved)
+        End Using
+    End Function
+
+    Private Shared Function SaveMap(ByVal name As String) As String
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "markuptests")
         If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
         IO.Directory.CreateDirectory(folder)
-        Dim file As String = IO.Path.Combine(folder, "map.png")
+        Dim file As String = IO.Path.Combine(folder, name)
         defaultfilenameimage = file
         Dim stage As Integer = 0
         UntilDone(Function()
@@ -93,9 +99,7 @@ Public Class MarkupTests
                       Return stage = 2
                   End Function)
         frmImage.SaveMapimageToolStripMenuItem.PerformClick()
-        Using saved As New Bitmap(file)
-            Return New Bitmap(saved)
-        End Using
+        Return file
     End Function
 
     <Fact>
@@ -154,6 +158,20 @@ Public Class MarkupTests
         Assert.InRange(c.R, 236, 242)
         Assert.InRange(c.B, 124, 130)
         Assert.Equal(Color.White.ToArgb, saved.GetPixel(480, 180).ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub MarkedUpMapIsSavedAsAPdfPageOfTheMapsSize()
+        frmImage.LineToolStripMenuItem.PerformClick()
+        Drag(10, 20, 210, 20)
+        Dim pdf As String = SaveMap("map.pdf")
+        ' At 100 dpi a page pixel is a picture-box pixel (the 400 dpi bitmap is 4 times as large).
+        Process.Start("pdftoppm", "-r 100 -png -singlefile """ & pdf & """ """ & pdf & """").WaitForExit()
+        Using page As New Bitmap(pdf & ".png")
+            Assert.InRange(page.Width, bmp.Width \ 4 - 1, bmp.Width \ 4 + 1)
+            Assert.True(page.GetPixel(110, 20).GetBrightness() < 0.9F)
+            Assert.Equal(Color.White.ToArgb, page.GetPixel(110, 60).ToArgb)
+        End Using
     End Sub
 
     <Fact>
