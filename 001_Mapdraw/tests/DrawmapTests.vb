@@ -136,6 +136,8 @@ Public Class DrawmapTests
                             frmXYadj.ButtonOK.PerformClick()
                         End Sub)
         f.realize()
+        ' The prompt stays on for later windows unless it is turned off again.
+        promptScale = False
         Assert.Equal(bmpsize, bmp.Size)
         Assert.Equal(defaultresolution, CInt(bmp.HorizontalResolution))
         Assert.Equal(bmp.Size, bmp2.Size)
