@@ -76,10 +76,10 @@ public class PDFDocumentTests
 	{
 		PDFDocument document = PDFDocument.CreateFromImage(MakeBitmap(), new ImageConversionOptions());
 		document.DocumentInformation.Title = "Map";
-		document.DocumentInformation.Creator = "Image2PDF O2sol";
+		document.DocumentInformation.Creator = "Mapdraw";
 		string text = Text(Save(document));
 		Assert.Contains("/Title <4D6170>", text);
-		Assert.Contains("/Creator <496D61676532504446204F32736F6C>", text);
+		Assert.Contains("/Creator <4D617064726177>", text);
 	}
 
 	[Fact]
