@@ -54,7 +54,8 @@ Partial Public Class FormImage
                         If it = 0 AndAlso mvalidate(k) AndAlso mOptions(k) = "line" AndAlso mPaths(k).IsOutlineVisible(bx, by, New Pen(Color.Black, 10 * ratiox)) Then it = k : currentitem = k
                     Next
                     If it > 0 Then
-                        mMove = True
+                        ' mHit's DoEvents may already have run a quick click's MouseUp: then no move starts.
+                        mMove = bdr1
                         lastMousex = e.X
                         lastMouseY = e.Y
                         openResizeForm()

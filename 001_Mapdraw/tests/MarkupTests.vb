@@ -224,6 +224,31 @@ Public Class MarkupTests
     End Sub
 
     <Fact>
+    Public Sub QuickTapSelectsAPathAndLeavesNothingMoving()
+        frmImage.PathToolStripMenuItem.PerformClick()
+        Click(50, 50)
+        Click(150, 50)
+        Click(150, 120)
+        frmConfirmation.ButtonConfirmClose.PerformClick()
+        ' A quick tap's MouseUp is already queued, so it runs inside MouseDown, in mHit's DoEvents.
+        Dim up As New Timer With {.Interval = 1}
+        AddHandler up.Tick, Sub()
+                                up.Stop()
+                                frmImage.PictureBox1_MouseUp(frmImage.PictureBox1, Mouse(100, 60))
+                            End Sub
+        up.Start()
+        Threading.Thread.Sleep(50)
+        frmImage.PictureBox1_MouseDown(frmImage.PictureBox1, Mouse(100, 60))
+        Assert.True(frmresize.Visible)
+        Assert.False(mMove)
+        ' A click on a corner then shows its handle, and a drag from an empty spot moves nothing.
+        Click(151, 49)
+        Assert.True(frmImage.PanelResize.Visible)
+        Drag(300, 300, 350, 380)
+        Assert.Equal(New PointF() {New PointF(200, 200), New PointF(600, 200), New PointF(600, 480)}, mPaths(1).PathPoints)
+    End Sub
+
+    <Fact>
     Public Sub SelectedLineIsDraggedAndCarriesItsHandle()
         frmImage.LineToolStripMenuItem.PerformClick()
         Drag(10, 20, 110, 70)
