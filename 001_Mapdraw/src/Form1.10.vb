@@ -11,7 +11,7 @@ Imports System.IO
 Partial Public Class Form1
 	Inherits System.Windows.Forms.Form
 	Private Sub CalcToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalcToolStripMenuItem.Click
-		drawmap_prepare(False, True, False)
+		If drawmap_prepare(False, True, False) = False Then Exit Sub
 		' DoEvents lets the form repaint before acreage_text, which is set during the pass above,
 		' is shown.
 		Application.DoEvents()
@@ -35,7 +35,7 @@ Partial Public Class Form1
 	''' This menu item does the same as the Calc item.
 	''' </summary>
 	Private Sub CalculateAcresPerimeterGapToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalculateAcresPerimeterGapToolStripMenuItem.Click
-		drawmap_prepare(False, True, False)
+		If drawmap_prepare(False, True, False) = False Then Exit Sub
 		Application.DoEvents()
 		TextBoxInfo.Text = acreage_text
 		TextBoxInfo.Focus()
@@ -45,7 +45,7 @@ Partial Public Class Form1
 	'analyze totals/gap/overlap for mapmaking
 	Private Sub CreateBalancedMapToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateBalancedMapToolStripMenuItem.Click
 		Try
-			drawmap_prepare(False, True, False)
+			If drawmap_prepare(False, True, False) = False Then Exit Sub
 			Application.DoEvents()
 			' For multiple lots nothing past the first calculation pass runs.
 			If multi_lot = False Then

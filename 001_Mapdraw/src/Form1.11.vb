@@ -4,12 +4,13 @@ Partial Class Form1
     ''' in the units typed (y grows downward). Tags act where their row begins: B marks the point of
     ''' beginning and P0-P9 store a point; C, G0-G9 and N0-N9 draw a line in the row's pen back to
     ''' the point of beginning or to the stored point, and N starts a new lot there. Sketches into
-    ''' PictureBox1 (final False) or draws the page into bmp (final True); calc sets acreage_text;
+    ''' PictureBox1 (final False) or draws the page into bmp (final True); calc sets acreage_text,
+    ''' whose acres and perimeter count the courses from the B row on, C and G lines but no N jump;
     ''' balance shifts each course from the point of beginning on by diff_xx/diff_yy. Returns the
     ''' number of lines drawn.
     ''' </summary>
     Public Function drawmap(ByVal toprecord As Integer, ByVal final As Boolean, ByVal calc As Boolean, ByVal balance As Boolean) As Integer
-        Dim legs(toprecord) As Drawing2D.GraphicsPath, box As RectangleF, n As Integer, beginning As Boolean
+        Dim legs(toprecord) As Drawing2D.GraphicsPath, box As RectangleF, n As Integer, beginning As Boolean, pob As PointF
         Dim unit As String = metrics_str.ToLower, mark As String = If(metrics = 0, "'", " " & unit), arealine As String = ""
         currentlocation = New PointF(0, 0) : pointofbeginning = currentlocation
         cum_x = 0 : cum_y = 0 : cum_area_line = 0 : cum_area_curve_right = 0 : cum_area_curve_left = 0 : cum_perimeter = 0
@@ -26,7 +27,7 @@ Partial Class Form1
             Dim d As Single = Val(temp(i, 5)), chord As Single = Val(temp(i, 6)), radius As Single = Val(temp(i, 7))
             getpenspec(temp(i, 10), i)
             arr_sections(i, 0) = CStr(i + 1)
-            If tag = "B" Then pointofbeginning = p1 : counting = True
+            If tag = "B" Then pointofbeginning = p1 : pob = p1 : counting = True
             If tag Like "P#" Then pointoforigin(CInt(Mid(tag, 2))) = p1
             If tag = "C" Then p2 = pointofbeginning
             If tag Like "[GN]#" Then p2 = pointoforigin(CInt(Mid(tag, 2)))
@@ -34,6 +35,7 @@ Partial Class Form1
                 multi_lot = multi_lot Or n > 0
                 pointofbeginning = p2
             End If
+            Dim counted As Boolean = counting And Not tag Like "N#"
             If d > 0 Or chord > 0 Then
                 Dim angle As Single = Val(temp(i, 1)) * Math.PI / 180
                 If radius > 0 Then
@@ -48,7 +50,7 @@ Partial Class Form1
                 p2 = New PointF(p1.X + chord * Math.Cos(angle), p1.Y + chord * Math.Sin(angle))
                 If balance And counting Then p2 = New PointF(p2.X - diff_xx, p2.Y - diff_yy)
                 If counting Then nr_lines += 1
-                cum_perimeter += d
+                If counted Then cum_perimeter += d
                 Dim parts() As String = {temp(i, 0), If(arr(i, 1) <> "", arr(i, 1) & ChrW(176), ""), If(arr(i, 2) <> "", arr(i, 2) & "'", ""),
                     If(arr(i, 3) <> "", arr(i, 3) & """", ""), temp(i, 4), If(radius > 0, "curve " & temp(i, 8) & " radius " & arr(i, 7) & mark & " arc", ""),
                     If(arr(i, 5) <> "", arr(i, 5), d.ToString("0.00")) & mark}
@@ -66,12 +68,12 @@ Partial Class Form1
                 Else
                     legs(i).AddLine(p1, p2)
                 End If
+                If counted And (tag = "C" Or tag Like "G#") Then cum_perimeter += span
                 If tag = "C" Then
-                    cum_perimeter += span
                     Dim cd() As String = CalcCoordinates(p1, p2)
                     arr_sections(i, 1) = cd(1).Trim & " " & cd(0) & mark
                 End If
-                If calc Then calculateacreage(span, Math.Atan2(p2.Y - p1.Y, p2.X - p1.X) * 180 / Math.PI)
+                If calc And counted Then calculateacreage(span, Math.Atan2(p2.Y - p1.Y, p2.X - p1.X) * 180 / Math.PI)
                 points(i, 1) = p1 : points(i, 2) = p2 : points(i, 0) = New PointF((p1.X + p2.X) / 2, (p1.Y + p2.Y) / 2)
                 If arr_sections(i, 1) <> "" Then nr_paths = i
                 box = If(n = 0, legs(i).GetBounds, RectangleF.Union(box, legs(i).GetBounds))
@@ -113,14 +115,17 @@ Partial Class Form1
         If final And promptScale Then
             frmXYadj = New FormXYAdjustment
             frmXYadj.LabelInstr.Text = "Fitted scale: 1 inch = " & (res / sc).ToString("0.00") & " " & unit & "." & vbNewLine & "Blank boxes keep the fitted values."
+            ' The prompt shows the values chosen last, which later final redraws keep until new data.
+            If lastselectedscale > 0 Then frmXYadj.TextBox1.Text = lastselectedscale
+            If lastleftadjustment <> 0 Then frmXYadj.TextBox2.Text = lastleftadjustment
+            If lasttopadjustment <> 0 Then frmXYadj.TextBox3.Text = lasttopadjustment
             frmXYadj.ShowDialog()
-            If frmXYadj.Tag = "ok" And Val(frmXYadj.TextBox1.Text) > 0 Then sc = res / Val(frmXYadj.TextBox1.Text)
+            If frmXYadj.Tag = "ok" Then lastselectedscale = Val(frmXYadj.TextBox1.Text) : lastleftadjustment = Val(frmXYadj.TextBox2.Text) : lasttopadjustment = Val(frmXYadj.TextBox3.Text)
         End If
+        If final And lastselectedscale > 0 Then sc = res / lastselectedscale
         Dim ox As Single = frame.X + frame.Width / 2 - (box.X + box.Width / 2) * sc
         Dim oy As Single = frame.Y + frame.Height / 2 - (box.Y + box.Height / 2) * sc
-        If final And promptScale AndAlso frmXYadj.Tag = "ok" Then
-            ox += Val(frmXYadj.TextBox2.Text) * res : oy += Val(frmXYadj.TextBox3.Text) * res
-        End If
+        If final Then ox += lastleftadjustment * res : oy += lasttopadjustment * res
         Dim w As Single = If(final, res / 100, 1) * If(ThickLines, 2, 1)
         For i = 0 To toprecord
             If legs(i) IsNot Nothing Then
@@ -133,7 +138,7 @@ Partial Class Form1
                 End If
             End If
         Next
-        If beginning Then g.DrawString("POB", fnt, Brushes.Black, pointofbeginning.X * sc + ox, pointofbeginning.Y * sc + oy)
+        If beginning Then g.DrawString("POB", fnt, Brushes.Black, pob.X * sc + ox, pob.Y * sc + oy)
         If final Then
             If ShowScale Then
                 Dim y As Single = mapbottom + res / 4

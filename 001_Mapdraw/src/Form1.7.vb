@@ -48,7 +48,7 @@ Partial Public Class Form1
             lastbackup = 0
             lastundo = 0
             errortext = ""
-            lastselectedscale = 0
+            lastselectedscale = 0 : lastleftadjustment = 0 : lasttopadjustment = 0
             currentfilename = ""
             ErrorProvider1.SetError(TextBoxError, "")
             PictureBoxHelp.Refresh()

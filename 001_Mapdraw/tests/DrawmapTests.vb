@@ -9,6 +9,11 @@ Public Class DrawmapTests
     Private Shared Function Enter(ParamArray rows() As String) As Form1
         Dim f As New Form1
         f.Show()
+        Fill(rows)
+        Return f
+    End Function
+
+    Private Shared Sub Fill(ByVal rows() As String)
         Array.Clear(arr, 0, arr.Length)
         For i = 0 To rows.Length - 1
             Dim cells() As String = rows(i).Split("|"c)
@@ -17,8 +22,7 @@ Public Class DrawmapTests
             Next
         Next
         toprecord = rows.Length - 1
-        Return f
-    End Function
+    End Sub
 
     ' Runs act from a timer once the modal dialog that the next call opens is up.
     Private Shared Sub WhenDialogOpens(ByVal act As Action)
@@ -115,6 +119,35 @@ Public Class DrawmapTests
     End Sub
 
     <Fact>
+    Public Sub TieLinesAndTheLotJumpAddNoAcresOrPerimeter()
+        ' A two-leg tie to B and a square closed by C; N1 then jumps unseen to the square's P1
+        ' corner, and a second square on its north side closes with G1.
+        Dim f = Enter("N|||||50", "E|||||30", "N|||||100||||B", "E|||||100||||P1", "S|||||100", "W|||||100", "|||||||||C",
+                      "|||||||||N1", "N|||||100", "E|||||100", "S|||||100", "|||||||||G1")
+        toprecord = 6
+        WhenDialogOpens(AddressOf CloseDialog)
+        f.CalcToolStripMenuItem.PerformClick()
+        Assert.Contains("(10000.00 sq feet)" & vbNewLine & "Perimeter: 400.00 feet", f.TextBoxInfo.Text)
+        toprecord = 11
+        WhenDialogOpens(AddressOf CloseDialog)
+        f.CalcToolStripMenuItem.PerformClick()
+        Assert.Contains("(20000.00 sq feet)" & vbNewLine & "Perimeter: 800.00 feet", f.TextBoxInfo.Text)
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PobLabelStaysAtTheBRowsPoint()
+        ' B is the square's south-west corner; N1 starts a second lot at P1, its south-east corner.
+        Dim f = Enter("N|||||50", "E|||||100||||B", "N|||||100||||P1", "W|||||100", "S|||||100", "|||||||||N1", "E|||||100")
+        f.drawmap_prepare(True, False, False)
+        ' Dark pixels right of and below a corner, clear of its lines and circle.
+        Dim ink As Func(Of Single, Integer) = Function(x) Enumerable.Range(20, 80).Sum(Function(dx) Enumerable.Range(20, 30).Count(Function(dy) bmp.GetPixel(CInt(x * scaleratio + translateoffsetx) + dx, CInt(-50 * scaleratio + translateoffsety) + dy).R < 128))
+        Assert.True(ink(0) > 0)
+        Assert.Equal(0, ink(100))
+        f.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub BalancedMapCloses()
         ' The west course falls 10 ft short of the point of beginning.
         Dim f = Enter("N|||||100", "E|||||100", "S|||||100", "W|||||90")
@@ -148,6 +181,44 @@ Public Class DrawmapTests
         Assert.True(corner.R < 100, corner.ToString)
         Assert.Equal(4, frmImage.ListBox1.Items.Count)
         Assert.Equal("1. N 100'", frmImage.ListBox1.Items(0))
+        frmImage.Dispose()
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub PromptedScaleAndOffsetsLastUntilNewData()
+        Dim f = Enter(Square)
+        f.CheckBoxPromptScale.Checked = True
+        WhenDialogOpens(Sub()
+                            frmXYadj.TextBox1.Text = "20" : frmXYadj.TextBox2.Text = "1" : frmXYadj.TextBox3.Text = "1"
+                            frmXYadj.ButtonOK.PerformClick()
+                        End Sub)
+        f.realize()
+        Dim ox As Single = translateoffsetx, boxes As String = ""
+        ' Change settings redraws the map; its prompt shows the chosen values, and Cancel keeps them.
+        WhenDialogOpens(Sub()
+                            WhenDialogOpens(Sub()
+                                                boxes = frmXYadj.TextBox1.Text & " " & frmXYadj.TextBox2.Text & " " & frmXYadj.TextBox3.Text
+                                                frmXYadj.ButtonCancel.PerformClick()
+                                            End Sub)
+                            Application.OpenForms.OfType(Of FormRedo).First.ButtonOK.PerformClick()
+                        End Sub)
+        frmImage.ButtonChangeSettings.PerformClick()
+        Assert.Equal("20 1 1", boxes)
+        Assert.Equal(20.0F, scaleratio)
+        Assert.Equal(ox, translateoffsetx)
+        frmImage.Dispose()
+        ' New data starts again from blank boxes.
+        toprecord = -1
+        f.clearall()
+        Fill(Square)
+        WhenDialogOpens(Sub()
+                            boxes = frmXYadj.TextBox1.Text & frmXYadj.TextBox2.Text & frmXYadj.TextBox3.Text
+                            frmXYadj.ButtonCancel.PerformClick()
+                        End Sub)
+        f.realize()
+        promptScale = False
+        Assert.Equal("", boxes)
         frmImage.Dispose()
         f.Dispose()
     End Sub

@@ -261,6 +261,20 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub MapItemsStopAtTheCurrentRowsError()
+        arr(0, 0) = "N" : arr(0, 5) = "100"
+        arr(1, 0) = "E" : arr(1, 6) = "40"
+        Cell(7, 1).Focus()
+        Opened(f.ContextMenuStripMap)
+        Dim before As FormImage = frmImage
+        f.CalculateAcresPerimeterGapToolStripMenuItem.PerformClick()
+        f.CreateBalancedMapToolStripMenuItem.PerformClick()
+        Assert.Equal(2, shown.Count)
+        Assert.All(shown, Sub(x) Assert.StartsWith("Draw Map: Please correct the data in the current row.", x))
+        Assert.Same(before, frmImage)
+    End Sub
+
+    <Fact>
     Public Sub TiltOutOfRangeIsRefused()
         f.TextBoxRotation.Text = "95"
         Answer("OK")
