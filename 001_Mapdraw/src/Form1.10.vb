@@ -90,7 +90,7 @@ Partial Public Class Form1
 
 			errormsg = ""
 
-			For x = 0 To toprecord
+			For x = 0 To Math.Max(toprecord, currentrow + VScrollBar1.Value)
 				datavalidated = False
 				solved = validaterow(x, "all")
 				If solved <> 0 Then

@@ -256,7 +256,10 @@ Partial Public Class Form1
 
         VScrollBar1.Location = New Point(Panel1.Size.Width - 22, headervalue)
         VScrollBar1.Size = New Size(16, Panel1.Size.Height - headervalue - 5)
-        Panel2.Size = New Size(Panel1.Size.Width + 20, 56)
+        ' Wide enough for its buttons too, which the form's scaling can move past Panel1's width
+        ' and under the sketch's left edge.
+        Panel2.Size = New Size(Math.Max(Panel1.Size.Width + 20, ButtonClearAll.Right), 56)
+        Panel2.BringToFront()
 
         Panel2.Location = New Point(Panel1.Location.X, Panel1.Location.Y + Panel1.Size.Height + 6)
 
@@ -415,8 +418,8 @@ Partial Public Class Form1
         ComboBoxRef.Items.Add("Reference list: Right side")
         ComboBoxRef.Items.Add("Reference list: None")
 
-        ' Coursetable must later be 0 to 2 for the three reference list items.
-        ComboBoxRef.SelectedIndex = 0
+        ' Coursetable must be 0 to 2 for the three reference list items.
+        ComboBoxRef.SelectedIndex = Coursetable
 
 
 

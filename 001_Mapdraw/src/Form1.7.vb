@@ -349,8 +349,8 @@ Partial Public Class Form1
                 End If
             Loop
             ' The description is assigned only after the whole file is read, so a read that fails
-            ' midway never sets it.
-            TextBoxDescription.Text = description
+            ' midway never sets it. Its last line break is dropped, as writemapfile adds its own.
+            TextBoxDescription.Text = If(description.EndsWith(vbCrLf), description.Remove(description.Length - 2), description)
             inputfile.Close()
             toprecord = count - 1
 
@@ -403,6 +403,8 @@ Partial Public Class Form1
             clear_data = True
         End If
         If clear_data = True Then
+            ' The question above stands for clearall's own, which it asks only while toprecord > 2.
+            toprecord = -1 : clearall()
             lastselectedscale = 0
             readmapfile(filename)
 

@@ -143,6 +143,8 @@ Partial Public Class Form1
         Dim text_conversion As String
         Dim r, c As Integer
         Dim eX As Exception
+        ' The row being typed is not in toprecord until it is validated.
+        Dim last As Integer = Math.Max(toprecord, currentrow + VScrollBar1.Value)
 
         text_conversion = "This option converts the measurement data of ALL the rows. The option must only be run once, after all entries are made.  All measurement values will be converted to feet at a conversion ratio of "
         ' Factors are feet per unit; one vara is 33 1/3 in = 2.77778 ft, so 100 varas -> 277.78
@@ -172,7 +174,7 @@ Partial Public Class Form1
         ' Only positive values are scaled; blank, zero and non-numeric entries stay as they are.
         ' Running twice scales twice.
         Try
-            For r = 0 To toprecord ' does not include header rows
+            For r = 0 To last ' does not include header rows
                 For c = 5 To 7
                     measure = Val(arr(r, c))
                     If measure > 0 Then
@@ -181,9 +183,9 @@ Partial Public Class Form1
                 Next
             Next
 
-            ' Visible cells are converted separately from arr, so both hold the same converted
-            ' values.
-            For r = 0 To 9
+            ' Visible cells of the same rows are converted separately from arr, so both hold the
+            ' same converted values.
+            For r = 0 To Math.Min(9, last - VScrollBar1.Value)
                 For c = 5 To 7
                     measure = Val(f(c, r).Text)
                     If measure > 0 Then

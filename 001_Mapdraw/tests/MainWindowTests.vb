@@ -146,6 +146,24 @@ Public Class MainWindowTests
         Assert.Equal(4, toprecord)
         Assert.Equal(saved, Enumerable.Range(0, 55).Select(Function(i) arr(i \ 11, i Mod 11)).ToArray())
         Assert.StartsWith("Sample 1:", f.TextBoxDescription.Text)
+        ' Saved again, the file is unchanged.
+        Dim first As String = IO.File.ReadAllText(path)
+        Answer("OK")
+        f.writemapfile(path)
+        Assert.Equal(first, IO.File.ReadAllText(path))
+    End Sub
+
+    <Fact>
+    Public Sub RecentFileReplacesTheWholeTable()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "mainwindow_recent.map")
+        IO.File.WriteAllText(path, "E" & New String(ControlChars.Tab, 5) & "100" & New String(ControlChars.Tab, 5) & vbNewLine)
+        f.updaterecentfiles(path)
+        f.Sample4ToolStripMenu.PerformClick()
+        Answer("Yes")
+        f.RecentFile1.PerformClick()
+        Assert.Single(shown)
+        Assert.Equal(0, toprecord)
+        Assert.Equal("", arr(1, 5) & Cell(5, 1).Text)
     End Sub
 
     <Fact>
@@ -261,6 +279,18 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub ValidateChecksTheRowBeingTyped()
+        toprecord = 1
+        arr(0, 0) = "N" : arr(0, 5) = "100"
+        arr(1, 0) = "E" : arr(1, 5) = "100"
+        arr(2, 0) = "N" : arr(2, 1) = "20" : arr(2, 4) = "W" : arr(2, 6) = "40"
+        Cell(7, 2).Focus()
+        Answer("OK")
+        f.validateentries()
+        Assert.StartsWith("Validation: Error in Line 3" & vbCrLf & " For curves, the radius must be specified", shown(0))
+    End Sub
+
+    <Fact>
     Public Sub MapItemsStopAtTheCurrentRowsError()
         arr(0, 0) = "N" : arr(0, 5) = "100"
         arr(1, 0) = "E" : arr(1, 6) = "40"
@@ -272,6 +302,38 @@ Public Class MainWindowTests
         Assert.Equal(2, shown.Count)
         Assert.All(shown, Sub(x) Assert.StartsWith("Draw Map: Please correct the data in the current row.", x))
         Assert.Same(before, frmImage)
+    End Sub
+
+    <Fact>
+    Public Sub GlobalConversionConvertsTheRowBeingTyped()
+        arr(0, 0) = "N" : arr(0, 5) = "10"
+        Cell(0, 0).Text = "N" : Cell(5, 0).Text = "10"
+        Cell(0, 0).Focus()
+        Opened(f.ContextMenuStripMap)
+        Answer("Yes")
+        f.GlobalConversionVarasToolStripMenuItem.PerformClick()
+        Assert.Equal({"27.78", "27.78"}, {arr(0, 5), Cell(5, 0).Text})
+    End Sub
+
+    <Fact>
+    Public Sub ReferenceListIsRestoredAfterARestart()
+        For Each side In {1, 0}
+            frmSetup = New FormSetup
+            frmSetup.Show()
+            frmSetup.ComboBoxRef.SelectedIndex = side
+            frmSetup.ButtonOK.PerformClick()
+            f.Dispose()
+            f = New Form1
+            f.Show()
+            Assert.Equal(side, f.ComboBoxRef.SelectedIndex)
+            Assert.Equal(side, Coursetable)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ClearAllButtonCanBeClicked()
+        Assert.True(f.Panel2.ClientRectangle.Contains(f.ButtonClearAll.Bounds))
+        Assert.Same(f.Panel2, f.GetChildAtPoint(f.Panel2.Location + New Size(f.ButtonClearAll.Right - 2, f.ButtonClearAll.Top + 2)))
     End Sub
 
     <Fact>
