@@ -237,7 +237,7 @@ Partial Public Class Form1
                 Line = inputfile.ReadLine()
                 ' A line starting with * ends reading at once.
                 If Line.StartsWith("*") = True Then
-                    Exit Sub
+                    Exit Do
                 ElseIf Line.StartsWith("~") = True Then
                     interext = True
                     Line = Line.Substring(1)
@@ -271,9 +271,9 @@ Partial Public Class Form1
                                 arr(count, j) = field(j)
                             End If
                         Next
+                        count = count + 1
                     End If
                 End If
-                count = count + 1
             Loop
             inputfile.Close()
             toprecord = count - 1

@@ -675,7 +675,7 @@ Partial Public Class Form1
                     End If
 
                 Else ' code for azimuth below
-                    If vy > 0 Then
+                    If vy >= 0 Then
                         Az = Az - 90
                     ElseIf vy < 0 Then
                         Az = 360 - (Az + 90)

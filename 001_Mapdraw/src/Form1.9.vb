@@ -393,7 +393,7 @@ Partial Public Class Form1
             ' the direction lies in.
             angleradians = Math.Acos(dx / dist) ' this is in radians
             angle2 = angleradians * 180 / Math.PI
-            If dy > 0 Then
+            If dy >= 0 Then
                 angle2 = angle2 - 90
             ElseIf dy < 0 Then
                 angle2 = 360 - (angle2 + 90)

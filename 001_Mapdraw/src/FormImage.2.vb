@@ -324,7 +324,7 @@ Partial Public Class FormImage
             'initialize to first bearing in list; all other points are relative to this first one
             Dim initialrotation As Single
             For i = 1 To toprecord
-                Dim dif As Single = initialrotation + temp(i, 1) - temp(i - 1, 1)
+                Dim dif As Single = temp(i, 1) - temp(i - 1, 1)
                 If Abs(dif) < 180 Then
                     initialrotation += dif
                 End If
@@ -393,7 +393,7 @@ Partial Public Class FormImage
                                 Dim bounds As SizeF = g.MeasureString(lbltext, CustomFont3)
                                 If bounds.Width > Math.Max(Abs(linex) * 1.1, Abs(liney) * 1.1) Then
                                     If Not IsNumeric(lbltext) Then
-                                        Dim x As Integer = lbltext.IndexOf(" ", 5)
+                                        Dim x As Integer = lbltext.IndexOf(" ", Math.Min(5, lbltext.Length))
                                         If x > 0 Then
                                             lbltext = lbltext.Substring(0, x) & vbCrLf & lbltext.Substring(x + 1)
                                             bounds = g.MeasureString(lbltext, CustomFont3)

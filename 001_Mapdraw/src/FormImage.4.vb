@@ -440,10 +440,9 @@ Partial Public Class FormImage
                                 End If
 
                                 ' size is the radius of the circle that passes through both
-                                ' endpoints. With ratiox 1 and a positive bow, the second term is
-                                ' h squared, so this is r = ((d/2)^2 + h^2) / (2h). For example, d
-                                ' = 100 and h = 10 give (2500 + 100) / 20 = 130.
-                                size = ((((distance / 2) * (distance / 2) + weight * mArray(index, 13))) / (weight * 2))
+                                ' endpoints, r = ((d/2)^2 + h^2) / (2h) with h the scaled bow. For
+                                ' example, d = 100 and h = 10 give (2500 + 100) / 20 = 130.
+                                size = ((((distance / 2) * (distance / 2) + weight * weight)) / (weight * 2))
 
                                 ' radius holds twice size, which is the side of the square that
                                 ' AddArc fits the circle into.

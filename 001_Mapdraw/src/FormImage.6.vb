@@ -451,10 +451,9 @@ Partial Public Class FormImage
                             End If
 
                             ' Radius of the circle through both ends with the given bulge h: r =
-                            ' ((le/2)² + h·k) / (2h), where k is the raw signed value. For
-                            ' example, le = 100, raw value 10 and ratiox 1 give r = (2500 + 100) /
-                            ' 20 = 130.
-                            Dim r1 As Integer = (((le / 2) * (le / 2)) + (corder * mArray(i, 13))) / (corder * 2)
+                            ' ((le/2)² + h²) / (2h). For example, le = 100 and h = 10 give r =
+                            ' (2500 + 100) / 20 = 130.
+                            Dim r1 As Integer = (((le / 2) * (le / 2)) + (corder * corder)) / (corder * 2)
 
                             Dim dim1 As Single = (r1 * 2)
                             ' Sweep of the arc in degrees, stored as an integer. With r = 130 and

@@ -426,9 +426,8 @@ Partial Public Class FormImage
             ' array of corner points
             nrcorners = mPaths(currentitem).PointCount - 1
             cornerpoints = mPaths(currentitem).PathPoints.Clone
-            ' Room for 100 regions, indexes 0 to 99, so the loop relies on the path having at most
-            ' 100 points.
-            ReDim cornerregions(99)
+            ' One region for each point, indexes 0 to nrcorners.
+            ReDim cornerregions(nrcorners)
             For n = 0 To cornerpoints.GetUpperBound(0)
                 ' Each region is a 16x16 square centred on the point and scaled to image units.
                 ' With ratiox = 1.5 the square is 24 wide.

@@ -6,8 +6,8 @@ Public Class FormRedo
         ComboBoxLabels.Items.Add("Course labels: Text-only")
         ComboBoxLabels.Items.Add("Course labels: Numbers-only")
         ComboBoxLabels.Items.Add("Course lables: None")
-        ' Setting SelectedIndex raises SelectedIndexChanged, which writes Labels and the example
-        ' text, so the item order must match Case 0 to 3 there.
+        ' Setting SelectedIndex raises SelectedIndexChanged, which writes the example text, so the
+        ' item order must match Case 0 to 3 there.
         ComboBoxLabels.SelectedIndex = Labels
 
         ComboBoxRef.Items.Add("Reference list: Bottom")
@@ -16,7 +16,7 @@ Public Class FormRedo
         ComboBoxRef.SelectedIndex = frmMain.ComboBoxRef.SelectedIndex
 
 
-        ' This replaces the index set above with the main window's, so Labels ends up equal to the
+        ' This replaces the index set above with the main window's, so the dialog starts from the
         ' main window's choice.
         ComboBoxLabels.SelectedIndex = frmMain.ComboBoxLabels.SelectedIndex
         CheckBoxThickLines.Checked = ThickLines
@@ -82,9 +82,8 @@ Public Class FormRedo
     End Sub
 
     Private Sub ComboBoxLabels_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBoxLabels.SelectedIndexChanged
-        ' Labels changes on every selection, not only on Finalize.
-        Labels = ComboBoxLabels.SelectedIndex
-        Select Case Labels
+        ' Labels changes only on OK, through the main window's combo.
+        Select Case ComboBoxLabels.SelectedIndex
             Case 0
                 LabelExample.Text = "Example: 1. S 45° E 1000'"
             Case 1

@@ -315,10 +315,11 @@ Public Class FormResize
         Try
             If ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "image" Then
 
-                ' The image's bitmap is rotated 90 degrees clockwise in place. Its bounds swap
-                ' width and height around the same top-left corner, and the Integer xx rounds the
-                ' new width to a whole pixel.
+                ' The image's bitmap, and its backup for the white button, is rotated 90 degrees
+                ' clockwise in place. Its bounds swap width and height around the same top-left
+                ' corner, and the Integer xx rounds the new width to a whole pixel.
                 ModuleMarkup.mImage(ModuleMarkup.currentitem).RotateFlip(RotateFlipType.Rotate90FlipNone)
+                If ModuleMarkup.mImagebackup(ModuleMarkup.currentitem) IsNot Nothing Then ModuleMarkup.mImagebackup(ModuleMarkup.currentitem).RotateFlip(RotateFlipType.Rotate90FlipNone)
                 Application.DoEvents()
                 Dim rectf As RectangleF = ModuleMarkup.mPaths(ModuleMarkup.currentitem).GetBounds
                 Dim xx As Integer = rectf.Height()
@@ -356,7 +357,7 @@ Public Class FormResize
                 ' alters the bitmap itself, so switching the effect off assigns a new clone of
                 ' that backup, and the backup stays intact for later toggles. Column 8 holds the
                 ' state, and values other than 0 and 1 do nothing. Marks without a bitmap fail
-                ' here and only beep.
+                ' here and only beep. Rotate and flip turn the backup along with the image.
                 If ModuleMarkup.mImagebackup(ModuleMarkup.currentitem) Is Nothing Then ModuleMarkup.mImagebackup(ModuleMarkup.currentitem) = CType(ModuleMarkup.mImage(ModuleMarkup.currentitem).Clone, Bitmap)
                 ModuleMarkup.mImage(ModuleMarkup.currentitem).MakeTransparent(Color.White)
                 ModuleMarkup.mArray(ModuleMarkup.currentitem, 8) = 1
@@ -543,14 +544,16 @@ Public Class FormResize
                 ModuleMarkup.completecurvedtext(CInt(rectf.X), CInt(rectf.Y), CInt(ModuleMarkup.mArray(ModuleMarkup.currentitem, 4)), New Point(0, 0))
                 ModuleMain.frmImage.PictureBox1.Refresh()
             ElseIf ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "image" Then
-                ' Column 18 flips with every horizontal mirror of the bitmap, so it tracks whether
-                ' an odd number of flips has been applied since it was last 0.
+                ' Column 18 flips with every horizontal mirror of the bitmap (and of its backup
+                ' for the white button), so it tracks whether an odd number of flips has been
+                ' applied since it was last 0.
                 If ModuleMarkup.mArray(ModuleMarkup.currentitem, 18) = 0 Then
                     ModuleMarkup.mArray(ModuleMarkup.currentitem, 18) = 1
                 Else
                     ModuleMarkup.mArray(ModuleMarkup.currentitem, 18) = 0
                 End If
                 ModuleMarkup.mImage(ModuleMarkup.currentitem).RotateFlip(RotateFlipType.RotateNoneFlipX)
+                If ModuleMarkup.mImagebackup(ModuleMarkup.currentitem) IsNot Nothing Then ModuleMarkup.mImagebackup(ModuleMarkup.currentitem).RotateFlip(RotateFlipType.RotateNoneFlipX)
                 ModuleMain.frmImage.PictureBox1.Refresh()
             End If
         Catch ex As Exception
@@ -671,7 +674,7 @@ Public Class FormResize
             ' lines. currentitem is switched last so that later edits reach the moved item.
             ModuleMarkup.mCount_increase()
             Dim i As Integer = 0
-            For i = 0 To 16
+            For i = 0 To ModuleMarkup.mArray.GetUpperBound(1)
                 ModuleMarkup.mArray(ModuleMarkup.mCount, i) = ModuleMarkup.mArray(ModuleMarkup.currentitem, i)
                 ModuleMarkup.mArray(ModuleMarkup.currentitem, i) = Nothing
             Next i

@@ -8,7 +8,7 @@ Public Class FormRotation
 
     Dim g_rotation As Graphics
     Dim g_rotation2 As Graphics
-    Dim fixpt As Point
+    Dim fixpt As New Point(80, 80)
     Dim pt As Point
     Dim pn As Pen
     Dim pnx As Pen

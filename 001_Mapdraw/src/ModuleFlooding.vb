@@ -49,6 +49,8 @@ Module ModuleFlooding
             ' Fill type 1 spreads while pixels equal the given colour, which is why the colour at
             ' pt is passed rather than a border colour.
             filled = ExtFloodFill(hMemDC, pt.X, pt.Y, targetcolorvariant2, 1)
+            SelectObject(hMemDC, hLastBrush)
+            DeleteObject(hBrush)
             r = ReleaseDC(0, hDesktopDC)
             DeleteDC(hMemDC)
 

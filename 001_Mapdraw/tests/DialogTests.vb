@@ -1,8 +1,8 @@
 Imports Mapdraw
 
 ''' <summary>
-''' The map window's dialogs FormSections, FormNumbering and FormColor, each opened by its caller and
-''' driven from a timer that ticks inside the dialog's loop.
+''' The map window's dialogs FormSections, FormNumbering, FormColor, FormRedo and FormRotation, each
+''' opened by its caller and driven from a timer that ticks inside the dialog's loop.
 ''' </summary>
 Public Class DialogTests
 
@@ -93,6 +93,20 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub SettingsCancelKeepsTheCourseLabels()
+        Dim f As Form1 = Finalized()
+        Dim kept As Integer = f.ComboBoxLabels.SelectedIndex
+        WhenShown(Of FormRedo)(Sub(d)
+                                   d.ComboBoxLabels.SelectedIndex = (kept + 1) Mod 4
+                                   d.ButtonCancel.PerformClick()
+                               End Sub)
+        frmImage.ButtonChangeSettings.PerformClick()
+        Assert.Equal(kept, Labels)
+        frmImage.Dispose()
+        f.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub NumberingPlacesBulletsInOrder()
         Dim f As New Form1
         f.Show()
@@ -131,6 +145,64 @@ Public Class DialogTests
         ClickOn(frmresize.ButtonColor)
         Assert.Equal("green", tag)
         Assert.Equal(Color.Green, mColors(1))
+        f.Dispose()
+    End Sub
+
+    ' An image of 40 x 20 with one red pixel at (1, 0), as item 1 of the edit panel.
+    Private Shared Sub OneImage()
+        mCount = 0
+        mCount_increase()
+        currentitem = 1
+        mOptions(1) = "image"
+        mImage(1) = New Bitmap(40, 20)
+        mImage(1).SetPixel(1, 0, Color.Red)
+        mImagebackup(1) = Nothing
+        mPaths(1) = New Drawing2D.GraphicsPath
+        mPaths(1).AddRectangle(New Rectangle(0, 0, 40, 20))
+    End Sub
+
+    <Fact>
+    Public Sub WhiteOffKeepsTheImagesTurnAndFlip()
+        Dim f As New Form1
+        f.Show()
+        OneImage()
+        ClickOn(frmresize.ButtonWhite)
+        ClickOn(frmresize.ButtonRotate)
+        ClickOn(frmresize.ButtonFlip)
+        ClickOn(frmresize.ButtonWhite)
+        Assert.Equal(0.0F, mArray(1, 8))
+        Assert.Equal(New Size(20, 40), mImage(1).Size)
+        Assert.Equal(Color.Red.ToArgb, mImage(1).GetPixel(0, 1).ToArgb)
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub BringToFrontKeepsTheFlip()
+        Dim f As New Form1
+        f.Show()
+        OneImage()
+        ClickOn(frmresize.ButtonFlip)
+        ClickOn(frmresize.ButtonBringtofront)
+        Assert.Equal(2, currentitem)
+        Assert.Equal(1.0F, mArray(2, 18))
+        f.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub RotationDialTurnsAboutItsCentre()
+        Dim f As New Form1
+        f.Show()
+        mCount = 1
+        currentitem = 1
+        mOptions(1) = "line"
+        Dim shown As String = ""
+        WhenShown(Of FormRotation)(Sub(d)
+                                       d.getangle(80, 150)
+                                       shown = d.Label1.Text
+                                       d.ButtonClose.PerformClick()
+                                   End Sub)
+        ClickOn(frmresize.ButtonRotate)
+        Assert.StartsWith("90°", shown)
         f.Dispose()
     End Sub
 

@@ -13,7 +13,7 @@ Public Class DrawmapTests
         Return f
     End Function
 
-    Private Shared Sub Fill(ByVal rows() As String)
+    Friend Shared Sub Fill(ByVal rows() As String)
         Array.Clear(arr, 0, arr.Length)
         For i = 0 To rows.Length - 1
             Dim cells() As String = rows(i).Split("|"c)

@@ -356,6 +356,30 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub DueEastAndWestKeepTheirAngles()
+        ' On the drawing (Y down) east is 0 and west 180; as azimuths they are 90 and 270.
+        Assert.Equal(0, f.getangle(PointF.Empty, New PointF(100, 0)), 3)
+        Assert.Equal(180, f.getangle(PointF.Empty, New PointF(-100, 0)), 3)
+        f.CheckBoxAzimuth.Checked = True
+        Dim east = f.CalcCoordinates(PointF.Empty, New PointF(100, 0))(1).Trim
+        Dim west = f.CalcCoordinates(PointF.Empty, New PointF(-100, 0))(1).Trim
+        f.CheckBoxAzimuth.Checked = False
+        Assert.Equal({"90°  0'", "270°  0'"}, {east, west})
+    End Sub
+
+    <Fact>
+    Public Sub LegacyFileCountsOnlyItsCourses()
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "mainwindow_legacy.map")
+        Dim row = Function(ns As String) ns & New String(ControlChars.Tab, 5) & "100" & New String(ControlChars.Tab, 4)
+        ' A blank line, a description and the closing * are no courses.
+        IO.File.WriteAllLines(path, {row("S"), "", row("E"), "~Lot 7", "", "*"})
+        f.readlegacyfile(path)
+        Assert.Equal(1, toprecord)
+        Assert.Equal({"S", "E"}, {arr(0, 0), arr(1, 0)})
+        Assert.StartsWith("Lot 7", f.TextBoxDescription.Text)
+    End Sub
+
+    <Fact>
     Public Sub RefreshSketchesAndFinalizeOpensMap()
         f.Sample1ToolStripMenu.PerformClick()
         f.PictureBox1.Image = Nothing

@@ -102,6 +102,15 @@ Public Class MarkupTests
         Return file
     End Function
 
+    ' Draws the final map of these rows, given as the grid keeps them (NS|deg|min|sec|EW|distance),
+    ' in a new map window. The rows are then dropped, so no later click finds a course corner.
+    Private Sub Realize(ParamArray rows() As String)
+        DrawmapTests.Fill(rows)
+        frmImage.Dispose()
+        main.realize()
+        toprecord = -1
+    End Sub
+
     <Fact>
     Public Sub LineIsDrawnInBitmapPixelsAndEndsTheTool()
         frmImage.LineToolStripMenuItem.PerformClick()
@@ -221,6 +230,23 @@ Public Class MarkupTests
         Assert.Equal(1, selectedpathpoint)
         Assert.True(frmImage.PanelResize.Visible)
         Assert.Equal(New Point(150, 50), New Point(frmImage.PanelResize.Left + frmImage.PanelResize.Width \ 2, frmImage.PanelResize.Top + frmImage.PanelResize.Height \ 2))
+    End Sub
+
+    <Fact>
+    Public Sub PathOfMoreThanAHundredCornersHasItsLaterCornersClickable()
+        frmImage.PathToolStripMenuItem.PerformClick()
+        For n As Integer = 0 To 109
+            Click(20 + n, 50)
+        Next
+        Click(300, 200)
+        Click(300, 300)
+        frmConfirmation.ButtonConfirmClose.PerformClick()
+        Assert.Equal(112, mPaths(1).PointCount)
+        Click(250, 200)
+        Assert.True(frmresize.Visible)
+        Click(301, 199)
+        Assert.Equal(110, selectedpathpoint)
+        Assert.True(frmImage.PanelResize.Visible)
     End Sub
 
     <Fact>
@@ -391,6 +417,89 @@ Public Class MarkupTests
             If saved.GetPixel(x, 4100).R < 128 Then inked += 1
         Next
         Assert.True(inked > 10)
+        Assert.True(saved.GetPixel(240, 80).R < 128)
+    End Sub
+
+    ' Dark pixels in the 25 x 100 box right of x, around y.
+    Private Shared Function Ink(ByVal x As Integer, ByVal y As Integer) As Integer
+        Return Enumerable.Range(x, 25).Sum(Function(px) Enumerable.Range(y - 50, 100).Count(Function(py) bmp.GetPixel(px, py).R < 128))
+    End Function
+
+    <Fact>
+    Public Sub LabelsOfAClockwiseRunAreDrawnOutsideIt()
+        ' North, east, then south-west back to the start runs clockwise: the north course's
+        ' label goes on its west side, outside the triangle.
+        Realize("N|||||100", "E|||||100", "S|45|||W|141.421")
+        Dim x As Integer = CInt(translateoffsetx), y As Integer = CInt(-50 * scaleratio + translateoffsety)
+        Assert.True(Ink(x - 30, y) > 0)
+        Assert.Equal(0, Ink(x + 6, y))
+    End Sub
+
+    <Fact>
+    Public Sub ShortLabelTooWideForItsCourseLeavesTheOthersDrawn()
+        ' "E 1'" is wider than its 1 ft course and has no space to wrap at; the south course
+        ' after it still gets its label, east of it.
+        Dim drawn As Boolean = False
+        UntilDone(Function() drawn OrElse ClickButton("OK"))
+        Realize("N|||||1000", "E|||||1", "S|||||1000", "W|||||1")
+        drawn = True
+        Assert.True(Ink(CInt(scaleratio + translateoffsetx) + 6, CInt(-500 * scaleratio + translateoffsety)) > 0)
+    End Sub
+
+    <Fact>
+    Public Sub BowedLineCanBeClickedAtItsEnd()
+        ' Eight presses of Bend plus bow the 100-pixel line by 32 pixels; the arc still ends at
+        ' the line's end, so it is hit near there, above the straight line's own hit band.
+        frmImage.LineToolStripMenuItem.PerformClick()
+        Drag(10, 20, 110, 20)
+        mArray(1, 13) = 32
+        frmImage.PictureBox1.Refresh()
+        frmresize.Hide()
+        Click(106, 12)
+        Assert.True(frmresize.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub SavedBowedLineEndsOnBothItsEnds()
+        ' Bowed the other way by eight presses of Bend minus.
+        frmImage.LineToolStripMenuItem.PerformClick()
+        Drag(10, 20, 110, 20)
+        mArray(1, 13) = -32
+        Dim saved As Bitmap = SavePng()
+        For Each p As Point In {New Point(40, 80), New Point(440, 80)}
+            Dim inked As Integer = 0
+            For x As Integer = p.X - 4 To p.X + 4
+                For y As Integer = p.Y - 4 To p.Y + 4
+                    If saved.GetPixel(x, y).R < 128 Then inked += 1
+                Next
+            Next
+            Assert.True(inked > 0, p.ToString)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FarAlignedTextAt360IsClickedLeftOfItsAnchor()
+        ' Far alignment ends the text at its anchor, so the text lies left of the click that
+        ' placed it.
+        frmImage.TextToolStripMenuItem.PerformClick()
+        frmtextinput.TextBox1.Text = "Oak tree"
+        Click(150, 100)
+        mArray(1, 2) = 360
+        mArray(1, 16) = 2
+        frmImage.PictureBox1.Refresh()
+        frmresize.Hide()
+        Click(145, 103)
+        Assert.True(frmresize.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub SavedHatchedRectangleClipsNothingElse()
+        frmImage.RectangleToolStripMenuItem.PerformClick()
+        Drag(700, 900, 820, 1090)
+        mArray(1, 6) = 6
+        frmImage.LineToolStripMenuItem.PerformClick()
+        Drag(10, 20, 110, 20)
+        Dim saved As Bitmap = SavePng()
         Assert.True(saved.GetPixel(240, 80).R < 128)
     End Sub
 
