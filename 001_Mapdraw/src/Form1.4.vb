@@ -585,6 +585,7 @@ Partial Public Class Form1
             myGraphics.DrawString(txt, myFont, Brushes.White, New Point(4, top))
             myGraphics.Dispose()
             myFont.Dispose()
+            br.Dispose()
 
         Catch ex As Exception
         End Try
@@ -604,7 +605,7 @@ Partial Public Class Form1
                     End If
                 Next
             End If
-            If r >= 0 And r <= nr_columns Then
+            If r >= 0 And r <= nr_rows Then
 
                 For c = 0 To nr_columns
                     f(c, r).BackColor = clr3

@@ -173,7 +173,7 @@ Partial Public Class Form1
         Dim pt As Point, brush1 As New SolidBrush(Color.Black), b As Integer, j As Integer, i4 As Integer
 
         Dim MyFont As Font = New Font(DefaultFontname, 9)
-        Dim g As Graphics = Graphics.FromImage(bmp)
+        Dim g As Graphics
         g = Graphics.FromImage(bmp)
 
         Dim s As String = ""
@@ -222,6 +222,7 @@ Partial Public Class Form1
                     End If
                 End If
             Next
+            g.Dispose()
         ElseIf Coursetable = 0 Then
             If nr_paths + 1 > 68 Then
                 MessageBox.Show(warning, "Table of course labels", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -336,6 +337,7 @@ Partial Public Class Form1
             xmlwriter.Flush()
             xmlwriter.Close()
         Catch ex As Exception
+            If xmlwriter IsNot Nothing Then xmlwriter.Close()
             MessageBox.Show("Error encountered when saving the settings.", msgheader, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub

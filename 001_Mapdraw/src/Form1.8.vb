@@ -447,6 +447,7 @@ Partial Public Class Form1
             bmp_rot = New Bitmap(width_i, height_i) ' new bitmap expands to accomodate rotation
             g = Graphics.FromImage(bmp_rot)
             g.DrawImage(bmp, New PointF() {p1, p2, p3}) ' draw image on new bitmap
+            g.Dispose()
 
             If angleorig > 0 And angleorig < 90 Then
                 bmp_rot.RotateFlip(RotateFlipType.Rotate90FlipNone)

@@ -314,6 +314,7 @@ Partial Public Class Form1
             ' read data from resource into a string
             Dim streamreader As New System.IO.StreamReader(myStream)
             sampledata = streamreader.ReadToEnd()
+            streamreader.Close()
 
             ' write string to afile
             filename = System.IO.Path.GetTempFileName()
@@ -589,8 +590,8 @@ Partial Public Class Form1
                     MessageBox.Show("Arc length cannot be longer than radius x pi", "Error", MessageBoxButtons.OK)
                     Return
                 ElseIf distance = radius * Math.PI Then
-                    ' special case 
-                    oppositeside = distance / Math.PI
+                    ' special case: a semicircle's chord is its diameter
+                    oppositeside = distance / Math.PI * 2
                 Else
                     Dim circumference As Single
                     circumference = radius * 2 * Math.PI

@@ -127,10 +127,13 @@ Public Class FormConfirmation
                 secondpoint.Y = CInt(linepath.PathPoints(i + 1).Y)
                 grtemp.AddLine(firstpoint.X, firstpoint.Y, secondpoint.X, secondpoint.Y)
             Next
-            linepath = New GraphicsPath
+            linepath.Dispose()
             linepath = CType(grtemp.Clone, GraphicsPath)
+            grtemp.Dispose()
             frmImage.PictureBox1.Refresh()
-            gpb.DrawPath(New Pen(Color.DarkRed, 3), linepath)
+            Using pn As New Pen(Color.DarkRed, 3)
+                gpb.DrawPath(pn, linepath)
+            End Using
         Catch ex As Exception
             Beep()
         End Try

@@ -279,7 +279,7 @@ Partial Class FormCurbedText
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Curved text"
-        Me.ToolTip1.SetToolTip(Me, "Copy text from selected course label")
+        Me.ToolTip1.SetToolTip(Me.ButtonPaste, "Copy text from selected course label")
         Me.TopMost = True
         Me.ResumeLayout(False)
         Me.PerformLayout()

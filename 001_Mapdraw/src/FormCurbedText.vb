@@ -44,12 +44,16 @@ Public Class FormCurbedText
 
     Private Sub FormCurbedText_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
-            ' Paste is enabled only if the clipboard holds text when the form loads.
-            If Clipboard.ContainsText() Then
-                ButtonPaste.Enabled = True
-            Else
-                ButtonPaste.Enabled = False
-            End If
+            ' Paste is enabled only if the clipboard holds text when the form loads. A clipboard
+            ' that cannot be read leaves Paste as it is and the rest of the load still runs.
+            Try
+                If Clipboard.ContainsText() Then
+                    ButtonPaste.Enabled = True
+                Else
+                    ButtonPaste.Enabled = False
+                End If
+            Catch ex As Exception
+            End Try
             Textbox1.Font = MainFont
             Dim msg As String
             msg = "Insert text. Draw a line at the angle of "

@@ -90,7 +90,7 @@ Partial Public Class FormImage
                 cursor_point = New Cursor(cursor_bmp.GetHicon)
                 cursor_bmp.Dispose()
             Catch ex As Exception
-                cursor_path = Cursors.Cross
+                cursor_point = Cursors.Cross
             End Try
 
         Catch ex As Exception

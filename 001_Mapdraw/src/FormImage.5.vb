@@ -71,10 +71,10 @@ Partial Public Class FormImage
 
     Public Sub draw_curvedtext()
         Try
-            ' Closes any open text or curved-text window first; a failure here, as when none was
-            ' opened yet, is ignored so the new window still opens.
+            ' Closes any open text or curved-text window first; the text window may not have been
+            ' opened yet, and any other failure here is ignored so the new window still opens.
             Try
-                frmtextinput.Close()
+                If frmtextinput IsNot Nothing Then frmtextinput.Close()
                 frmcurb.Close()
             Catch ex As Exception
 
@@ -289,7 +289,7 @@ Partial Public Class FormImage
                             Exit Sub
                         End If
 
-                        If origpnt2.X - origpnt1.X < 8 * ratiox And origpnt2.Y - origpnt1.Y < 8 * ratiox Then
+                        If origpnt2.X - origpnt1.X < 8 * ratiox And origpnt2.Y - origpnt1.Y < 8 * ratioy Then
                             frmImage.PanelResize.Visible = False
                             Exit Sub
                         End If
@@ -354,7 +354,7 @@ Partial Public Class FormImage
                             Exit Sub
                         End If
 
-                        If origpnt2.X - origpnt1.X < 8 * ratiox And origpnt2.Y - origpnt1.Y < 8 * ratiox Then
+                        If origpnt2.X - origpnt1.X < 8 * ratiox And origpnt2.Y - origpnt1.Y < 8 * ratioy Then
                             frmImage.PanelResize.Visible = False
                             Exit Sub
                         End If
@@ -382,15 +382,15 @@ Partial Public Class FormImage
         If mOptions(currentitem) = "line" Then
             ' Records where the handle ended relative to the first point: 1 left and above, 4 left
             ' and below, 2 right and above, 0 right and below. Equal positions fall to the right
-            ' or below cases.
-            If PanelResize.Left < mPaths(currentitem).PathPoints(0).X / ratiox Then
-                If PanelResize.Top < mPaths(currentitem).PathPoints(0).Y / ratioy Then
+            ' or below cases. The handle is measured from PictureBox1, as the drag places it.
+            If PanelResize.Left - PictureBox1.Left < mPaths(currentitem).PathPoints(0).X / ratiox Then
+                If PanelResize.Top - PictureBox1.Top < mPaths(currentitem).PathPoints(0).Y / ratioy Then
                     mArray(currentitem, 19) = 1
                 Else
                     mArray(currentitem, 19) = 4
                 End If
             Else
-                If PanelResize.Top < mPaths(currentitem).PathPoints(0).Y / ratioy Then
+                If PanelResize.Top - PictureBox1.Top < mPaths(currentitem).PathPoints(0).Y / ratioy Then
                     mArray(currentitem, 19) = 2
                 Else
                     mArray(currentitem, 19) = 0

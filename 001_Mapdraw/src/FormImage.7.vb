@@ -612,8 +612,9 @@ Partial Public Class FormImage
     End Sub
 
     Private Sub FormImage_SizeChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
-        ' This only hides the help icon. Nothing here shows it again when the window is widened.
-        If Me.Width < 900 Then PictureBoxHelp.Visible = False
+        ' The help icon is hidden while the window is narrower than 900 and shown again when it is
+        ' widened.
+        PictureBoxHelp.Visible = Me.Width >= 900
 
     End Sub
 

@@ -202,7 +202,7 @@ Public Class FormRotation
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
-        If TextBox1.Text <> "" Then
+        If TextBox1.Text <> "" And TextBox1.Text <> "-" Then
             If Math.Abs(Val(TextBox1.Text)) > 360 Or Not IsNumeric(TextBox1.Text) Then
                 MessageBox.Show("Invalid entry", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 TextBox1.Focus()

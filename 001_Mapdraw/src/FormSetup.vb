@@ -178,9 +178,10 @@ Public Class FormSetup
 
     Private Sub ButtonFont_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFont.Click
         Try
-            ' A size that is not a number, or any failure in the dialog, is ignored and leaves
-            ' both fields as they were.
-            Dim newfont As Font = New Font(TextBoxFontname.Text, CSng(TextBoxFontsize.Text))
+            ' A size that is not a positive number opens the dialog on its own font. Any failure in
+            ' the dialog is ignored and leaves both fields as they were.
+            Dim newfont As Font = FontDialog1.Font
+            If IsNumeric(TextBoxFontsize.Text) AndAlso CSng(TextBoxFontsize.Text) > 0 Then newfont = New Font(TextBoxFontname.Text, CSng(TextBoxFontsize.Text))
             FontDialog1.Font = newfont
             If FontDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 newfont = FontDialog1.Font

@@ -32,18 +32,20 @@ Module ModuleFlooding
             Dim h_resolution As Integer = CInt(ModuleMarkup.bmp.HorizontalResolution)
             Dim v_resolution As Integer = CInt(ModuleMarkup.bmp.VerticalResolution)
 
+            Dim targetcolor As Color
+            ' pt must lie inside bmp, or GetPixel throws and the Catch below handles it. It is
+            ' read before any GDI handle is taken, so nothing is left to release then.
+            targetcolor = ModuleMarkup.bmp.GetPixel(pt.X, pt.Y)
+
             hDesktopDC = GetDC(0)
             hMemDC = CreateCompatibleDC(hDesktopDC)
             ' GetHbitmap makes a separate GDI copy, so the fill changes that copy and not bmp
             ' itself.
             hBmp = ModuleMarkup.bmp.GetHbitmap()
             hLastBmp = SelectObject(hMemDC, hBmp)
-            Dim targetcolor As Color
             targetcolorvariant = fillcolor.ToArgb
             hBrush = CreateSolidBrush(System.Drawing.ColorTranslator.ToWin32(fillcolor))
             hLastBrush = SelectObject(hMemDC, hBrush)
-            ' pt must lie inside bmp, or GetPixel throws and the Catch below handles it.
-            targetcolor = ModuleMarkup.bmp.GetPixel(pt.X, pt.Y)
             Dim targetcolorvariant2 As Integer = System.Drawing.ColorTranslator.ToWin32(targetcolor)
 
             ' Fill type 1 spreads while pixels equal the given colour, which is why the colour at
@@ -55,13 +57,18 @@ Module ModuleFlooding
             DeleteDC(hMemDC)
 
 
-            ' The copy is taken before hBmp is deleted below.
-            ModuleMarkup.bmp = Bitmap.FromHbitmap(hBmp).Clone
+            ' The copy is taken before hBmp is deleted below. The bitmap it replaces is disposed
+            ' once the picture box shows the new one.
+            Dim lastbmp As Bitmap = ModuleMarkup.bmp
+            Using hbmpimage As Bitmap = Bitmap.FromHbitmap(hBmp)
+                ModuleMarkup.bmp = hbmpimage.Clone
+            End Using
             ModuleMarkup.bmp.SetResolution(h_resolution, v_resolution)
             Application.DoEvents()
             r = DeleteObject(hBmp)
             Application.DoEvents()
             frmImage.PictureBox1.Image = ModuleMarkup.bmp
+            lastbmp.Dispose()
             frmImage.PictureBox1.Refresh()
             Return 0
         Catch ex As Exception

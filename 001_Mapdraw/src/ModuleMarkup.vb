@@ -253,6 +253,9 @@ Module ModuleMarkup
 
                 Next
                 gpt.ResetTransform()
+                gpt.Dispose()
+                br.Dispose()
+                fnt.Dispose()
 
                 maxwidth = 0
                 maxheight = 0
@@ -326,6 +329,7 @@ Module ModuleMarkup
                 rectsrc = New Rectangle(minwidth, minheight, bmpt.Width, bmpt.Height)
                 destRect = New Rectangle(0, 0, bmpt.Width, bmpt.Height)
                 gpt.DrawImage(CType(bmpcurbedtext, Image), destRect, rectsrc, GraphicsUnit.Pixel)
+                gpt.Dispose()
 
                 'Center the arc of letters on the selected angle
                 If Not counterclockwise Then angle = angle - totall / 2 Else angle = angle + totall / 2
@@ -339,7 +343,9 @@ Module ModuleMarkup
                     ''Rotate the text to the selected angle for curving, using the center of lettering arc as center of rotation
                     If Not rotate_curbedtext(angl, bmpt) Then Return False
                 Else
+                    bmpcurbedtext.Dispose()
                     bmpcurbedtext = CType(bmpt.Clone(), Bitmap)
+                    bmpt.Dispose()
                 End If
 
                 ' Runs after rotation, whose fill uses the same sentinel, so the corners exposed

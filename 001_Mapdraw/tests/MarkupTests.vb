@@ -493,13 +493,19 @@ Public Class MarkupTests
     End Sub
 
     <Fact>
-    Public Sub SavedHatchedRectangleClipsNothingElse()
+    Public Sub SavedHatchedRectangleCoversItsShapeAndClipsNothingElse()
+        ' A diagonal hatch in a rectangle at the page's lower right, then a line.
         frmImage.RectangleToolStripMenuItem.PerformClick()
         Drag(700, 900, 820, 1090)
         mArray(1, 6) = 6
         frmImage.LineToolStripMenuItem.PerformClick()
         Drag(10, 20, 110, 20)
         Dim saved As Bitmap = SavePng()
+        Dim inked As Integer = 0
+        For x As Integer = 3000 To 3200
+            If saved.GetPixel(x, 4100).R < 128 Then inked += 1
+        Next
+        Assert.True(inked > 10)
         Assert.True(saved.GetPixel(240, 80).R < 128)
     End Sub
 
