@@ -405,9 +405,9 @@ Partial Public Class Form1
         ' With no current row, only a full pass ("all") performs the checks.
         If currentrow < 0 And meth <> "all" Then Exit Function
         Dim num(10) As Integer
-        ' This is the rounded sum of degrees, minutes and seconds. It is used only to test whether
-        ' any angle was entered, not as an angle value.
-        num(1) = CInt(Val(arr(rcd, 1)) + Val(arr(rcd, 2)) + Val(arr(rcd, 3)))
+        ' This is the sum of degrees, minutes and seconds, rounded up. It is used only to test
+        ' whether any angle was entered, not as an angle value.
+        num(1) = CInt(Math.Ceiling(Val(arr(rcd, 1)) + Val(arr(rcd, 2)) + Val(arr(rcd, 3))))
         ' Column 5 is arc distance, 6 is chord and 7 is radius. Val turns unparseable text into 0,
         ' which counts as not entered.
         num(5) = CInt(Val(arr(rcd, 5)))

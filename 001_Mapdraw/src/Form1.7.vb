@@ -278,6 +278,7 @@ Partial Public Class Form1
             inputfile.Close()
             toprecord = count - 1
         Catch ex As Exception
+            If inputfile IsNot Nothing Then inputfile.Close()
             MessageBox.Show("Error reading legacy file.", "Error24", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -355,6 +356,7 @@ Partial Public Class Form1
             toprecord = count - 1
 
         Catch ex As Exception
+            If inputfile IsNot Nothing Then inputfile.Close()
             MessageBox.Show("Error reading map file.", "Error24", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
@@ -467,7 +469,7 @@ Partial Public Class Form1
                 If datachanged Then drawmap_prepare(False, False, False)
             Else
                 gr = PictureBox1.CreateGraphics
-                gr.DrawString("Please choose 'Map Redraw' option to update the map.", Control.DefaultFont, New SolidBrush(Color.Red), 8, 200)
+                gr.DrawString("Please choose 'Map Redraw' option to update the map.", Control.DefaultFont, Brushes.Red, 8, 200)
                 gr.Dispose()
             End If
         End If

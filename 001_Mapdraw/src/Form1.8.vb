@@ -458,6 +458,7 @@ Partial Public Class Form1
             End If
 
             bmp = bmp_rot.Clone
+            bmp_rot.Dispose()
 
         End If
 

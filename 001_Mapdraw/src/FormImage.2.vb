@@ -312,7 +312,7 @@ Partial Public Class FormImage
         End Try
     End Sub
     Public Sub drawsections_auto(ByVal meth As String)
-        Dim g As Graphics = Graphics.FromImage(bmp)
+        Dim g As Graphics = Nothing
         Try
             g = Graphics.FromImage(bmp)
             

@@ -182,6 +182,7 @@ Partial Public Class FormImage
                                 brush = New HatchBrush(style, mColors(index), Color.Transparent)
                             End If
                             e.Graphics.FillPath(brush, mPaths(index))
+                            brush.Dispose()
                             If mArray(index, 4) > 0 Then
                                 Paint_Pen2.Color = Color.FromArgb(mArray(index, 4), mColors(index))
                             Else
@@ -328,6 +329,7 @@ Partial Public Class FormImage
                                 brush = New HatchBrush(style, mColors(index), Color.Transparent)
                             End If
                             e.Graphics.FillPath(brush, mPaths(index))
+                            brush.Dispose()
                             If mArray(index, 4) > 0 Then
                                 Paint_Pen2.Color = Color.FromArgb(mArray(index, 4), mColors(index))
                             Else
@@ -568,6 +570,7 @@ Partial Public Class FormImage
                                 brush = New HatchBrush(style, mColors(index), Color.Transparent)
                             End If
                             e.Graphics.FillPath(brush, mPaths(index))
+                            brush.Dispose()
                             If mArray(index, 4) > 0 Then
                                 Paint_Pen2.Color = Color.FromArgb(mArray(index, 4), mColors(index))
                             Else

@@ -230,7 +230,7 @@ Partial Public Class FormImage
                     ' derived bottom edge.
                     PanelResize.Top = CInt(((tmprect.Top + tmprect.Height) / ratioy) + PictureBox1.Top)
 
-                    mPaths(currentitem) = Nothing
+                    mPaths(currentitem).Dispose()
                     mPaths(currentitem) = New GraphicsPath
                     ' The rebuilt rectangle keeps the top-left corner taken from the old bounds.
                     mPaths(currentitem).AddRectangle(tmprect)

@@ -171,11 +171,14 @@ Public Class FormRotation
         g_rotation = Graphics.FromImage(bmprotation2)
         g_rotation.Clear(Color.White)
         g_rotation.SmoothingMode = SmoothingMode.AntiAlias
-        g_rotation.FillEllipse(New SolidBrush(Color.FromArgb(128, 12, 95, 161)), New Rectangle(0, 0, 160, 160))
-        g_rotation.FillEllipse(New SolidBrush(Color.FromArgb(255, 212, 212, 212)), New Rectangle(10, 10, 140, 140))
+        Using br1 As New SolidBrush(Color.FromArgb(128, 12, 95, 161)), br2 As New SolidBrush(Color.FromArgb(255, 212, 212, 212))
+            g_rotation.FillEllipse(br1, New Rectangle(0, 0, 160, 160))
+            g_rotation.FillEllipse(br2, New Rectangle(10, 10, 140, 140))
+        End Using
         Dim pn As New Pen(Color.Black, 2)
         pn.DashStyle = DashStyle.Dash
         g_rotation.DrawEllipse(pn, New Rectangle(0, 0, 158, 158))
+        pn.Dispose()
         Dim c As Single = 70
         Dim ang As Single
         ang = mArray(currentitem, 2)
@@ -199,6 +202,10 @@ Public Class FormRotation
         Me.Height = 157
 
 
+    End Sub
+
+    Private Sub FormRotation_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        g_rotation.Dispose() : g_rotation2.Dispose() : pn.Dispose() : pnx.Dispose()
     End Sub
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
