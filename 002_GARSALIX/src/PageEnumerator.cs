@@ -37,8 +37,8 @@ internal sealed class PageEnumerator : IEnumerator, IEnumerable
 
 	public bool			MoveNext()
 	{
-		// At the end the cursor stays on the last item instead of resetting, so Reset must be
-		// called before enumerating again.
+		// At the end the cursor stays on the last item; GetEnumerator resets it for the next
+		// enumeration.
 		if ( m_iterator + 1 >= m_arList.Count || m_arList.Count == 0 )
 			return false ;
 
@@ -54,6 +54,7 @@ internal sealed class PageEnumerator : IEnumerator, IEnumerable
 	// Implementation of IEnumerable
 	public IEnumerator GetEnumerator()
 	{
+		Reset() ;
 		return ( IEnumerator )this ;
 	}
 

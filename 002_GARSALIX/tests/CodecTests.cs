@@ -1,3 +1,4 @@
+using System.IO;
 using System.Text;
 using GARSALIX.Image2PDF;
 using pdf4net_symbol00;
@@ -32,5 +33,36 @@ public class CodecTests
 		// Adler-32 of "Wikipedia" is 11E60398.
 		Assert.Equal(new byte[] { 0x11, 0xE6, 0x03, 0x98 }, new[] { deflated[deflated.Length - 4], deflated[deflated.Length - 3], deflated[deflated.Length - 2], deflated[deflated.Length - 1] });
 		Assert.Equal(data, PDFStreamHelper.Decode(deflated, "/FlateDecode"));
+	}
+
+	[Fact]
+	public void WriteBigEndianKeepsTheLowOrderBytes()
+	{
+		MemoryStream stream = new MemoryStream();
+		PDFStreamHelper.WriteBigEndian(stream, 0x010203, 3);
+		PDFStreamHelper.WriteBigEndian(stream, 0x0405, 2);
+		PDFStreamHelper.WriteBigEndian(stream, 0x06, 1);
+		Assert.Equal(new byte[] { 1, 2, 3, 4, 5, 6 }, stream.ToArray());
+	}
+
+	[Fact]
+	public void LiteralStringKeepsBalancedParentheses()
+	{
+		byte[] decoded = global::pdf4net_symbol03.PDFDataConverter.DecodeStringLiteral(Encoding.ASCII.GetBytes("(a(b)c)"));
+		Assert.Equal("a(b)c", Encoding.ASCII.GetString(decoded));
+	}
+
+	[Fact]
+	public void KidsCanBeEnumeratedTwice()
+	{
+		PageEnumerator kids = new PageEnumerator();
+		kids.Add(new PageCatalog(new PDFDocument()));
+		kids.Add(new PageCatalog(new PDFDocument()));
+		int count = 0;
+		foreach (object kid in kids)
+			count++;
+		foreach (object kid in kids)
+			count++;
+		Assert.Equal(4, count);
 	}
 }

@@ -4,11 +4,13 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.Globalization;
 using System.IO;
+using System.Linq;
 using System.Text;
 using System.Threading;
 using GARSALIX.Image2PDF;
 using GARSALIX.Image2PDF.Colors;
 using GARSALIX.Image2PDF.Security;
+using seldenor;
 using Xunit;
 
 public class PDFDocumentTests
@@ -199,5 +201,102 @@ public class PDFDocumentTests
 		string path = Save(PDFDocument.CreateFromImage(new Bitmap(new MemoryStream(gif)), options));
 		Assert.Equal(Color.Red.ToArgb(), Render(path, null, 1).GetPixel(100, 100).ToArgb());
 		Assert.Equal(Color.Lime.ToArgb(), Render(path, null, 2).GetPixel(100, 100).ToArgb());
+	}
+
+	[Fact]
+	public void GrayscaleIndexedImageIsWrittenAsGrayForColorOutput()
+	{
+		PDFImage image = new PDFImage(null, "", null, new Bitmap(2, 2, PixelFormat.Format8bppIndexed), null, null, null);
+		image.Grayscale = true;
+		foreach (ColorFormat output in new[] { ColorFormat.RGB, ColorFormat.CMYK })
+		{
+			PDFImageData data = image.CreateImageData(output);
+			Assert.Equal("/DeviceGray", data.ColorSpace);
+			Assert.Equal("[0.0 1.0]", data.Decode);
+			Assert.Equal(4, global::pdf4net_symbol00.PDFStreamHelper.Decode(data.ImageBytes, "/FlateDecode").Length);
+		}
+	}
+
+	// A DCX file holding one 8 x 2 page; a wrong signature makes it no DCX file.
+	static string WriteDcx(int signature)
+	{
+		string path = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".dcx");
+		using (BinaryWriter writer = new BinaryWriter(File.Create(path)))
+		{
+			writer.Write(signature);
+			writer.Write(12);
+			writer.Write(0);
+			// PCX header: bounds 0,0 to 7,1, one plane of one byte per line; then the two lines.
+			writer.Write(new byte[] { 10, 5, 1, 1, 0, 0, 0, 0, 7, 0, 1, 0 });
+			writer.Write(new byte[53]);
+			writer.Write((byte)1);
+			writer.Write((short)1);
+			writer.Write(new byte[60]);
+			writer.Write(new byte[] { 0x0F, 0x3C });
+		}
+		return path;
+	}
+
+	[Fact]
+	public void DcxFrameBeyondThePageCountUsesTheLastPage()
+	{
+		string path = WriteDcx(987654321);
+		PDFImage image = new PDFImage(new PDFDocument(), path, null, null, null, null, null);
+		image.TiffSelectFrame = 1;
+		Assert.Equal(8, image.CreateImageData(ColorFormat.RGB).ImageWidth);
+		// The clamp keeps the frame it chose, so the beyond-the-end frame is set again.
+		image.TiffSelectFrame = 1;
+		MemoryStream output = new MemoryStream();
+		int id = 1;
+		image.SaveInDocument(output, ref id);
+		Assert.Contains("/Width 8\n", Encoding.ASCII.GetString(output.ToArray()));
+	}
+
+	[Fact]
+	public void DcxFileWithAWrongSignatureIsAnError()
+	{
+		PDFImage image = new PDFImage(new PDFDocument(), WriteDcx(12345), null, null, null, null, null);
+		int id = 1;
+		Assert.Throws<PDFException>(() => image.SaveInDocument(new MemoryStream(), ref id));
+		Assert.Throws<PDFException>(() => image.CreateImageData(ColorFormat.RGB));
+	}
+
+	[Fact]
+	public void EncryptedCcittImageSavesTheSameTwice()
+	{
+		PDFDocument document = new PDFDocument();
+		document.SecurityManager = new PDFSecurityManager();
+		document.SecurityManager.UserPassword = Encoding.ASCII.GetBytes("secret");
+		document.SecurityManager.DocumentID = Guid.NewGuid().ToByteArray();
+		document.SecurityManager.calculateHashes(null);
+		byte[] rows = { 0x0F, 0x00, 0x1F, 0x30, 0x80, 0x00, 0x00, 0xFF };
+		PDFImage image = new PDFImage(document, "", null, null, CCITTEncoder.Encode(rows, 16, 4), null, null);
+		image.CCITTImageWidth = 16;
+		image.CCITTImageHeight = 4;
+		MemoryStream first = new MemoryStream(), second = new MemoryStream();
+		int id = 5;
+		image.SaveInDocument(first, ref id);
+		id = 5;
+		image.SaveInDocument(second, ref id);
+		Assert.Equal(first.ToArray(), second.ToArray());
+	}
+
+	[Fact]
+	public void CmykColorKeyMaskMatchesTheCmykPixels()
+	{
+		Bitmap bitmap = new Bitmap(2, 2, PixelFormat.Format8bppIndexed);
+		ColorPalette palette = bitmap.Palette;
+		palette.Entries[0] = Color.FromArgb(0, 200, 100, 50);
+		bitmap.Palette = palette;
+		PDFDocument document = new PDFDocument();
+		document.GrayscaleOutput = ColorFormat.CMYK;
+		PDFImage image = new PDFImage(document, "", null, bitmap, null, null, null);
+		PDFImageData data = image.CreateImageData(ColorFormat.CMYK);
+		Assert.Equal(new byte[] { 0, 127, 191, 55 }, global::pdf4net_symbol00.PDFStreamHelper.Decode(data.ImageBytes, "/FlateDecode").Take(4));
+		Assert.Equal("[0 0 127 127 191 191 55 55]", data.Mask);
+		MemoryStream output = new MemoryStream();
+		int id = 1;
+		image.SaveInDocument(output, ref id);
+		Assert.Contains("/Mask [0 0 127 127 191 191 55 55]\n", Encoding.ASCII.GetString(output.ToArray()));
 	}
 }

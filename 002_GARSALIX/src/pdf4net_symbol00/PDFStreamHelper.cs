@@ -14,8 +14,8 @@ namespace pdf4net_symbol00 {
         }
 
         /// <summary>
-        /// Always takes bytes from bit 24 downward, so with fewer than four bytes the low-order
-        /// bytes are dropped rather than the high ones. Other counts write nothing.
+        /// Writes the low-order byteCount bytes, most significant first, so with fewer than four
+        /// bytes the high-order bytes are dropped. Other counts write nothing.
         /// </summary>
         internal static void WriteBigEndian(MemoryStream stream, long value, int byteCount) {
             switch (byteCount) {
@@ -26,16 +26,16 @@ namespace pdf4net_symbol00 {
                     stream.WriteByte((byte)value);
                     break;
                 case 3:
-                    stream.WriteByte((byte)(value >> 24));
                     stream.WriteByte((byte)(value >> 16));
                     stream.WriteByte((byte)(value >> 8));
+                    stream.WriteByte((byte)value);
                     break;
                 case 2:
-                    stream.WriteByte((byte)(value >> 24));
-                    stream.WriteByte((byte)(value >> 16));
+                    stream.WriteByte((byte)(value >> 8));
+                    stream.WriteByte((byte)value);
                     break;
                 case 1:
-                    stream.WriteByte((byte)(value >> 24));
+                    stream.WriteByte((byte)value);
                     break;
             }
         }

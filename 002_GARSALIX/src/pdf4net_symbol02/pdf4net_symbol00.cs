@@ -405,6 +405,7 @@ namespace pdf4net_symbol02
         else if (this.Stream != null)
         {
           // Read image size
+          this.Stream.Position = 0;
           Bitmap bmp = new Bitmap(this.Stream);
           aspectRatio = (float)bmp.Width / (float)bmp.Height;
 
@@ -470,6 +471,7 @@ namespace pdf4net_symbol02
         else if (this.Stream != null)
         {
           // Read image size
+          this.Stream.Position = 0;
           Bitmap bmp = new Bitmap(this.Stream);
           aspectRatio = (float)bmp.Width / (float)bmp.Height;
 

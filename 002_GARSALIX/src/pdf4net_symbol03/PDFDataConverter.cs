@@ -73,9 +73,9 @@ namespace pdf4net_symbol03 {
                         sign = -1;
                     }
                     zone = zone.Substring(1);
-                    // Apostrophes are stripped so "05'30'" becomes "0530"; the zone must then have
-                    // at least four digits or the parse fails.
-                    zone = zone.Replace("'", "");
+                    // Apostrophes are stripped so "05'30'" becomes "0530"; a zone with hours only,
+                    // such as "05'", gets zero minutes.
+                    zone = zone.Replace("'", "").PadRight(4, '0');
                 }
                 else
                 {
@@ -94,6 +94,7 @@ namespace pdf4net_symbol03 {
                 }
                 catch
                 {
+                    result = System.DateTime.MinValue;
                 }
 
             }
@@ -219,6 +220,9 @@ namespace pdf4net_symbol03 {
                 byte[] buffer = new byte[data.Length];
                 int pos = 1;
                 int length = 0;
+                // Unescaped parentheses inside the literal must be balanced and are kept as text;
+                // depth counts the open ones.
+                int depth = 0;
                 // length counts output bytes; each escape that consumes extra input advances pos
                 // itself, and escapes that produce nothing undo the increment with length--.
                 for (; pos < data.Length; pos++, length++) {
@@ -287,10 +291,12 @@ namespace pdf4net_symbol03 {
                             }
                         }
                     }
-                    else if (data[pos] == ')') {
+                    else if (data[pos] == ')' && depth == 0) {
                         break;
                     }
                     else {
+                        if (data[pos] == '(') depth++;
+                        if (data[pos] == ')') depth--;
                         buffer[length] = data[pos];
                     }
                 }

@@ -361,7 +361,7 @@ namespace GARSALIX.Image2PDF
 
                 byte[] creationTime = Encoding.ASCII.GetBytes("D:" + this.CreationTime.ToString("F", dtfi) + "-00'00'");
 
-                byte[] tempKey = this.pdfDocument.SecurityManager.getObjectKey((int)this.getRealObjectID(), 0);
+                byte[] tempKey = doc.SecurityManager.getObjectKey((int)this.getRealObjectID(), 0);
 
                 // Key state is reset before each field, as in the other overload, so each string
                 // is encrypted on its own.

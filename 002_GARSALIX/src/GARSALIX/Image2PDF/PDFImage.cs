@@ -287,6 +287,7 @@ namespace GARSALIX.Image2PDF
 			else if(imageStream != null)
 			{
 				//Image source is a Stream.
+				imageStream.Position = 0;
 				bitmapImage = new Bitmap(imageStream);
 			}
 			else if(image != null)
@@ -448,10 +449,11 @@ namespace GARSALIX.Image2PDF
 					if(colorDeviceString == "/DeviceCMYK")
 					{
 						string s3 = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
-						object[] aobj3 = new object[8] {colorKeyMask.LowColor.Cyan * 255f, colorKeyMask.HighColor.Cyan * 255f,
-						colorKeyMask.LowColor.Magenta * 255f, colorKeyMask.HighColor.Magenta * 255f,
-						colorKeyMask.LowColor.Yellow * 255f, colorKeyMask.HighColor.Yellow * 255f,
-						colorKeyMask.LowColor.Black * 255f, colorKeyMask.HighColor.Black * 255f};
+						// Cut to whole bytes like the CMYK pixel bytes, so the key matches them.
+						object[] aobj3 = new object[8] {(byte)(colorKeyMask.LowColor.Cyan * 255f), (byte)(colorKeyMask.HighColor.Cyan * 255f),
+						(byte)(colorKeyMask.LowColor.Magenta * 255f), (byte)(colorKeyMask.HighColor.Magenta * 255f),
+						(byte)(colorKeyMask.LowColor.Yellow * 255f), (byte)(colorKeyMask.HighColor.Yellow * 255f),
+						(byte)(colorKeyMask.LowColor.Black * 255f), (byte)(colorKeyMask.HighColor.Black * 255f)};
 						b10 = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
 					}
 				}
@@ -532,6 +534,9 @@ namespace GARSALIX.Image2PDF
 			// here.
 			if(bitmapImage.PixelFormat != PixelFormat.Format1bppIndexed)
 			{
+				// The grayscale flag writes the image as gray whatever the output color space.
+				if(grayscale)
+					colorDeviceString = "/DeviceGray";
 				if(colorDeviceString == "/DeviceRGB")
 				{
 					decodeString = "[0.0 1.0 0.0 1.0 0.0 1.0]";
@@ -774,9 +779,8 @@ namespace GARSALIX.Image2PDF
 							imageData[imageDataIndex] = K; imageDataIndex++;
 						}
 
-						// With the grayscale flag set and a color space other than gray, a gray
-						// byte is added on top of the color bytes, so the buffer index can run
-						// past the size allocated for that color space.
+						// The grayscale flag has already made the color space gray above, so
+						// only the gray byte is written.
 						if(colorDeviceString == "/DeviceGray" || grayscale)
 						{
 							imageData[imageDataIndex] = (byte)((shadecolor.R + shadecolor.G + shadecolor.B) / 3); imageDataIndex ++;
@@ -966,18 +970,19 @@ namespace GARSALIX.Image2PDF
 				this.ccittImage.Length);
 			writeStringToStream(outStream, imgSectionObjStr.ToString());
 
+			byte[] ccittData = ccittImage;
 			if(pdfDocument.SecurityManager != null)
 			{
-				// The object key is passed through prepareKey before the data is encrypted in
-				// place.
+				// The object key is passed through prepareKey before the data is encrypted.
 				byte[] keyBytes = this.pdfDocument.SecurityManager.getObjectKey((int)ObjectID, 0);
 				this.pdfDocument.SecurityManager.prepareKey(keyBytes, 0, keyBytes.Length);
-				// The CCITT buffer is encrypted in place, so saving a second time would encrypt it
-				// twice.
-				this.pdfDocument.SecurityManager.arc4(ccittImage, 0, ccittImage.Length, ccittImage);
+				// The CCITT buffer is encrypted into a copy, so saving a second time starts from
+				// the same data.
+				ccittData = new byte[ccittImage.Length];
+				this.pdfDocument.SecurityManager.arc4(ccittImage, 0, ccittImage.Length, ccittData);
 			}
 
-			outStream.Write(ccittImage, 0, ccittImage.Length);
+			outStream.Write(ccittData, 0, ccittData.Length);
 			writeStringToStream(outStream, "\nendstream\nendobj\n");							
 		}
 
@@ -1038,10 +1043,9 @@ namespace GARSALIX.Image2PDF
 
 				if(this.tiffTiffSelectImageFrame < 0)
 					this.tiffTiffSelectImageFrame = 0;
-				// A frame index past the last page is clamped to the page count, which points at
-				// the zero-filled slot after the last read pointer.
+				// A frame index past the last page is clamped to the last page.
 				if(this.tiffTiffSelectImageFrame >= imagecount)
-					this.tiffTiffSelectImageFrame = imagecount;
+					this.tiffTiffSelectImageFrame = Math.Max(imagecount - 1, 0);
 
 				reader.BaseStream.Seek(imagePointers[this.tiffTiffSelectImageFrame],SeekOrigin.Begin);
 				reader.ReadByte();reader.ReadByte();reader.ReadByte();reader.ReadByte();
@@ -1134,7 +1138,10 @@ namespace GARSALIX.Image2PDF
 				writeStringToStream(outStream, "\nendstream\nendobj\n");
 			}
 			else
-				Console.WriteLine("Not a valid DCX file.");
+			{
+				imageStream.Close();
+				throw new PDFException("Not a valid DCX file.");
+			}
 			imageStream.Close();
 		}
 
@@ -1196,11 +1203,10 @@ namespace GARSALIX.Image2PDF
 			yellow = (byte)(255 - blue);
 			black = Math.Min(cyan, magenta);
 			black = Math.Min(black, yellow);
-			// For pure black, K is 255 and this divides 0 by 0; the float NaN cast to byte gives
-			// an undefined value in place of the expected 0.
-			cyan = (byte)((float)(cyan - black) / (float)(255 - black) * 255f);
-			magenta = (byte)((float)(magenta - black) / (float)(255 - black) * 255f);
-			yellow = (byte)((float)(yellow - black) / (float)(255 - black) * 255f);
+			// For pure black, K is 255 and C, M and Y are 0, as the division would be 0 by 0.
+			cyan = black == 255 ? (byte)0 : (byte)((float)(cyan - black) / (float)(255 - black) * 255f);
+			magenta = black == 255 ? (byte)0 : (byte)((float)(magenta - black) / (float)(255 - black) * 255f);
+			yellow = black == 255 ? (byte)0 : (byte)((float)(yellow - black) / (float)(255 - black) * 255f);
 		}
 
 		internal override void WriteXref(Stream outStream)
@@ -1308,6 +1314,7 @@ namespace GARSALIX.Image2PDF
 			else if(imageStream != null)
 			{
 				//Image source is a Stream.
+				imageStream.Position = 0;
 				bitmapImage = new Bitmap(imageStream);
 			}
 			else if(image != null)
@@ -1434,10 +1441,11 @@ namespace GARSALIX.Image2PDF
 				if(imageData.ColorSpace == "/DeviceCMYK")
 				{
 					string s3 = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
-					object[] aobj3 = new object[8] {colorKeyMask.LowColor.Cyan * 255f, colorKeyMask.HighColor.Cyan * 255f,
-					colorKeyMask.LowColor.Magenta * 255f, colorKeyMask.HighColor.Magenta * 255f,
-					colorKeyMask.LowColor.Yellow * 255f, colorKeyMask.HighColor.Yellow * 255f,
-					colorKeyMask.LowColor.Black * 255f, colorKeyMask.HighColor.Black * 255f};
+					// Cut to whole bytes like the CMYK pixel bytes, so the key matches them.
+					object[] aobj3 = new object[8] {(byte)(colorKeyMask.LowColor.Cyan * 255f), (byte)(colorKeyMask.HighColor.Cyan * 255f),
+					(byte)(colorKeyMask.LowColor.Magenta * 255f), (byte)(colorKeyMask.HighColor.Magenta * 255f),
+					(byte)(colorKeyMask.LowColor.Yellow * 255f), (byte)(colorKeyMask.HighColor.Yellow * 255f),
+					(byte)(colorKeyMask.LowColor.Black * 255f), (byte)(colorKeyMask.HighColor.Black * 255f)};
 					maskValue = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
 				}
 				imageData.Mask = maskValue;
@@ -1484,7 +1492,7 @@ namespace GARSALIX.Image2PDF
 				if(this.tiffTiffSelectImageFrame < 0)
 					this.tiffTiffSelectImageFrame = 0;
 				if(this.tiffTiffSelectImageFrame >= imagecount)
-					this.tiffTiffSelectImageFrame = imagecount;
+					this.tiffTiffSelectImageFrame = Math.Max(imagecount - 1, 0);
 
 				reader.BaseStream.Seek(imagePointers[this.tiffTiffSelectImageFrame],SeekOrigin.Begin);
 				reader.ReadByte();reader.ReadByte();reader.ReadByte();reader.ReadByte();
@@ -1553,6 +1561,11 @@ namespace GARSALIX.Image2PDF
 				dcxImageData.ColorSpace = "/DeviceGray";
 				dcxImageData.DecodeParms = string.Format("<</K -1 /Columns {0} /Rows {1} /BlackIs1 false>>", linewidth, lineheight);
 				dcxImageData.ImageBytes = CCITTEncoder.Encode(rawfilebytes, linewidth, lineheight);
+			}
+			else
+			{
+				dcxStream.Close();
+				throw new PDFException("Not a valid DCX file.");
 			}
 			dcxStream.Close();
 			return dcxImageData;
