@@ -400,14 +400,9 @@ Public Class MarkupTests
         Assert.True(frmresize.Visible)
     End Sub
 
-    <Fact>
-    Public Sub SavedHatchCoversItsWholeShapeAndClipsNothingElse()
-        frmImage.PathToolStripMenuItem.PerformClick()
-        Click(400, 600)
-        Click(820, 600)
-        Click(820, 1090)
-        Click(400, 1090)
-        frmConfirmation.ButtonConfirmClose.PerformClick()
+    ' Gives item 1 the diagonal hatch, adds a line after it and saves: the hatch reaches the
+    ' page's lower right, and the line is not clipped to the hatched shape.
+    Private Sub HatchAndLineAreSaved()
         mArray(1, 6) = 6
         frmImage.LineToolStripMenuItem.PerformClick()
         Drag(10, 20, 110, 20)
@@ -418,6 +413,17 @@ Public Class MarkupTests
         Next
         Assert.True(inked > 10)
         Assert.True(saved.GetPixel(240, 80).R < 128)
+    End Sub
+
+    <Fact>
+    Public Sub SavedHatchCoversItsWholeShapeAndClipsNothingElse()
+        frmImage.PathToolStripMenuItem.PerformClick()
+        Click(400, 600)
+        Click(820, 600)
+        Click(820, 1090)
+        Click(400, 1090)
+        frmConfirmation.ButtonConfirmClose.PerformClick()
+        HatchAndLineAreSaved()
     End Sub
 
     ' Dark pixels in the 25 x 100 box right of x, around y.
@@ -497,16 +503,7 @@ Public Class MarkupTests
         ' A diagonal hatch in a rectangle at the page's lower right, then a line.
         frmImage.RectangleToolStripMenuItem.PerformClick()
         Drag(700, 900, 820, 1090)
-        mArray(1, 6) = 6
-        frmImage.LineToolStripMenuItem.PerformClick()
-        Drag(10, 20, 110, 20)
-        Dim saved As Bitmap = SavePng()
-        Dim inked As Integer = 0
-        For x As Integer = 3000 To 3200
-            If saved.GetPixel(x, 4100).R < 128 Then inked += 1
-        Next
-        Assert.True(inked > 10)
-        Assert.True(saved.GetPixel(240, 80).R < 128)
+        HatchAndLineAreSaved()
     End Sub
 
 End Class

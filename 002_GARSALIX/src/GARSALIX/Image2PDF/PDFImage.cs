@@ -1204,9 +1204,14 @@ namespace GARSALIX.Image2PDF
 			black = Math.Min(cyan, magenta);
 			black = Math.Min(black, yellow);
 			// For pure black, K is 255 and C, M and Y are 0, as the division would be 0 by 0.
-			cyan = black == 255 ? (byte)0 : (byte)((float)(cyan - black) / (float)(255 - black) * 255f);
-			magenta = black == 255 ? (byte)0 : (byte)((float)(magenta - black) / (float)(255 - black) * 255f);
-			yellow = black == 255 ? (byte)0 : (byte)((float)(yellow - black) / (float)(255 - black) * 255f);
+			if(black == 255)
+				cyan = magenta = yellow = 0;
+			else
+			{
+				cyan = (byte)((float)(cyan - black) / (float)(255 - black) * 255f);
+				magenta = (byte)((float)(magenta - black) / (float)(255 - black) * 255f);
+				yellow = (byte)((float)(yellow - black) / (float)(255 - black) * 255f);
+			}
 		}
 
 		internal override void WriteXref(Stream outStream)
