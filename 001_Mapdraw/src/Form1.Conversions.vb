@@ -120,7 +120,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub MenuItemConvertNorthSouth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConvertNX2Aximuth.Click
+    Private Sub MenuItemConvertNorthSouth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ConvertNS2Azimuth.Click
         Dim responds As String
         Dim message As String
         Try
@@ -205,19 +205,19 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub MenuItemRecentFile0_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile1.Click
+    Private Sub RecentFile1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile1.Click
         openfile2(recentfiles(0))
     End Sub
 
-    Private Sub MenuItemRecentFile1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile2.Click
+    Private Sub RecentFile2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile2.Click
         openfile2(recentfiles(1))
     End Sub
 
-    Private Sub MenuItemRecentFile2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile3.Click
+    Private Sub RecentFile3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile3.Click
         openfile2(recentfiles(2))
     End Sub
 
-    Private Sub MenuItemRecentFile3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile4.Click
+    Private Sub RecentFile4_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RecentFile4.Click
         openfile2(recentfiles(3))
     End Sub
 
@@ -354,7 +354,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub ButtonFinalize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRealize.Click
+    Private Sub ButtonRealize_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRealize.Click
         Me.realize()
     End Sub
 

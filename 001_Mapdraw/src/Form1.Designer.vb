@@ -163,7 +163,7 @@ Partial Class Form1
         Me.CalculateCounterangle = New System.Windows.Forms.ToolStripMenuItem()
         Me.ConvertDecAngle = New System.Windows.Forms.ToolStripMenuItem()
         Me.ConvertAzimuth2NS = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ConvertNX2Aximuth = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ConvertNS2Azimuth = New System.Windows.Forms.ToolStripMenuItem()
         Me.PanelMenu = New System.Windows.Forms.Panel()
         Me.PictureBoxHelp2 = New System.Windows.Forms.PictureBox()
         Me.PictureBoxSetup = New System.Windows.Forms.PictureBox()
@@ -1263,7 +1263,7 @@ Partial Class Form1
         'ContextMenuCalc
         '
         Me.ContextMenuCalc.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ContextMenuCalc.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem5, Me.CalcArcLengthgivenChord, Me.CalcArcLengthgivenCentralAngle, Me.CalcChord, Me.CalcAnglefromArcDistance, Me.CalcAnglefromChord, Me.ToolStripSeparator5, Me.CalculateCounterangle, Me.ConvertDecAngle, Me.ConvertAzimuth2NS, Me.ConvertNX2Aximuth})
+        Me.ContextMenuCalc.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem5, Me.CalcArcLengthgivenChord, Me.CalcArcLengthgivenCentralAngle, Me.CalcChord, Me.CalcAnglefromArcDistance, Me.CalcAnglefromChord, Me.ToolStripSeparator5, Me.CalculateCounterangle, Me.ConvertDecAngle, Me.ConvertAzimuth2NS, Me.ConvertNS2Azimuth})
         Me.ContextMenuCalc.Name = "ContextMenuCalc"
         Me.ContextMenuCalc.Size = New System.Drawing.Size(444, 270)
         '
@@ -1335,12 +1335,12 @@ Partial Class Form1
         Me.ConvertAzimuth2NS.Size = New System.Drawing.Size(443, 26)
         Me.ConvertAzimuth2NS.Text = "Convert angle Azimuth360 to North-South..."
         '
-        'ConvertNX2Aximuth
+        'ConvertNS2Azimuth
         '
-        Me.ConvertNX2Aximuth.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ConvertNX2Aximuth.Name = "ConvertNX2Aximuth"
-        Me.ConvertNX2Aximuth.Size = New System.Drawing.Size(443, 26)
-        Me.ConvertNX2Aximuth.Text = "Convert angle North-South to Azimuth360..."
+        Me.ConvertNS2Azimuth.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.ConvertNS2Azimuth.Name = "ConvertNS2Azimuth"
+        Me.ConvertNS2Azimuth.Size = New System.Drawing.Size(443, 26)
+        Me.ConvertNS2Azimuth.Text = "Convert angle North-South to Azimuth360..."
         '
         'PanelMenu
         '

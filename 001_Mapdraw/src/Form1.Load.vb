@@ -498,7 +498,7 @@ Partial Public Class Form1
 
         frmImage = New FormImage
 
-        frmcurb = New FormCurbedText
+        frmcurved = New FormCurvedText
         frmtextinput = New FormTextInput
         frmRotation = New FormRotation
         frmConfirmation = New FormConfirmation

@@ -22,7 +22,7 @@ Partial Public Class Form1
 		MessageBox.Show(acreage_text, "Calculation Result", MessageBoxButtons.OK)
 	End Sub
 
-	Private Sub Button1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonRealize2.Click
+	Private Sub ButtonRealize2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ButtonRealize2.Click
 		realize()
 	End Sub
 
@@ -152,7 +152,7 @@ Partial Public Class Form1
 		createbackup()
 	End Sub
 
-	Private Sub ToolStripMenuItemFAQx(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemFAQ.Click
+	Private Sub ToolStripMenuItemFAQ_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemFAQ.Click
 		Try
 			Dim webAddress As New System.Diagnostics.Process()
 			webAddress.StartInfo.FileName = "http://www.daldanor.example/faq/mapdraw.html"
@@ -163,7 +163,7 @@ Partial Public Class Form1
 			Beep()
 		End Try
 	End Sub
-	Private Sub ToolStripMenuItemUpgradex(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemUpgrade.Click
+	Private Sub ToolStripMenuItemUpgrade_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItemUpgrade.Click
 		Try
 			Dim webAddress As New System.Diagnostics.Process()
 			webAddress.StartInfo.FileName = "http://www.daldanor.example/updates/mapdraw.html"
@@ -209,7 +209,7 @@ Partial Public Class Form1
 		End Try
 	End Sub
 
-	Private Sub ButtonDemo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegistrationToolStrip.Click
+	Private Sub RegistrationToolStrip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RegistrationToolStrip.Click
 		register()
 	End Sub
 
@@ -385,7 +385,7 @@ Partial Public Class Form1
 	Private Sub PictureBoxhelp2_MouseLeave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles PictureBoxHelp2.MouseLeave
 		PictureBoxHelp2.Image = ImageList3.Images.Item(10)
 	End Sub
-	Public Sub curbedtextinstructions()
+	Public Sub curvedtextinstructions()
 		Dim helpmessage As FormHelp
 		Dim helptext As String
 

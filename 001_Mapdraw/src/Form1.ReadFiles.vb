@@ -227,7 +227,7 @@ Partial Public Class Form1
     End Sub
     Sub readlegacyfile(ByVal filename As String)
         Dim count As Integer
-        Dim interext As Boolean
+        Dim indescription As Boolean
         Dim Line, field() As String
         Dim inputfile As StreamReader
         Try
@@ -239,10 +239,10 @@ Partial Public Class Form1
                 If Line.StartsWith("*") = True Then
                     Exit Do
                 ElseIf Line.StartsWith("~") = True Then
-                    interext = True
+                    indescription = True
                     Line = Line.Substring(1)
                 End If
-                If interext = True Then
+                If indescription = True Then
                     TextBoxDescription.Text = TextBoxDescription.Text & Line & Chr(13) & Chr(10)
                 Else
                     If Line.Trim <> "" Then ' skip empty lines

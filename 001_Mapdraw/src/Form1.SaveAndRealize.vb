@@ -357,7 +357,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub MenuItemFinalize_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles FinishmapToolStripMenuItem.Click
+    Private Sub FinishmapToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles FinishmapToolStripMenuItem.Click
         realize()
 
     End Sub
@@ -561,8 +561,8 @@ Partial Public Class Form1
         Dim ang_degree As Integer
         Dim ang_minutes As Integer
         Dim ang_seconds As Integer
-        Dim semartext As String
-        Dim compartext As String
+        Dim firstdirection As String
+        Dim seconddirection As String
 
         Dim coordinates(1) As String
 
@@ -585,8 +585,8 @@ Partial Public Class Form1
 
             distance = Math.Sqrt(vx * vx + vy * vy)
 
-            semartext = ""
-            compartext = ""
+            firstdirection = ""
+            seconddirection = ""
 
             If distance = 0 Then
                 coordinates(0) = "0.000"
@@ -623,20 +623,20 @@ Partial Public Class Form1
                     ' below: what direction? if each coordinate = 0 direction is N or S or W or E 
                     If (vx > 0 And vy = 0) Then
                         Az = 0
-                        semartext = "West"
-                        compartext = ""
+                        firstdirection = "West"
+                        seconddirection = ""
                     ElseIf (vx < 0 And vy = 0) Then
                         Az = 0
-                        semartext = "East"
-                        compartext = ""
+                        firstdirection = "East"
+                        seconddirection = ""
                     ElseIf (vy > 0 And vx = 0) Then
                         Az = 0
-                        semartext = "North"
-                        compartext = ""
+                        firstdirection = "North"
+                        seconddirection = ""
                     ElseIf (vy < 0 And vx = 0) Then
                         Az = 0
-                        semartext = "South"
-                        compartext = ""
+                        firstdirection = "South"
+                        seconddirection = ""
                     End If
 
                     If (vy > 0) Then
@@ -645,12 +645,12 @@ Partial Public Class Form1
 
                             Case Is < 90
 
-                                semartext = "North"
-                                compartext = "West"
+                                firstdirection = "North"
+                                seconddirection = "West"
                                 Az = 90 - Az
                             Case Is < 180
-                                semartext = "North"
-                                compartext = "East"
+                                firstdirection = "North"
+                                seconddirection = "East"
                                 Az = Az - 90
                         End Select
                     ElseIf (vy < 0) Then
@@ -658,12 +658,12 @@ Partial Public Class Form1
                             Case Is = 0
 
                             Case Is < 90
-                                semartext = "South"
-                                compartext = "West"
+                                firstdirection = "South"
+                                seconddirection = "West"
                                 Az = 90 - Az
                             Case Is < 180
-                                semartext = "South"
-                                compartext = "East"
+                                firstdirection = "South"
+                                seconddirection = "East"
                                 Az = Az - 90
                         End Select
                     End If
@@ -692,8 +692,8 @@ Partial Public Class Form1
                 End If
 
             Else
-                semartext = ""
-                compartext = ""
+                firstdirection = ""
+                seconddirection = ""
                 Az = 0
 
             End If
@@ -712,10 +712,10 @@ Partial Public Class Form1
                 ' At exactly 90 degrees the East/West word is dropped, and the angle is shown only
                 ' in azimuth mode.
                 If ang_degree = 90 Then
-                    compartext = ""
+                    seconddirection = ""
                 End If
 
-                If compartext <> "" Or Azimuth = True Then
+                If seconddirection <> "" Or Azimuth = True Then
                     If ang_seconds > 0 Then
                         dist_ft_str_angle = ang_degree & Chr(176) & "  " & ang_minutes & "'  " & ang_seconds & "''"
                     Else
@@ -727,7 +727,7 @@ Partial Public Class Form1
             coordinates(0) = dist_ft_str1
             ' Result is {distance with 3 decimals, "direction angle direction"}; on any error both
             ' become "unknown".
-            coordinates(1) = semartext & " " & dist_ft_str_angle & " " & compartext
+            coordinates(1) = firstdirection & " " & dist_ft_str_angle & " " & seconddirection
             Return coordinates
 
         Catch e As Exception
@@ -740,7 +740,7 @@ Partial Public Class Form1
 
     End Function
 
-    Private Sub MenuItemMapEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
+    Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
 
         realize()
 

@@ -42,7 +42,7 @@ Partial Class Form1
     Friend WithEvents CalculateCounterangle As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ConvertDecAngle As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ConvertAzimuth2NS As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ConvertNX2Aximuth As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConvertNS2Azimuth As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PanelMenu As System.Windows.Forms.Panel
 
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip

@@ -6,7 +6,6 @@ Imports System.Drawing.Printing
 Imports System.Drawing.Image
 Imports Microsoft.Win32
 
-Imports GARSALIX.Components.PDF4NET
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

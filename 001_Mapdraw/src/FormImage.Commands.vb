@@ -14,10 +14,10 @@ Partial Public Class FormImage
         End If
     End Sub
 
-    Private Sub UdoCutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UdoCutToolStripMenuItem.Click
+    Private Sub UndoCutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UndoCutToolStripMenuItem.Click
         draw_undocuts()
     End Sub
-    Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBack.Click
+    Private Sub ButtonBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonBack.Click
         returntodatawindow()
     End Sub
     ''' <summary>
@@ -589,7 +589,7 @@ Partial Public Class FormImage
         quickhelp()
     End Sub
 
-    Private Sub ToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripReturnDataentry.Click
+    Private Sub ToolStripReturnDataentry_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripReturnDataentry.Click
         returntodatawindow()
     End Sub
 

@@ -53,7 +53,7 @@ Partial Class FormImage
         Me.ToolStripMenuItemNumberedBalls = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator6 = New System.Windows.Forms.ToolStripSeparator()
         Me.MoveToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.UdoCutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.UndoCutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.EraseToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.CustomReferenceListToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -262,7 +262,7 @@ Partial Class FormImage
         'ContextMenuStripDraw
         '
         Me.ContextMenuStripDraw.Font = New System.Drawing.Font("Segoe UI", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.ContextMenuStripDraw.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TextToolStripMenuItem, Me.CurvedTextToolStripMenuItem, Me.ToolStripSeparator4, Me.LineToolStripMenuItem, Me.SquareToolStripMenuItem, Me.ToolStripMenuItemArrow, Me.PathToolStripMenuItem, Me.ToolStripSeparator5, Me.ToolStripMenuItem2, Me.ToolStripMenuItemFillArea, Me.ImageToolStripMenuItem, Me.ToolStripMenuItemNumberedBalls, Me.ToolStripSeparator6, Me.MoveToolStripMenuItem, Me.UdoCutToolStripMenuItem, Me.ToolStripSeparator1, Me.EraseToolStripMenuItem, Me.CustomReferenceListToolStripMenuItem, Me.ToolStripSeparator7, Me.QuickHelpToolStripMenuItem})
+        Me.ContextMenuStripDraw.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TextToolStripMenuItem, Me.CurvedTextToolStripMenuItem, Me.ToolStripSeparator4, Me.LineToolStripMenuItem, Me.SquareToolStripMenuItem, Me.ToolStripMenuItemArrow, Me.PathToolStripMenuItem, Me.ToolStripSeparator5, Me.ToolStripMenuItem2, Me.ToolStripMenuItemFillArea, Me.ImageToolStripMenuItem, Me.ToolStripMenuItemNumberedBalls, Me.ToolStripSeparator6, Me.MoveToolStripMenuItem, Me.UndoCutToolStripMenuItem, Me.ToolStripSeparator1, Me.EraseToolStripMenuItem, Me.CustomReferenceListToolStripMenuItem, Me.ToolStripSeparator7, Me.QuickHelpToolStripMenuItem})
         Me.ContextMenuStripDraw.Name = "ContextMenuStripDraw"
         Me.ContextMenuStripDraw.Size = New System.Drawing.Size(269, 424)
         '
@@ -392,11 +392,11 @@ Partial Class FormImage
         Me.MoveToolStripMenuItem.Size = New System.Drawing.Size(268, 26)
         Me.MoveToolStripMenuItem.Text = "Cut (and move)"
         '
-        'UdoCutToolStripMenuItem
+        'UndoCutToolStripMenuItem
         '
-        Me.UdoCutToolStripMenuItem.Name = "UdoCutToolStripMenuItem"
-        Me.UdoCutToolStripMenuItem.Size = New System.Drawing.Size(268, 26)
-        Me.UdoCutToolStripMenuItem.Text = "Undo cut(s)"
+        Me.UndoCutToolStripMenuItem.Name = "UndoCutToolStripMenuItem"
+        Me.UndoCutToolStripMenuItem.Size = New System.Drawing.Size(268, 26)
+        Me.UndoCutToolStripMenuItem.Text = "Undo cut(s)"
         '
         'ToolStripSeparator1
         '

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports GARSALIX.Components.PDFRender4NET
 Imports System.Drawing.Imaging
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
@@ -75,18 +74,18 @@ Partial Public Class FormImage
             ' opened yet, and any other failure here is ignored so the new window still opens.
             Try
                 If frmtextinput IsNot Nothing Then frmtextinput.Close()
-                frmcurb.Close()
+                frmcurved.Close()
             Catch ex As Exception
 
             End Try
 
-            frmcurb = New FormCurbedText
-            frmcurb.Textbox1.Focus()
+            frmcurved = New FormCurvedText
+            frmcurved.Textbox1.Focus()
             operationtype = "ctext"
             frmImage.PictureBox1.Cursor = Cursors.Cross
-            frmcurb.TopMost = True
-            frmcurb.Show()
-            frmcurb.Textbox1.Focus()
+            frmcurved.TopMost = True
+            frmcurved.Show()
+            frmcurved.Textbox1.Focus()
 
         Catch ex As Exception
             Beep()

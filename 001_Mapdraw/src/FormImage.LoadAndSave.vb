@@ -5,7 +5,6 @@ Imports System.IO
 Imports System.Drawing.Drawing2D
 Imports System.Drawing.Printing
 Imports GARSALIX.Image2PDF.ImageConversionOptions
-Imports GARSALIX.Image2PDF.ImageConversionOptions.PageOrientationType
 Imports GARSALIX.Image2PDF
 Imports System.Math
 
@@ -269,7 +268,7 @@ Partial Public Class FormImage
                         ' set page dimensions based on image dimensions (e.g. landscape or portait layout)
                         conversionOptions.PageWidth = bmp3.Width / bmp3.HorizontalResolution * 72
                         conversionOptions.PageHeight = bmp3.Height / bmp3.VerticalResolution * 72
-                        Dim pdf As PDFDocument = PDFDocument.CreateFromImage(CType(bmp3, Bitmap), conversionOptions)
+                        Dim pdf As PDFDocument = PDFDocument.CreateFromImage(bmp3, conversionOptions)
                         pdf.DocumentInformation.Creator = "Image2PDF O2sol"
                         pdf.Save(filename1)
                         pdf.Dispose()

@@ -108,9 +108,9 @@ Partial Public Class FormImage
                 Dim n As Integer = cornerat(e)
                 If n >= 0 Then
                     PictureBox1.Cursor = cursor_point
-                    If Not pathadjustmentfranedrawn Then
+                    If Not pathadjustmentframedrawn Then
                         gpb.DrawRectangle(Pens.Red, CInt(cornerpoints(n).X / ratiox - 8), CInt(cornerpoints(n).Y / ratioy - 8), 16, 16)
-                        pathadjustmentfranedrawn = True
+                        pathadjustmentframedrawn = True
                     End If
                 Else
                     PictureBox1.Cursor = Cursors.Default
@@ -202,7 +202,7 @@ Partial Public Class FormImage
                     ' The drag is the chord of the curve: its direction is the angle of the text.
                     Dim last As Integer = mCount
                     chordlength = CInt(Math.Sqrt((e.X - hit_spot.X) ^ 2 + (e.Y - hit_spot.Y) ^ 2) * ratiox)
-                    frmcurb.TextBoxLocation.Text = Format(dragangle(e), "0.00")
+                    frmcurved.TextBoxLocation.Text = Format(dragangle(e), "0.00")
                     completecurvedtext(0, 0, 0, New Point(CInt(Math.Min(hit_spot.X, e.X) * ratiox), CInt(Math.Min(hit_spot.Y, e.Y) * ratioy)))
                     If mCount > last Then finishitem()
             End Select

@@ -16,8 +16,8 @@ Partial Public Class FormImage
     ''' mRegions for clicks. It then frames currentitem in red when asked.
     ''' </summary>
     Private Sub PictureBox1_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
-        ' pathadjustmentfranedrawn is cleared at the start of every repaint.
-        pathadjustmentfranedrawn = False
+        ' pathadjustmentframedrawn is cleared at the start of every repaint.
+        pathadjustmentframedrawn = False
         Try
             If mCount > 0 Then
                 Dim pnt As New Point(0, 0)

@@ -47,7 +47,7 @@ Partial Public Class FormImage
     Friend WithEvents ImageListCursors As System.Windows.Forms.ImageList
     Friend WithEvents PanelResize As System.Windows.Forms.Panel
     Friend WithEvents FontDialog1 As System.Windows.Forms.FontDialog
-    Friend WithEvents UdoCutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UndoCutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 
     Dim bdr1 As Boolean = False
     Dim pts As Point

@@ -184,24 +184,24 @@ Public Class FormResize
                 ModuleMarkup.frmtextinput.ShowDialog()
             ElseIf ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "curved text" Then
                 ' Curved text takes its diameter, angle and direction from columns 10, 11 and 12.
-                ' The bend, flip and position buttons read and write ModuleMarkup.frmcurb, so it
+                ' The bend, flip and position buttons read and write ModuleMarkup.frmcurved, so it
                 ' must exist before they are used on curved text.
-                ModuleMarkup.frmcurb = New FormCurbedText
-                ModuleMarkup.frmcurb.Textbox1.ForeColor = ModuleMarkup.mColors(ModuleMarkup.currentitem)
-                ModuleMarkup.frmcurb.Textbox1.Text = ModuleMarkup.mText(ModuleMarkup.currentitem)
-                ModuleMarkup.frmcurb.Textbox1.Font = ModuleMarkup.mFonts(ModuleMarkup.currentitem)
-                ModuleMarkup.frmcurb.TextBoxDiameter.Text = ModuleMarkup.mArray(ModuleMarkup.currentitem, 10)
-                ModuleMarkup.frmcurb.TextBoxLocation.Text = ModuleMarkup.mArray(ModuleMarkup.currentitem, 11)
-                ModuleMarkup.frmcurb.CheckBoxCounterclock.Checked = CBool(ModuleMarkup.mArray(ModuleMarkup.currentitem, 12))
-                ModuleMarkup.frmcurb.Text = "Curved Text (EDIT)"
-                ModuleMarkup.frmcurb.LabelInstructions.Visible = False
-                ModuleMarkup.frmcurb.ButtonTextOK.Visible = True
+                ModuleMarkup.frmcurved = New FormCurvedText
+                ModuleMarkup.frmcurved.Textbox1.ForeColor = ModuleMarkup.mColors(ModuleMarkup.currentitem)
+                ModuleMarkup.frmcurved.Textbox1.Text = ModuleMarkup.mText(ModuleMarkup.currentitem)
+                ModuleMarkup.frmcurved.Textbox1.Font = ModuleMarkup.mFonts(ModuleMarkup.currentitem)
+                ModuleMarkup.frmcurved.TextBoxDiameter.Text = ModuleMarkup.mArray(ModuleMarkup.currentitem, 10)
+                ModuleMarkup.frmcurved.TextBoxLocation.Text = ModuleMarkup.mArray(ModuleMarkup.currentitem, 11)
+                ModuleMarkup.frmcurved.CheckBoxCounterclock.Checked = CBool(ModuleMarkup.mArray(ModuleMarkup.currentitem, 12))
+                ModuleMarkup.frmcurved.Text = "Curved Text (EDIT)"
+                ModuleMarkup.frmcurved.LabelInstructions.Visible = False
+                ModuleMarkup.frmcurved.ButtonTextOK.Visible = True
                 Dim X = 100
                 Dim Y = 200
-                ModuleMarkup.frmcurb.Location = New Point(X, Y)
-                ModuleMarkup.frmcurb.TopMost = True
-                ModuleMarkup.frmcurb.TopMost = True
-                ModuleMarkup.frmcurb.ShowDialog()
+                ModuleMarkup.frmcurved.Location = New Point(X, Y)
+                ModuleMarkup.frmcurved.TopMost = True
+                ModuleMarkup.frmcurved.TopMost = True
+                ModuleMarkup.frmcurved.ShowDialog()
             End If
             Refresh()
             ModuleMain.frmImage.PictureBox1.Refresh()
@@ -499,7 +499,7 @@ Public Class FormResize
                 ' TextBoxLocation drops by 3 degrees (15 with Ctrl) and is kept between -180 and
                 ' 180, so -178 becomes 182 and then 179. The text must parse as a number, or the
                 ' handler stops silently.
-                degrees = ModuleMarkup.frmcurb.TextBoxLocation.Text
+                degrees = ModuleMarkup.frmcurved.TextBoxLocation.Text
                 If degrees < 0 Then
                     degrees = 360 + degrees
                 End If
@@ -513,7 +513,7 @@ Public Class FormResize
 
                 ' The new angle is written to the textbox before completecurvedtext is called with
                 ' the current top-left corner and column 4.
-                ModuleMarkup.frmcurb.TextBoxLocation.Text = Format(degrees, "0.00")
+                ModuleMarkup.frmcurved.TextBoxLocation.Text = Format(degrees, "0.00")
                 Dim rectf As RectangleF = ModuleMarkup.mPaths(ModuleMarkup.currentitem).GetBounds
                 ModuleMarkup.completecurvedtext(CInt(rectf.X), CInt(rectf.Y), CInt(ModuleMarkup.mArray(ModuleMarkup.currentitem, 4)), New Point(0, 0))
             Else
@@ -533,12 +533,12 @@ Public Class FormResize
     Private Sub ButtonFlip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFlip.Click
         Try
             If ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "curved text" Then
-                ' For curved text the direction checkbox on frmcurb is reversed and the text
+                ' For curved text the direction checkbox on frmcurved is reversed and the text
                 ' rebuilt. Types other than image and curved text are left unchanged.
-                If ModuleMarkup.frmcurb.CheckBoxCounterclock.Checked Then
-                    ModuleMarkup.frmcurb.CheckBoxCounterclock.Checked = False
+                If ModuleMarkup.frmcurved.CheckBoxCounterclock.Checked Then
+                    ModuleMarkup.frmcurved.CheckBoxCounterclock.Checked = False
                 Else
-                    ModuleMarkup.frmcurb.CheckBoxCounterclock.Checked = True
+                    ModuleMarkup.frmcurved.CheckBoxCounterclock.Checked = True
                 End If
                 Dim rectf As RectangleF = ModuleMarkup.mPaths(ModuleMarkup.currentitem).GetBounds
                 ModuleMarkup.completecurvedtext(CInt(rectf.X), CInt(rectf.Y), CInt(ModuleMarkup.mArray(ModuleMarkup.currentitem, 4)), New Point(0, 0))
@@ -569,7 +569,7 @@ Public Class FormResize
             If ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "curved text" Then
                 ' Resetting sets curved text to a diameter of 5 * cm. Other marks get their bend
                 ' in column 13 set to 0 and both bend buttons re-enabled.
-                ModuleMarkup.frmcurb.TextBoxDiameter.Text = ModuleMarkup.cm * 5
+                ModuleMarkup.frmcurved.TextBoxDiameter.Text = ModuleMarkup.cm * 5
                 Dim rectf As RectangleF = ModuleMarkup.mPaths(ModuleMarkup.currentitem).GetBounds
                 ModuleMarkup.completecurvedtext(CInt(rectf.X), CInt(rectf.Y), CInt(ModuleMarkup.mArray(ModuleMarkup.currentitem, 4)), New Point(0, 0))
             Else
@@ -591,11 +591,11 @@ Public Class FormResize
                     ' Plus tightens the curve by dividing the diameter by 1.05 (1.2 with Ctrl),
                     ' for example 100 to 95.24 to 90.70. It does nothing once the diameter is at
                     ' or below cm.
-                    If CDbl(ModuleMarkup.frmcurb.TextBoxDiameter.Text) <= ModuleMarkup.cm Then Exit Sub
+                    If CDbl(ModuleMarkup.frmcurved.TextBoxDiameter.Text) <= ModuleMarkup.cm Then Exit Sub
                     If System.Windows.Forms.Control.ModifierKeys = Keys.Control Then
-                        ModuleMarkup.frmcurb.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurb.TextBoxDiameter.Text) / 1.2
+                        ModuleMarkup.frmcurved.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurved.TextBoxDiameter.Text) / 1.2
                     Else
-                        ModuleMarkup.frmcurb.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurb.TextBoxDiameter.Text) / 1.05
+                        ModuleMarkup.frmcurved.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurved.TextBoxDiameter.Text) / 1.05
                     End If
                     Dim rectf As RectangleF = ModuleMarkup.mPaths(ModuleMarkup.currentitem).GetBounds
                     ModuleMarkup.completecurvedtext(CInt(rectf.X), CInt(rectf.Y), CInt(ModuleMarkup.mArray(ModuleMarkup.currentitem, 4)), New Point(0, 0))
@@ -636,9 +636,9 @@ Public Class FormResize
                     If System.Windows.Forms.Control.ModifierKeys = Keys.Control Then
                         ' Minus widens the diameter by 1.05 (1.2 with Ctrl), with no upper limit
                         ' here.
-                        ModuleMarkup.frmcurb.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurb.TextBoxDiameter.Text) * 1.2
+                        ModuleMarkup.frmcurved.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurved.TextBoxDiameter.Text) * 1.2
                     Else
-                        ModuleMarkup.frmcurb.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurb.TextBoxDiameter.Text) * 1.05
+                        ModuleMarkup.frmcurved.TextBoxDiameter.Text = CDbl(ModuleMarkup.frmcurved.TextBoxDiameter.Text) * 1.05
                     End If
                     Dim rectf As RectangleF = ModuleMarkup.mPaths(ModuleMarkup.currentitem).GetBounds
                     ModuleMarkup.completecurvedtext(CInt(rectf.X), CInt(rectf.Y), CInt(ModuleMarkup.mArray(ModuleMarkup.currentitem, 4)), New Point(0, 0))
@@ -778,7 +778,7 @@ Public Class FormResize
         ModuleMain.frmImage.LabelToolTip.Visible = False
     End Sub
 
-    Private Sub ButtonColor_MouseLeave1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonColor.MouseLeave
+    Private Sub ButtonColor_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonColor.MouseLeave
 
     End Sub
 
@@ -822,7 +822,7 @@ Public Class FormResize
             If ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "curved text" Then
                 op = ""
                 ' The same angle rule applies upward: 179 becomes 182, which is folded to -178.
-                degrees = ModuleMarkup.frmcurb.TextBoxLocation.Text
+                degrees = ModuleMarkup.frmcurved.TextBoxLocation.Text
                 If degrees < 0 Then
                     degrees = 360 + degrees
                 End If
@@ -832,7 +832,7 @@ Public Class FormResize
                     degrees = degrees + 3
                 End If
                 If degrees > 180 Then degrees = degrees - 360
-                ModuleMarkup.frmcurb.TextBoxLocation.Text = Format(degrees, "0.00")
+                ModuleMarkup.frmcurved.TextBoxLocation.Text = Format(degrees, "0.00")
                 Dim rectf As RectangleF = ModuleMarkup.mPaths(ModuleMarkup.currentitem).GetBounds
                 ModuleMarkup.completecurvedtext(CInt(rectf.X), CInt(rectf.Y), CInt(ModuleMarkup.mArray(ModuleMarkup.currentitem, 4)), New Point(0, 0))
             Else

@@ -12,7 +12,7 @@ Public Class FormTextInput
 		operationtype = ""
 		frmimage.PictureBox1.Cursor = Cursors.Default
     End Sub
-    Private Sub MyInputboxSmall_Load(sender As Object, e As System.EventArgs) Handles Me.Load
+    Private Sub FormTextInput_Load(sender As Object, e As System.EventArgs) Handles Me.Load
         Try
             If Clipboard.ContainsText() Then
                 ButtonPaste.Enabled = True

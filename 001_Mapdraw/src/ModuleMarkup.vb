@@ -56,9 +56,9 @@ Module ModuleMarkup
     Public mCount As Integer = 0
     Public frmtextinput As FormTextInput
     Public frmresize As FormResize
-    Public frmcurb As FormCurbedText
+    Public frmcurved As FormCurvedText
     Public currentfile As String = ""
-    Public pathadjustmentfranedrawn As Boolean = False
+    Public pathadjustmentframedrawn As Boolean = False
     Public frmConfirmation As FormConfirmation
     Public frmRotation As FormRotation
 
@@ -82,7 +82,7 @@ Module ModuleMarkup
     Public shapetype As Integer
     Public gt As Graphics
     Private last As Integer
-    Public bmpcurbedtext As Bitmap = Nothing
+    Public bmpcurvedtext As Bitmap = Nothing
     Public filesaved As Boolean = False
     Public LineThickness As Integer = 2
     Public newinsert As Integer = 0
@@ -90,7 +90,7 @@ Module ModuleMarkup
 
     'Markup functions------------------------------------
 
-    Public Function create_curbedtext() As Boolean
+    Public Function create_curvedtext() As Boolean
         Try
             Dim st As String
             Dim s As String
@@ -129,13 +129,13 @@ Module ModuleMarkup
 
             ' Val returns 0 for non-numeric input, which the check below turns into the default
             ' diameter of 3.
-            diameter = Val(frmcurb.TextBoxDiameter.Text)
+            diameter = Val(frmcurved.TextBoxDiameter.Text)
             diameter /= CM
-            counterclockwise = frmcurb.CheckBoxCounterclock.Checked
-            textcolor = frmcurb.Textbox1.ForeColor
+            counterclockwise = frmcurved.CheckBoxCounterclock.Checked
+            textcolor = frmcurved.Textbox1.ForeColor
             ' Sentinel background colour. The crop scans below treat exactly this RGB as empty,
             ' and MakeTransparent removes it at the end. Text drawn in this exact colour would
-            ' therefore be cropped and become invisible. rotate_curbedtext fills with the same
+            ' therefore be cropped and become invisible. rotate_curvedtext fills with the same
             ' value.
             backcolor = Color.FromArgb(255, 128, 128, 127)
 
@@ -143,7 +143,7 @@ Module ModuleMarkup
                 diameter = 3
             End If
 
-            angle = Val(frmcurb.TextBoxLocation.Text)
+            angle = Val(frmcurved.TextBoxLocation.Text)
 
             ' Brings the angle into the range 0 up to 360, so -90 becomes 270. Zero, or anything
             ' at or below -360, becomes 180 for counterclockwise text and 0 otherwise. Values of
@@ -157,16 +157,16 @@ Module ModuleMarkup
             If angle >= 360 Then angle = 0
             If angle < 0 Then angle = 0
 
-            s = frmcurb.Textbox1.Text
+            s = frmcurved.Textbox1.Text
 
             ' Everything is sized in pixels of the base bitmap. At 300 dpi a diameter of 3 becomes
             ' 900 px, and the work bitmap is 1080 px square (1.2 times).
             increment = CInt(bmp.HorizontalResolution)
             diameter *= increment
-            ftfam = frmcurb.Textbox1.Font.Name
+            ftfam = frmcurved.Textbox1.Font.Name
 
-            If frmcurb.Textbox1.Font.Style = FontStyle.Bold Then stl = FontStyle.Bold Else stl = FontStyle.Regular
-            moment = frmcurb.Textbox1.Font.Size
+            If frmcurved.Textbox1.Font.Style = FontStyle.Bold Then stl = FontStyle.Bold Else stl = FontStyle.Regular
+            moment = frmcurved.Textbox1.Font.Size
 
             ' The font is drawn at twice the dpi-scaled size: 12 pt at 300 dpi gives 72. The
             ' SetResolution call at the end doubles the dpi to compensate.
@@ -177,9 +177,9 @@ Module ModuleMarkup
             ' are whole multiples of it.
             resolution_increment = CInt(5 * increment / 100)
             ''Create bitmap with current textbox parameters
-            bmpcurbedtext = New Bitmap(CInt(diameter * 1.2), CInt(diameter * 1.2), PixelFormat.Format24bppRgb)
+            bmpcurvedtext = New Bitmap(CInt(diameter * 1.2), CInt(diameter * 1.2), PixelFormat.Format24bppRgb)
 
-                gpt = Graphics.FromImage(bmpcurbedtext)
+                gpt = Graphics.FromImage(bmpcurvedtext)
                 ' The 24bpp format has no alpha. The cleared background is stored as exact
                 ' sentinel pixels, while antialiased edges blend into other values that the scans
                 ' count as ink.
@@ -263,9 +263,9 @@ Module ModuleMarkup
                 minheight = 0
 
                 'Adjust bitmap to minimum dimensions by moving the writing to the origin point (0,0)
-                For j = bmpcurbedtext.Width - 1 To resolution_increment + 1 Step -resolution_increment
-                    For i = bmpcurbedtext.Height - 1 To resolution_increment + 1 Step -resolution_increment
-                        clr = bmpcurbedtext.GetPixel(j, i)
+                For j = bmpcurvedtext.Width - 1 To resolution_increment + 1 Step -resolution_increment
+                    For i = bmpcurvedtext.Height - 1 To resolution_increment + 1 Step -resolution_increment
+                        clr = bmpcurvedtext.GetPixel(j, i)
                         If clr.R = 128 And clr.G = 128 And clr.B = 127 Then
                         Else 'color not blank
                             maxwidth = j + resolution_increment + resolution_increment
@@ -275,9 +275,9 @@ Module ModuleMarkup
                     Next
                 Next
 
-                For i = bmpcurbedtext.Height - 1 To resolution_increment + 1 Step -resolution_increment
-                    For j = bmpcurbedtext.Width - 1 To resolution_increment + 1 Step -resolution_increment
-                        clr = bmpcurbedtext.GetPixel(j, i)
+                For i = bmpcurvedtext.Height - 1 To resolution_increment + 1 Step -resolution_increment
+                    For j = bmpcurvedtext.Width - 1 To resolution_increment + 1 Step -resolution_increment
+                        clr = bmpcurvedtext.GetPixel(j, i)
                         If clr.R = 128 And clr.G = 128 And clr.B = 127 Then
                         Else 'color not blank
                             maxheight = i + resolution_increment * 2
@@ -289,9 +289,9 @@ Module ModuleMarkup
 
                 ' Left edge: the first inked grid column from the left, minus two grid steps. The
                 ' value 99999 ends both loops.
-                For j = 0 To bmpcurbedtext.Width - resolution_increment - 1 Step resolution_increment
-                    For i = 0 To bmpcurbedtext.Height - resolution_increment - 1 Step resolution_increment
-                    clr = bmpcurbedtext.GetPixel(j, i)
+                For j = 0 To bmpcurvedtext.Width - resolution_increment - 1 Step resolution_increment
+                    For i = 0 To bmpcurvedtext.Height - resolution_increment - 1 Step resolution_increment
+                    clr = bmpcurvedtext.GetPixel(j, i)
                     If clr.R = 128 And clr.G = 128 And clr.B = 127 Then
                     Else 'color not blank
                         minwidth = j - resolution_increment - resolution_increment
@@ -305,9 +305,9 @@ Module ModuleMarkup
                 ' 0, so minheight stays 0.
                 If counterclockwise = True Then
 
-                    For i = 0 To bmpcurbedtext.Height - resolution_increment - 1 Step resolution_increment
-                    For j = 0 To bmpcurbedtext.Width - resolution_increment - 1 Step resolution_increment
-                    clr = bmpcurbedtext.GetPixel(j, i)
+                    For i = 0 To bmpcurvedtext.Height - resolution_increment - 1 Step resolution_increment
+                    For j = 0 To bmpcurvedtext.Width - resolution_increment - 1 Step resolution_increment
+                    clr = bmpcurvedtext.GetPixel(j, i)
                     If clr.R = 128 And clr.G = 128 And clr.B = 127 Then
                     Else 'color not blank
                         minheight = i - resolution_increment * 2
@@ -328,7 +328,7 @@ Module ModuleMarkup
 
                 rectsrc = New Rectangle(minwidth, minheight, bmpt.Width, bmpt.Height)
                 destRect = New Rectangle(0, 0, bmpt.Width, bmpt.Height)
-                gpt.DrawImage(CType(bmpcurbedtext, Image), destRect, rectsrc, GraphicsUnit.Pixel)
+                gpt.DrawImage(bmpcurvedtext, destRect, rectsrc, GraphicsUnit.Pixel)
                 gpt.Dispose()
 
                 'Center the arc of letters on the selected angle
@@ -337,24 +337,24 @@ Module ModuleMarkup
                 ' the requested angle. For example, 90 with a 40 degree clockwise arc gives 70,
                 ' and 290 is passed on.
                 If Not angle = 0 Then
-                    ' rotate_curbedtext turns counterclockwise for positive values, so 360 - angle
+                    ' rotate_curvedtext turns counterclockwise for positive values, so 360 - angle
                     ' turns the text clockwise by angle.
                     angl = 360 - angle
                     ''Rotate the text to the selected angle for curving, using the center of lettering arc as center of rotation
-                    If Not rotate_curbedtext(angl, bmpt) Then Return False
+                    If Not rotate_curvedtext(angl, bmpt) Then Return False
                 Else
-                    bmpcurbedtext.Dispose()
-                    bmpcurbedtext = CType(bmpt.Clone(), Bitmap)
+                    bmpcurvedtext.Dispose()
+                    bmpcurvedtext = CType(bmpt.Clone(), Bitmap)
                     bmpt.Dispose()
                 End If
 
                 ' Runs after rotation, whose fill uses the same sentinel, so the corners exposed
                 ' by turning also become transparent.
-                bmpcurbedtext.MakeTransparent(backcolor)
+                bmpcurvedtext.MakeTransparent(backcolor)
 
                 ' Doubles the dpi to offset the doubled font size. A 600 px wide result at 600 dpi
                 ' then covers 300 px on a 300 dpi base, as computed in completecurvedtext.
-                bmpcurbedtext.SetResolution(CInt(increment * 2), CInt(increment * 2))
+                bmpcurvedtext.SetResolution(CInt(increment * 2), CInt(increment * 2))
 
                 Return True
 
@@ -364,11 +364,11 @@ Module ModuleMarkup
     End Function
     ''' <summary>
     ''' Rotates bm_in about its centre into a new bitmap just large enough for the turned corners,
-    ''' and stores it in bmpcurbedtext. It disposes the current bmpcurbedtext first and disposes
+    ''' and stores it in bmpcurvedtext. It disposes the current bmpcurvedtext first and disposes
     ''' bm_in at the end, so the caller must not use either afterwards. Returns False on any
     ''' exception.
     ''' </summary>
-    Public Function rotate_curbedtext(ByVal rotation As Single, ByVal bm_in As Bitmap) As Boolean
+    Public Function rotate_curvedtext(ByVal rotation As Single, ByVal bm_in As Bitmap) As Boolean
         Dim origpointsPoints(3) As Point
         Dim bm As Bitmap
         Dim grp As Graphics
@@ -381,9 +381,9 @@ Module ModuleMarkup
         Dim x, y, w, h As Single
         Try
 
-            ' From here until the assignment below, bmpcurbedtext refers to a disposed bitmap,
+            ' From here until the assignment below, bmpcurvedtext refers to a disposed bitmap,
             ' including when an exception returns False.
-            bmpcurbedtext.Dispose()
+            bmpcurvedtext.Dispose()
 
             w = bm_in.Width
             h = bm_in.Height
@@ -437,9 +437,9 @@ Module ModuleMarkup
             ' DrawImage with a point array takes upper-left, upper-right and lower-left and
             ' implies the fourth corner, so the last point is dropped.
             ReDim Preserve origpointsPoints(2)
-            grp.DrawImage(CType(bm_in, Image), origpointsPoints)
+            grp.DrawImage(bm_in, origpointsPoints)
 
-            bmpcurbedtext = CType(bm.Clone(), Bitmap)
+            bmpcurvedtext = CType(bm.Clone(), Bitmap)
             bm_in.Dispose()
             bm.Dispose()
             grp.Dispose()
@@ -450,7 +450,7 @@ Module ModuleMarkup
         End Try
     End Function
     ''' <summary>
-    ''' Builds curved text from the frmcurb panel and stores it as an item. With locx and locy both
+    ''' Builds curved text from the frmcurved panel and stores it as an item. With locx and locy both
     ''' 0 a new slot is taken; otherwise slot currentitem, the item being edited, is overwritten.
     ''' The item is placed at locx, locy only when both are positive, and at pt otherwise. tr goes
     ''' into mArray slot 4.
@@ -459,18 +459,18 @@ Module ModuleMarkup
         Dim tcbd As Color
         Dim rectcb As Rectangle
         Dim wid, heigh As Integer
-            ' create_curbedtext divides by the text length, so blank text is refused before it
+            ' create_curvedtext divides by the text length, so blank text is refused before it
             ' runs.
-            If frmcurb.Textbox1.Text.Trim = "" Then
+            If frmcurved.Textbox1.Text.Trim = "" Then
                 MessageBox.Show("Text cannot be blank.", "Missing text", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-                frmcurb.Textbox1.Focus()
+                frmcurved.Textbox1.Focus()
                 Exit Sub
             End If
             chordlength = 0
             frmImage.PictureBox1.Cursor = Cursors.Default
 
             ' This runs before a slot is taken, so a failure here leaves mCount unchanged.
-            If Not create_curbedtext() Then
+            If Not create_curvedtext() Then
                 Exit Sub
             End If
 
@@ -479,8 +479,8 @@ Module ModuleMarkup
             Try
 
                 ' The item keeps its own copy; the module-level work bitmap is disposed.
-                mImage(currentitem) = CType(bmpcurbedtext.Clone, Bitmap)
-                bmpcurbedtext.Dispose()
+                mImage(currentitem) = CType(bmpcurvedtext.Clone, Bitmap)
+                bmpcurvedtext.Dispose()
 
                 mOptions(currentitem) = "curved text"
                 mPaths(currentitem) = New System.Drawing.Drawing2D.GraphicsPath
@@ -497,20 +497,20 @@ Module ModuleMarkup
                 mPaths(currentitem) = New System.Drawing.Drawing2D.GraphicsPath
                 mPaths(currentitem).AddRectangle(rectcb)
 
-                mColors(currentitem) = frmcurb.Textbox1.ForeColor
-                mText(currentitem) = CType(frmcurb.Textbox1.Text, String)
-                mFonts(currentitem) = frmcurb.Textbox1.Font
+                mColors(currentitem) = frmcurved.Textbox1.ForeColor
+                mText(currentitem) = frmcurved.Textbox1.Text
+                mFonts(currentitem) = frmcurved.Textbox1.Font
                 ' Diameter and angle are stored as typed, before the cm division and the defaults.
                 ' CSng throws on non-numeric text where Val gave 0 above, and that goes to the
                 ' Catch.
-                mArray(currentitem, 10) = CSng(frmcurb.TextBoxDiameter.Text)
+                mArray(currentitem, 10) = CSng(frmcurved.TextBoxDiameter.Text)
 
                 ' Negative angles are stored as 360 plus the value, so -45 becomes 315.
-                If CDbl(frmcurb.TextBoxLocation.Text) < 0 Then mArray(currentitem, 11) = CSng(360 + CDbl(frmcurb.TextBoxLocation.Text)) Else mArray(currentitem, 11) = CSng(frmcurb.TextBoxLocation.Text)
+                If CDbl(frmcurved.TextBoxLocation.Text) < 0 Then mArray(currentitem, 11) = CSng(360 + CDbl(frmcurved.TextBoxLocation.Text)) Else mArray(currentitem, 11) = CSng(frmcurved.TextBoxLocation.Text)
 
                 ' CInt(True) is -1 in Visual Basic, so counterclockwise is stored as -1 and
                 ' clockwise as 0.
-                mArray(currentitem, 12) = CSng(CInt(frmcurb.CheckBoxCounterclock.Checked))
+                mArray(currentitem, 12) = CSng(CInt(frmcurved.CheckBoxCounterclock.Checked))
                 mArray(currentitem, 4) = tr
                 mArray(currentitem, 8) = 1
                 mvalidate(currentitem) = True
@@ -519,12 +519,12 @@ Module ModuleMarkup
 
                 tcbd = Color.FromArgb(255, 128, 128, 127)
                 mImage(currentitem).MakeTransparent(tcbd)
-                frmcurb.Hide()
+                frmcurved.Hide()
 
             Catch ex As Exception
                 Beep()
                 If locx = 0 And locy = 0 Then mCount -= 1
-                frmcurb.Hide()
+                frmcurved.Hide()
             End Try
     End Sub
     ''' <summary>
@@ -711,11 +711,11 @@ Module ModuleMarkup
 
             If warning = True Then
                 If it = mCount Then
-                    cnt = CType("OK to permanently remove the last inserted object?", String)
+                    cnt = "OK to permanently remove the last inserted object?"
                 Else
-                    cnt = CType("OK to permanently remove the current object?", String)
+                    cnt = "OK to permanently remove the current object?"
                 End If
-                userselection = CType(MessageBox.Show(cnt, "Delete current item", MessageBoxButtons.YesNo, MessageBoxIcon.Question), DialogResult)
+                userselection = MessageBox.Show(cnt, "Delete current item", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If userselection = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
@@ -1172,7 +1172,7 @@ Module ModuleMarkup
         frmMain.OpenFileDialog1.Filter = "All files (*.*)|*.*|Graphics Files (*.*)|*.tif;*.bmp;*.gif;*.png;*.jpg"
         frmMain.OpenFileDialog1.FilterIndex = 1
         If frmMain.OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-            imagefilename = CType(frmMain.OpenFileDialog1.FileName, String)
+            imagefilename = frmMain.OpenFileDialog1.FileName
             frmMain.OpenFileDialog1.FileName = ""
             If imagefilename <> "" Then
                 Try

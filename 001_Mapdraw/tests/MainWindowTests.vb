@@ -96,7 +96,7 @@ Public Class MainWindowTests
     <InlineData("ConvertAzimuth2NS", "120", "120 = South 60° 0' 0'' East")>
     <InlineData("ConvertAzimuth2NS", "300.5", "300.5 = North 59° 30' 0'' West")>
     <InlineData("ConvertDecAngle", "10.125", "10.125 = 10°  7'  30''")>
-    <InlineData("ConvertNX2Aximuth", "N,10,40,25,W", "N,10,40,25,W = 349°  19'  35''")>
+    <InlineData("ConvertNS2Azimuth", "N,10,40,25,W", "N,10,40,25,W = 349°  19'  35''")>
     <InlineData("CalculateCounterangle", "30 15 20", "30 15 20 = counter-angle 149°  44'  40''")>
     Public Sub ConversionShowsResult(ByVal menu As String, ByVal input As String, ByVal expected As String)
         Answer("OK", input)
@@ -223,7 +223,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub HelpShowsTextAndGuideShips()
         Answer("Close")
-        f.curbedtextinstructions()
+        f.curvedtextinstructions()
         Dim help As FormHelp = dialogs(0)
         Assert.StartsWith("Curved text", help.RichTextBox1.Text.Trim)
         Assert.True(help.RichTextBox1.ReadOnly)

@@ -29,7 +29,7 @@ Public Class MarkupTests
 
     ' The panels and tool windows the tests open stay shown (TopMost) unless they go too.
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In New Form() {frmresize, frmConfirmation, frmcurb, frmtextinput, frmImage, main}
+        For Each f As Form In New Form() {frmresize, frmConfirmation, frmcurved, frmtextinput, frmImage, main}
             f.Dispose()
         Next
     End Sub
@@ -201,13 +201,13 @@ Public Class MarkupTests
     <Fact>
     Public Sub CurvedTextTakesTheChordAsItsAngle()
         frmImage.CurvedTextToolStripMenuItem.PerformClick()
-        frmcurb.Textbox1.Text = "Hilltop road"
+        frmcurved.Textbox1.Text = "Hilltop road"
         Drag(200, 300, 200, 400)
         Assert.Equal(1, mCount)
         Assert.Equal("curved text", mOptions(1))
         Assert.Equal(90.0F, mArray(1, 11))
         Assert.Equal(New PointF(800, 1200), mPaths(1).GetBounds.Location)
-        Assert.False(frmcurb.Visible)
+        Assert.False(frmcurved.Visible)
         Assert.Equal("", operationtype)
     End Sub
 
@@ -307,7 +307,7 @@ Public Class MarkupTests
         Assert.Equal(New RectangleF(800, 400, 400, 400), mPaths(2).GetBounds)
         Assert.Equal(New Size(400, 400), frmresize.imagesize)
         Assert.Equal(New Point(302, 200), frmImage.PanelResize.Location - New Size(frmImage.PictureBox1.Location))
-        frmImage.UdoCutToolStripMenuItem.PerformClick()
+        frmImage.UndoCutToolStripMenuItem.PerformClick()
         Assert.Equal(0, mCount)
         Assert.False(mvalidate(1))
         Assert.False(mvalidate(2))
@@ -351,12 +351,12 @@ Public Class MarkupTests
     <Fact>
     Public Sub CurvedTextEditRewritesTheEditedItemNotTheNewest()
         frmImage.CurvedTextToolStripMenuItem.PerformClick()
-        frmcurb.Textbox1.Text = "Hilltop road"
+        frmcurved.Textbox1.Text = "Hilltop road"
         Drag(200, 300, 300, 300)
         frmImage.LineToolStripMenuItem.PerformClick()
         Drag(10, 20, 110, 70)
         currentitem = 1
-        frmcurb.Textbox1.Text = "Mill road"
+        frmcurved.Textbox1.Text = "Mill road"
         completecurvedtext(800, 1200, 0, Point.Empty)
         Assert.Equal(2, mCount)
         Assert.Equal("Mill road", mText(1))

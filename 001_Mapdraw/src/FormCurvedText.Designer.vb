@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class FormCurbedText
+Partial Class FormCurvedText
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -248,7 +248,7 @@ Partial Class FormCurbedText
         Me.ButtonCancel.Text = "Cancel"
         Me.ButtonCancel.UseVisualStyleBackColor = False
         '
-        'FormCurbedText
+        'FormCurvedText
         '
         Me.AcceptButton = Me.ButtonTextOK
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
@@ -275,7 +275,7 @@ Partial Class FormCurbedText
         Me.Controls.Add(Me.Textbox1)
         Me.Font = New System.Drawing.Font("Corbel", 8.25!)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
-        Me.Name = "FormCurbedText"
+        Me.Name = "FormCurvedText"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Curved text"

@@ -1,4 +1,4 @@
-Public Class FormCurbedText
+Public Class FormCurvedText
     Private Sub ButtonTextOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonTextOK.Click
         ' Blank or whitespace-only text beeps and keeps the form open.
         If Textbox1.Text.Trim = "" Then
@@ -12,7 +12,7 @@ Public Class FormCurbedText
         Dim dia As Integer = CInt(mArray(currentitem, 4))
         Dim xyshift As New Point(0, 0)
         completecurvedtext(left, top, dia, xyshift)
-        frmcurb.Close()
+        frmcurved.Close()
     End Sub
 
     Private Sub ButtonFont_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonFont.Click
@@ -33,16 +33,16 @@ Public Class FormCurbedText
         End If
     End Sub
 
-    Private Sub FormCurbedText_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FormCurvedText_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         operationtype = ""
         frmImage.PictureBox1.Cursor = System.Windows.Forms.Cursors.Default
     End Sub
 
-    Private Sub FormCurbedText_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormCurvedText_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         frmImage.PictureBox1.Refresh()
     End Sub
 
-    Private Sub FormCurbedText_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FormCurvedText_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             ' Paste is enabled only if the clipboard holds text when the form loads. A clipboard
             ' that cannot be read leaves Paste as it is and the rest of the load still runs.
@@ -62,7 +62,7 @@ Public Class FormCurbedText
             msg += "Adjust the curvature with Angle and Bend options. Click Help."
             LabelInstructions.Text = msg
             ' A default is set only when the box is empty, so a diameter already there is kept.
-            If frmcurb.TextBoxDiameter.Text = "" Then
+            If frmcurved.TextBoxDiameter.Text = "" Then
                 If cm = 2.54 Then
                     LabelDiameter.Text = "Diameter (cm)"
                     TextBoxDiameter.Text = 12.0
@@ -126,7 +126,7 @@ Public Class FormCurbedText
     End Sub
 
     Private Sub ButtonHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonHelp.Click
-        Call frmMain.curbedtextinstructions()
+        Call frmMain.curvedtextinstructions()
     End Sub
 
     Private Sub ButtonPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonPaste.Click
@@ -144,7 +144,7 @@ Public Class FormCurbedText
         End Try
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
+    Private Sub ButtonCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonCancel.Click
         Me.Close()
     End Sub
 
