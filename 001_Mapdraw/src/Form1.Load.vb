@@ -18,11 +18,7 @@ Partial Public Class Form1
         Dim resolution As System.Drawing.Size
         resolution = Screen.PrimaryScreen.WorkingArea.Size
         If (resolution.Width < 950) Or (resolution.Height < 700) Then
-            Dim brb As New MessageBoxButtons
-            brb = MessageBoxButtons.OK
-            Dim bric As New MessageBoxIcon
-            bric = MessageBoxIcon.Information
-            MessageBox.Show("Mapdraw works well only with screen sizes of at least 1024x768.  For smaller screen sizes, see user guide 'Small Screen Size' section.", "Screen Size", brb, bric)
+            MessageBox.Show("Mapdraw works well only with screen sizes of at least 1024x768.  For smaller screen sizes, see user guide 'Small Screen Size' section.", "Screen Size", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
 
         Me.Left = 0

@@ -5,8 +5,6 @@ Partial Public Class FormImage
     Inherits System.Windows.Forms.Form
 
 
-#Region "Save Image with Markup"
-#End Region
 
 
     ''' <summary>
