@@ -22,10 +22,10 @@ Partial Public Class Form1
                 ' 10.125 gives 36450 s, shown as 10° 7' 30''. Integer division (\) then takes off
                 ' the degrees and minutes.
                 total_seconds = angle_in_decimals * 3600
-                degrees = CInt(total_seconds \ 3600)
+                degrees = total_seconds \ 3600
                 total_seconds = (total_seconds - degrees * 3600)
-                minutes = CInt(total_seconds \ 60)
-                seconds = CInt(total_seconds - minutes * 60)
+                minutes = total_seconds \ 60
+                seconds = total_seconds - minutes * 60
                 str = angle_in_decimals & " = " & degrees & Chr(176) & "  " & minutes & "'  " & seconds & "''"
                 MessageBox.Show(str, "Decimal Conversion", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.TextBoxInfo.Text = str
@@ -69,18 +69,18 @@ Partial Public Class Form1
                     north_south = "North"
                     east_west = "East"
                     total_seconds = azimuth * 3600
-                    degrees = CInt(total_seconds \ 3600)
+                    degrees = total_seconds \ 3600
                     total_seconds = (total_seconds - degrees * 3600)
-                    minutes = CInt(total_seconds \ 60)
-                    seconds = CInt(total_seconds - minutes * 60)
+                    minutes = total_seconds \ 60
+                    seconds = total_seconds - minutes * 60
                 Case Is <= 180
                     north_south = "South"
                     east_west = "East"
                     total_seconds = azimuth * 3600
-                    degrees = CInt(total_seconds \ 3600)
+                    degrees = total_seconds \ 3600
                     total_seconds = (total_seconds - degrees * 3600)
-                    minutes = CInt(total_seconds \ 60)
-                    seconds = CInt(total_seconds - minutes * 60)
+                    minutes = total_seconds \ 60
+                    seconds = total_seconds - minutes * 60
                     ' convert to south-north
                     return_value = convert_reciprocal(degrees, minutes, seconds)
                     degrees = Math.Abs(return_value(0))
@@ -90,20 +90,20 @@ Partial Public Class Form1
                     north_south = "South"
                     east_west = "West"
                     total_seconds = azimuth * 3600
-                    degrees = CInt(total_seconds \ 3600)
+                    degrees = total_seconds \ 3600
                     total_seconds = (total_seconds - degrees * 3600)
-                    minutes = CInt(total_seconds \ 60)
-                    seconds = CInt(total_seconds - minutes * 60)
+                    minutes = total_seconds \ 60
+                    seconds = total_seconds - minutes * 60
                     ' convert to south-north
                     degrees = degrees - 180
                 Case Is <= 360
                     north_south = "North"
                     east_west = "West"
                     total_seconds = azimuth * 3600
-                    degrees = CInt(total_seconds \ 3600)
+                    degrees = total_seconds \ 3600
                     total_seconds = (total_seconds - degrees * 3600)
-                    minutes = CInt(total_seconds \ 60)
-                    seconds = CInt(total_seconds - minutes * 60)
+                    minutes = total_seconds \ 60
+                    seconds = total_seconds - minutes * 60
                     ' convert to south-north: the reciprocal is negative here (300 gives -120, 300 30'
                     ' gives -121 + 30'), so 180 less its degrees is 360 minus the azimuth (N 60 W)
                     return_value = convert_reciprocal(degrees, minutes, seconds)
@@ -182,10 +182,10 @@ Partial Public Class Form1
                 ' A zero result, such as N,0,0,0,E, shows nothing.
                 If angleazimuth > 0 Then
                     Dim total_seconds As Integer = angleazimuth * 3600
-                    Dim degrees As Integer = CInt(total_seconds \ 3600)
+                    Dim degrees As Integer = total_seconds \ 3600
                     total_seconds = (total_seconds - degrees * 3600)
-                    Dim minutes As Integer = CInt(total_seconds \ 60)
-                    Dim seconds As Integer = CInt(total_seconds - minutes * 60)
+                    Dim minutes As Integer = total_seconds \ 60
+                    Dim seconds As Integer = total_seconds - minutes * 60
                     Dim str As String
                     ' Seconds are left out of the text when they round to zero.
                     If seconds > 0 Then
@@ -433,7 +433,7 @@ Partial Public Class Form1
         Dim angleradians As Single
         Dim str As String
         Dim inputform As New FormDoubleInput
-        Dim chord As Single
+        Dim centredistance As Single
         Me.TextBoxInfo.Text = ""
 
         inputform.Label1.Text = "Chord:"
@@ -474,21 +474,21 @@ Partial Public Class Form1
                     MessageBox.Show("Chord cannot be longer than 2 x radius.", "Error", MessageBoxButtons.OK)
                     Return
                 End If
-                ' Despite its name, chord here is the distance from the centre to the chord, from
+                ' centredistance is the distance from the centre to the chord, from
                 ' r² = (half chord)² + d².
-                chord = Math.Sqrt(radius * radius - distance * distance)
-                angleradians = Math.Atan(distance / chord)
+                centredistance = Math.Sqrt(radius * radius - distance * distance)
+                angleradians = Math.Atan(distance / centredistance)
                 ' This is half the central angle. For chord 10 and radius 10, d = 8.660 and the
                 ' angle is 30°.
                 angle = CSng(angleradians * 180 / Math.PI)
 
-                Dim oppositeside As Single = radius * 2 * Math.PI
+                Dim circumference As Single = radius * 2 * Math.PI
                 Dim length As String
                 ' Circumference over 360, times the full central angle. The example gives 62.83 /
                 ' 360 × 60 = 10.47.
-                length = oppositeside / 360 * angle * 2
-                str = "Chord: " & CSng(distance * 2) & vbCrLf & _
-                    "Radius: " & CSng(radius) & vbCrLf
+                length = circumference / 360 * angle * 2
+                str = "Chord: " & distance * 2 & vbCrLf & _
+                    "Radius: " & radius & vbCrLf
                 Me.TextBoxInfo.Text = str & "Arc length  = " & length
             End If
         Catch ex As Exception
@@ -605,7 +605,7 @@ Partial Public Class Form1
                     oppositeside = radius * Math.Sin(angleradians) * 2
                 End If
             End If
-            str = "Arc distance: " & CSng(distance) & vbCrLf & "Radius: " & CSng(radius) & vbCrLf
+            str = "Arc distance: " & distance & vbCrLf & "Radius: " & radius & vbCrLf
             Me.TextBoxInfo.Text = str & "Chord  = " & oppositeside
         Catch ex As Exception
         End Try

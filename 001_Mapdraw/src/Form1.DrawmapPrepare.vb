@@ -177,7 +177,7 @@ Partial Public Class Form1
         g = Graphics.FromImage(bmp)
 
         Dim s As String = ""
-        Dim p, c9 As Integer
+        Dim p, maxlabellength As Integer
         a = 0
         ' This is the line height in pixels. Example: a resolution of 300 gives 45.
         Dim linelen = CInt(defaultresolution * 0.15)
@@ -185,7 +185,7 @@ Partial Public Class Form1
             " Before you close the project, make sure that you save the data. The Labels can be saved in File menu (Finalize Map window)."
         ' This is the character length above which a label is wrapped. Example: a resolution of
         ' 300 gives 30 characters.
-        c9 = CInt(defaultresolution / 10)
+        maxlabellength = CInt(defaultresolution / 10)
         If Coursetable = 1 Then
             'all labels
             If nr_paths + 1 > 68 Then
@@ -204,7 +204,7 @@ Partial Public Class Form1
                     s = paths_text(i1)
                 End If
                 If s <> "" Then
-                    If s.Length > c9 Then
+                    If s.Length > maxlabellength Then
                         ' The label breaks at the first space at or after position 16. The rest
                         ' goes on an indented second line, taking two line heights.
                         p = s.IndexOf(" ", 16)
@@ -259,7 +259,7 @@ Partial Public Class Form1
                             s = paths_text(i4)
                         End If
                         If s <> "" Then
-                            If s.Length > c9 Then
+                            If s.Length > maxlabellength Then
                                 b = s.IndexOf(" ", 16)
                                 If b > 0 Then
                                     s = s.Substring(0, b) & vbNewLine & "     " & s.Substring(b + 1)

@@ -504,8 +504,7 @@ Partial Public Class Form1
         Paint_brush = New SolidBrush(Color.Black)
 
         drawingpen = New Pen(Color.Red, 2)
-        Dim ds2 As Drawing2D.DashStyle = Drawing2D.DashStyle.Dot
-        drawingpen.DashStyle = ds2
+        drawingpen.DashStyle = Drawing2D.DashStyle.Dot
 
         MainFont = New System.Drawing.Font(DefaultFontname, DefaultFontsize, DefaultFontstyle)
 

@@ -84,7 +84,7 @@ Partial Public Class Form1
 	Public Sub validateentries()
 		Dim x As Integer
 		Dim errormsg As String
-		Dim solved As Integer
+		Dim rowerror As Integer
 
 		Try
 
@@ -92,8 +92,8 @@ Partial Public Class Form1
 
 			For x = 0 To Math.Max(toprecord, currentrow + VScrollBar1.Value)
 				datavalidated = False
-				solved = validaterow(x, "all")
-				If solved <> 0 Then
+				rowerror = validaterow(x, "all")
+				If rowerror <> 0 Then
 					errormsg &= "Error in Line " & CStr(x + 1) & vbCrLf & errortext & vbCrLf & vbCrLf
 				End If
 			Next
@@ -386,7 +386,7 @@ Partial Public Class Form1
 		PictureBoxHelp2.Image = ImageList3.Images.Item(10)
 	End Sub
 	Public Sub curvedtextinstructions()
-		Dim helpmessage As FormHelp
+		Dim helpform As FormHelp
 		Dim helptext As String
 
 		' Colour table entries 1 and 2 back the \cf1 heading and \cf2 body text used below.
@@ -410,11 +410,11 @@ Partial Public Class Form1
 		' fails.
 		helptext &= "}"
 
-		helpmessage = New FormHelp
-		helpmessage.Text = "Help"
-		helpmessage.TopMost = True
-		helpmessage.RichTextBox1.Rtf = helptext
-		helpmessage.ShowDialog()
+		helpform = New FormHelp
+		helpform.Text = "Help"
+		helpform.TopMost = True
+		helpform.RichTextBox1.Rtf = helptext
+		helpform.ShowDialog()
 	End Sub
 	Private Sub ButtonValidate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonValidate.Click
 		validateentries()
@@ -620,7 +620,7 @@ Partial Public Class Form1
 		Dim warning As String
 		Dim ex As Exception
 
-		Dim image2 As String
+		Dim imagefile As String
 		Dim image3 As Bitmap
 
 		' Opening an image is refused once toprecord is above 0, that is, when more than one
@@ -647,15 +647,15 @@ Partial Public Class Form1
 		End Try
 
 		If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-			image2 = OpenFileDialog1.FileName
+			imagefile = OpenFileDialog1.FileName
 
 			' if extension is pdf, let's check on it
 
-			If Path.GetExtension(image2.ToLower) = ".pdf" Then
+			If Path.GetExtension(imagefile.ToLower) = ".pdf" Then
 				' A chosen PDF is swapped for a PNG saved beside it under the full name. For
 				' example, "map.pdf" is looked up as "map.pdf.png".
-				image2 &= ".png"
-				If File.Exists(image2) = False Then
+				imagefile &= ".png"
+				If File.Exists(imagefile) = False Then
 					MessageBox.Show("PDF files cannot be opened in Mapdraw.  Map images should be saved in PNG, TIF or BMP formats only.", "Open image", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 					Exit Sub
 				End If
@@ -663,7 +663,7 @@ Partial Public Class Form1
 
 			' process image file
 			Try
-				image3 = New Bitmap(image2)
+				image3 = New Bitmap(imagefile)
 
 				If Not bmp Is Nothing Then
 					' The previous bitmap is disposed before bmp is replaced, so each load does
@@ -704,7 +704,7 @@ Partial Public Class Form1
 
 
 				' The folder is remembered only after an image opened without error.
-				initdirimage = Path.GetDirectoryName(image2)
+				initdirimage = Path.GetDirectoryName(imagefile)
 
 			Catch ex
 				MessageBox.Show("Error opening file. " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Hand)

@@ -37,7 +37,7 @@ Partial Public Class Form1
 
     Sub clearall()
         Dim str As String
-        Dim r, c, lastrecord As Integer
+        Dim r, c, column As Integer
         Dim ua As Color
         Try
             ' Confirms only at four or more rows, with No as the default button.
@@ -71,13 +71,13 @@ Partial Public Class Form1
             ' This must run before last_r is reset to -1 below. Columns 6 to 8 get clr1b and the
             ' rest get clr1a.
             If last_r > -1 Then
-                For lastrecord = 0 To nr_columns
-                    If lastrecord = 6 Or lastrecord = 7 Or lastrecord = 8 Then
-                        f(lastrecord, last_r).BackColor = clr1b
+                For column = 0 To nr_columns
+                    If column = 6 Or column = 7 Or column = 8 Then
+                        f(column, last_r).BackColor = clr1b
                     Else
-                        f(lastrecord, last_r).BackColor = clr1a
+                        f(column, last_r).BackColor = clr1a
                     End If
-                Next lastrecord
+                Next column
             End If
 
             TextBoxDescription.Text = ""
@@ -88,7 +88,7 @@ Partial Public Class Form1
             toprecord = -1
             VScrollBar1.Value = 0
             maxscroll = 50
-            VScrollBar1.Maximum = 50
+            VScrollBar1.Maximum = maxscroll
             ButtonRedraw.Enabled = False
             frmMain.PictureBoxHelp.Refresh()
             defaultfilenamedata = ""
@@ -157,7 +157,7 @@ Partial Public Class Form1
             Dim X_new As Single ' current position 
             Dim Y_new As Single
             Dim area_seg As Single ' current area segment
-            angleterm = angle / 180 * 3.141592653589793
+            angleterm = angle / 180 * Math.PI
             X_new = System.Math.Cos(angleterm) * distance
             Y_new = System.Math.Sin(angleterm) * distance
             ' cum_x, cum_y and cum_area_line carry across calls, so they must be zeroed before the
@@ -188,9 +188,9 @@ Partial Public Class Form1
             ' Subtracting it from the sector leaves the circular segment. Example: radius 100,
             ' chord 100 and arc 104.72 give sector 5236 minus triangle 4330, about 906.
             h = (chord / 2) * (h2 / 2)
-            cir_circumference = radius * 2 * 3.141592653589793
+            cir_circumference = radius * 2 * Math.PI
             ' The sector area reduces to radius / 2 * arcdistance.
-            arcareastr = CStr(((((radius * radius) * 3.141592653589793) / cir_circumference) * arcdistance))
+            arcareastr = CStr(((((radius * radius) * Math.PI) / cir_circumference) * arcdistance))
             arc_area = CDbl(arcareastr) - 2 * (h)
             ' A radius above 60 times the chord is treated as nearly straight: the area becomes 0
             ' and the user is warned. The function also returns 0 after a caught exception,

@@ -9,9 +9,9 @@ Public Class FormCurvedText
         Dim bounds As RectangleF = mPaths(currentitem).GetBounds()
         Dim left As Integer = CInt(bounds.X)
         Dim top As Integer = CInt(bounds.Y)
-        Dim dia As Integer = CInt(mArray(currentitem, 4))
+        Dim transparency As Integer = CInt(mArray(currentitem, 4))
         Dim xyshift As New Point(0, 0)
-        completecurvedtext(left, top, dia, xyshift)
+        completecurvedtext(left, top, transparency, xyshift)
         frmcurved.Close()
     End Sub
 

@@ -185,8 +185,8 @@ Partial Public Class FormImage
 
         Me.Cursor = Cursors.Default
         operationtype = ""
-        Dim frmD As New FormRedo
-        frmD.ShowDialog()
+        Dim frmRedo As New FormRedo
+        frmRedo.ShowDialog()
     End Sub
 
     Private Sub LabelToolTip_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LabelToolTip.Click
@@ -239,7 +239,7 @@ Partial Public Class FormImage
     ''' path is a placeholder that only fixes where the image first appears.
     ''' </summary>
     Private Sub FromClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FromClipboardToolStripMenuItem.Click
-        Dim rectF1 As Rectangle
+        Dim imagerect As Rectangle
         Dim ax As Int32, bmpcolordepth As Int32, ax1 As Int32, ay As Int32
 
         operationtype = ""
@@ -275,9 +275,9 @@ Partial Public Class FormImage
 
                 ' Drawn size is pixels / dpi * 100 at (100, 50). For a 500x300 image, ax1 = 62
                 ' after rounding, so the rectangle is about 806x483.
-                rectF1 = New Rectangle(ax, ay, CType(mImage(mCount).Width / ax1 * 100, Int32), CType(mImage(mCount).Height / ax1 * 100, Int32))
+                imagerect = New Rectangle(ax, ay, CType(mImage(mCount).Width / ax1 * 100, Int32), CType(mImage(mCount).Height / ax1 * 100, Int32))
                 mPaths(mCount) = New System.Drawing.Drawing2D.GraphicsPath
-                mPaths(mCount).AddRectangle(rectF1)
+                mPaths(mCount).AddRectangle(imagerect)
 
                 mOptions(mCount) = "image"
                 mImagebackup(mCount) = Nothing

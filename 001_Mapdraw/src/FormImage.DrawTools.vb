@@ -176,12 +176,12 @@ Partial Public Class FormImage
         ftmp = New Mapdraw.FormHelp
         ftmp.Text = "Help"
         ftmp.RichTextBox1.Rtf = hrtf
-        Dim reduceinches As Integer
-        reduceinches = 200
+        Dim reducewidth As Integer
+        reducewidth = 200
         ' Form, panel and text box are narrowed by the same 200 pixels so they stay aligned.
-        ftmp.Width = ftmp.Width - reduceinches
-        ftmp.Panel1.Width = ftmp.Panel1.Width - reduceinches
-        ftmp.RichTextBox1.Width = ftmp.RichTextBox1.Width - reduceinches
+        ftmp.Width = ftmp.Width - reducewidth
+        ftmp.Panel1.Width = ftmp.Panel1.Width - reducewidth
+        ftmp.RichTextBox1.Width = ftmp.RichTextBox1.Width - reducewidth
         ftmp.ShowDialog()
     End Sub
 
@@ -300,13 +300,13 @@ Partial Public Class FormImage
                     ElseIf mArray(currentitem, 3) = 2 Then 'rounded rectangle
                         PanelResize.Left = PanelResize.Left + (e.X - startpoint.X)
                         PanelResize.Top = PanelResize.Top + (e.Y - startpoint.Y)
-                        Dim origpnt1, origpnt2, topsecond, ptmp3 As PointF
+                        Dim origpnt1, origpnt2, topright, bottomleft As PointF
 
                         origpnt1 = New PointF((dragrect.X - PictureBox1.Left) * ratiox, (dragrect.Y - PictureBox1.Top) * ratioy)
-                        topsecond = New PointF((PanelResize.Left - PictureBox1.Left) * ratiox, origpnt1.Y)
+                        topright = New PointF((PanelResize.Left - PictureBox1.Left) * ratiox, origpnt1.Y)
 
                         origpnt2 = New PointF((PanelResize.Left - PictureBox1.Left) * ratiox, (PanelResize.Top - PictureBox1.Top) * ratioy)
-                        ptmp3 = New PointF(origpnt1.X, (PanelResize.Top - PictureBox1.Top) * ratioy)
+                        bottomleft = New PointF(origpnt1.X, (PanelResize.Top - PictureBox1.Top) * ratioy)
 
                         Dim radius As Integer
                         ' The corner arc box is 20 screen pixels in image units; with ratiox 1.5
@@ -315,12 +315,12 @@ Partial Public Class FormImage
 
                         ' Each side must be at least one arc box long, or the corner arcs would
                         ' overlap.
-                        If topsecond.X - origpnt1.X < radius * 1 Or ptmp3.Y - topsecond.Y < radius * 1 Then
+                        If topright.X - origpnt1.X < radius * 1 Or bottomleft.Y - topright.Y < radius * 1 Then
                             frmImage.PanelResize.Visible = False
                             Exit Sub
                         End If
 
-                        If topsecond.X - origpnt1.X < radius * 2 And ptmp3.Y - topsecond.Y < radius * 2 Then
+                        If topright.X - origpnt1.X < radius * 2 And bottomleft.Y - topright.Y < radius * 2 Then
                             frmImage.PanelResize.Visible = False
                             Exit Sub
                         End If
@@ -332,9 +332,9 @@ Partial Public Class FormImage
                         ' bottom-right (0) and bottom-left (90); GraphicsPath joins them with
                         ' straight edges and CloseFigure adds the left side.
                         mPaths(currentitem).AddArc(New Rectangle(CInt(origpnt1.X), CInt(origpnt1.Y), radius, radius), 180, 90)
-                        mPaths(currentitem).AddArc(New Rectangle(CInt(topsecond.X - radius), CInt(topsecond.Y), radius, radius), 270, 90)
+                        mPaths(currentitem).AddArc(New Rectangle(CInt(topright.X - radius), CInt(topright.Y), radius, radius), 270, 90)
                         mPaths(currentitem).AddArc(New Rectangle(CInt(origpnt2.X - radius), CInt(origpnt2.Y - radius), radius, radius), 0, 90)
-                        mPaths(currentitem).AddArc(New Rectangle(CInt(ptmp3.X), CInt(ptmp3.Y - radius), radius, radius), 90, 90)
+                        mPaths(currentitem).AddArc(New Rectangle(CInt(bottomleft.X), CInt(bottomleft.Y - radius), radius, radius), 90, 90)
                         mPaths(currentitem).CloseFigure()
 
                         Application.DoEvents()

@@ -117,13 +117,13 @@ Partial Public Class FormImage
             Dim objFont As New Font("Segoe UI", fontsize)
             Dim bounds As SizeF = objGraphics.MeasureString(txt, objFont)
             Dim liney As Integer = frmImage.PictureBoxHelp.Height - bounds.Height
-            Dim Transparent1 As New SolidBrush(Color.FromArgb(255, 12, 95, 161))
-            Dim Transparent3 As New SolidBrush(Color.FromArgb(255, 128, 128, 128))
+            Dim bluebrush As New SolidBrush(Color.FromArgb(255, 12, 95, 161))
+            Dim graybrush As New SolidBrush(Color.FromArgb(255, 128, 128, 128))
             Select Case clr
                 Case 0
-                    objGraphics.FillRectangle(Transparent1, New Rectangle(4, liney, bounds.Width, bounds.Height))
+                    objGraphics.FillRectangle(bluebrush, New Rectangle(4, liney, bounds.Width, bounds.Height))
                 Case 1
-                    objGraphics.FillRectangle(Transparent3, New Rectangle(4, liney, bounds.Width, bounds.Height))
+                    objGraphics.FillRectangle(graybrush, New Rectangle(4, liney, bounds.Width, bounds.Height))
             End Select
             objGraphics.DrawString(txt, objFont, Brushes.White, New Point(4, liney))
             objGraphics.Dispose()
@@ -229,8 +229,8 @@ Partial Public Class FormImage
                 End If
             Loop
             If File.Exists(filename1) Then
-                Dim newname As String = filename1 & " file already exists.  OK to overwrite the file?  Action cannot be undone."
-                If MessageBox.Show(newname, "Overwrite file?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
+                Dim msg As String = filename1 & " file already exists.  OK to overwrite the file?  Action cannot be undone."
+                If MessageBox.Show(msg, "Overwrite file?", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
             End If
@@ -372,17 +372,17 @@ Partial Public Class FormImage
                                     lbltext = ""
                                 End If
                             End If
-                            Dim bearing As Single
+                            Dim arcoffset As Single
                             If (curves(i, 1) = 1 And initialrotation >= 0) Or (curves(i, 1) = 2 And initialrotation < 0) Then
                                 Dim rad As Single = temp(i, 7) * scaleratio
-                                Dim label As Single = curves(i, 0) * scaleratio / 2 'height/2 
-                                bearing = rad - Sqrt(rad * rad - label * label)
+                                Dim halfchord As Single = curves(i, 0) * scaleratio / 2 'height/2 
+                                arcoffset = rad - Sqrt(rad * rad - halfchord * halfchord)
                                 If temp(i, 6) > 0 Then  'use arc radius instead of diameter
-                                    label = temp(i, 6) * scaleratio / 2
-                                    bearing = rad - Sqrt(rad * rad - label * label)
+                                    halfchord = temp(i, 6) * scaleratio / 2
+                                    arcoffset = rad - Sqrt(rad * rad - halfchord * halfchord)
                                 End If
                             Else
-                                bearing = 0
+                                arcoffset = 0
                             End If
 
 
@@ -430,30 +430,30 @@ Partial Public Class FormImage
                                         If paths_opposite(i) = False Then
                                             If initialrotation > 0 Or initialrotation < -360 Then 'normally text label in drawn on right (clockwise outside) of line.
                                                 If linex < 0 Then
-                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - bearing, drawFormat)
+                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - arcoffset, drawFormat)
                                                 Else
-                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + bearing, drawFormat)
+                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + arcoffset, drawFormat)
                                                 End If
                                             Else 'counterclockwise circle
                                                 If linex < 0 Then
-                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + bearing, drawFormat)
+                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + arcoffset, drawFormat)
                                                 Else
-                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - bearing, drawFormat)
+                                                    g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - arcoffset, drawFormat)
                                                 End If
                                             End If
                                         Else 'label is drawn on opposite (counterclockwise inside) of line
                                             If paths_opposite(i) = True Then
                                                 If initialrotation > 0 Or initialrotation < -360 Then
                                                     If linex < 0 Then
-                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + bearing, drawFormat)
+                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + arcoffset, drawFormat)
                                                     Else
-                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - bearing, drawFormat)
+                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - arcoffset, drawFormat)
                                                     End If
                                                 Else  'counterclock
                                                     If linex < 0 Then
-                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - bearing, drawFormat)
+                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, -textheight - arcoffset, drawFormat)
                                                     Else
-                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + bearing, drawFormat)
+                                                        g.DrawString(lbltext, CustomFont3, New SolidBrush(thiscolor), 0, 5 + arcoffset, drawFormat)
                                                     End If
                                                 End If
                                             End If

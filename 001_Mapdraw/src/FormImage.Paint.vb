@@ -424,21 +424,21 @@ Partial Public Class FormImage
                                 'bow inward or outward
 
                                 Dim distance As Integer
-                                Dim cosX As Single
+                                Dim chordangle As Single
                                 distance = Sqrt((endPoint.X - startPoint.X) * (endPoint.X - startPoint.X) + (endPoint.Y - startPoint.Y) * (endPoint.Y - startPoint.Y))
-                                cosX = Acos((endPoint.X - startPoint.X) / distance) * 180 / Math.PI
-                                ' The test is written as Not (cosX >= 0.1) so that NaN also lands
+                                chordangle = Acos((endPoint.X - startPoint.X) / distance) * 180 / Math.PI
+                                ' The test is written as Not (chordangle >= 0.1) so that NaN also lands
                                 ' here. When the endpoints coincide, distance rounds to 0, the
                                 ' Acos argument is NaN, and the angle is forced to 0.1 degrees
                                 ' instead of carrying NaN into the arc.
-                                If Not (cosX >= 0.1) Then
-                                    cosX = 0.1
+                                If Not (chordangle >= 0.1) Then
+                                    chordangle = 0.1
                                 End If
                                 ' Acos only returns 0 to 180 degrees. When the chord points up the
                                 ' screen (negative Y), the angle is mirrored into 180 to 360 so
                                 ' the full direction is kept.
                                 If (endPoint.Y - startPoint.Y) < 0 Then
-                                    cosX = 360 - cosX
+                                    chordangle = 360 - chordangle
                                 End If
 
                                 ' size is the radius of the circle that passes through both
@@ -456,7 +456,7 @@ Partial Public Class FormImage
                                 ' This start angle puts the middle of the sweep at the chord angle
                                 ' plus 270. The arc is then centred on the perpendicular to the
                                 ' chord.
-                                Dim InitAngle As Single = cosX + 270 - (degree / 2)
+                                Dim InitAngle As Single = chordangle + 270 - (degree / 2)
 
                                 Dim gPath_arc As New GraphicsPath
                                 gPath_arc.AddArc(New Rectangle(startPoint.X, startPoint.Y, radius, radius), InitAngle, degree)
@@ -683,18 +683,18 @@ Partial Public Class FormImage
                         End Select
                         If swap Then
                             Paint_brush.Color = mColors(index)
-                            Dim degree As New StringFormat
+                            Dim alignformat As New StringFormat
                             If mArray(index, 16) = 2 Then
-                                degree.Alignment = StringAlignment.Far
+                                alignformat.Alignment = StringAlignment.Far
                             ElseIf mArray(index, 16) = 1 Then
-                                degree.Alignment = StringAlignment.Center
+                                alignformat.Alignment = StringAlignment.Center
                             Else
-                                degree.Alignment = StringAlignment.Near
+                                alignformat.Alignment = StringAlignment.Near
                             End If
                             ' With a point origin, Near starts the text at the anchor, Center
                             ' centres it there and Far ends it there. The altrect offsets above
                             ' shift the hit box to match.
-                            e.Graphics.DrawString(mText(index), mFonts(index), Paint_brush, path_bounds.X, path_bounds.Y, degree)
+                            e.Graphics.DrawString(mText(index), mFonts(index), Paint_brush, path_bounds.X, path_bounds.Y, alignformat)
                             If mArray(index, 16) = 0 Then
                                 If mArray(index, 2) > 0 Then
                                     mRegions(index) = New Region(altrect)

@@ -417,14 +417,14 @@ Partial Public Class FormImage
                         If mArray(i, 13) <> 0 Then
                             'cord around path
                             Dim corder As Integer = mArray(i, 13)
-                            Dim posCord As Boolean = False
-                            If corder < 0 Then posCord = True
+                            Dim reversed As Boolean = False
+                            If corder < 0 Then reversed = True
                             ' Integer, so the scaled bulge is rounded.
                             corder = Math.Abs(corder) * ratiox
 
                             Dim a1 As PointF
                             Dim a2 As PointF
-                            If posCord = False Then
+                            If reversed = False Then
                                 a1 = mPaths(i).PathPoints(0)
                                 a2 = mPaths(i).GetLastPoint()
                             Else

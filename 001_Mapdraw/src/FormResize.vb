@@ -53,9 +53,9 @@ Public Class FormResize
                 ModuleMarkup.mPaths(ModuleMarkup.currentitem).AddRectangle(rectf)
             ElseIf ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "outline" And ModuleMarkup.mArray(ModuleMarkup.currentitem, 3) = 3 Then
                 ' Outlines of type 3 get twice the step.
-                movemarkups(ModuleMarkup.currentitem, 0, stp * 2)
+                resizemarkup(ModuleMarkup.currentitem, 0, stp * 2)
             Else
-                movemarkups(ModuleMarkup.currentitem, 0, stp)
+                resizemarkup(ModuleMarkup.currentitem, 0, stp)
             End If
             ModuleMain.frmImage.PictureBox1.Refresh()
         Catch ex As Exception
@@ -68,9 +68,9 @@ Public Class FormResize
         op = ""
         If Control.ModifierKeys = Keys.Control Then stp = ModuleMarkup.bmp.HorizontalResolution / 100 Else stp = ModuleMarkup.bmp.HorizontalResolution / 25
         If ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "outline" And ModuleMarkup.mArray(ModuleMarkup.currentitem, 3) = 3 Then
-            movemarkups(ModuleMarkup.currentitem, -stp * 2, 0)
+            resizemarkup(ModuleMarkup.currentitem, -stp * 2, 0)
         Else
-            movemarkups(ModuleMarkup.currentitem, -stp, 0)
+            resizemarkup(ModuleMarkup.currentitem, -stp, 0)
             ModuleMain.frmImage.PictureBox1.Refresh()
         End If
     End Sub
@@ -95,10 +95,10 @@ Public Class FormResize
             ModuleMarkup.mPaths(ModuleMarkup.currentitem).AddRectangle(rectf)
             ModuleMain.frmImage.PictureBox1.Refresh()
         ElseIf ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "outline" And ModuleMarkup.mArray(ModuleMarkup.currentitem, 3) = 3 Then
-            movemarkups(ModuleMarkup.currentitem, 0, -stp * 2)
+            resizemarkup(ModuleMarkup.currentitem, 0, -stp * 2)
             ModuleMain.frmImage.PictureBox1.Refresh()
         Else
-            movemarkups(ModuleMarkup.currentitem, 0, -stp)
+            resizemarkup(ModuleMarkup.currentitem, 0, -stp)
             ModuleMain.frmImage.PictureBox1.Refresh()
         End If
     End Sub
@@ -106,9 +106,9 @@ Public Class FormResize
         op = ""
         If Control.ModifierKeys = Keys.Control Then stp = ModuleMarkup.bmp.HorizontalResolution / 100 Else stp = ModuleMarkup.bmp.HorizontalResolution / 25
         If ModuleMarkup.mOptions(ModuleMarkup.currentitem) = "outline" And ModuleMarkup.mArray(ModuleMarkup.currentitem, 3) = 3 Then
-            movemarkups(ModuleMarkup.currentitem, stp * 2, 0)
+            resizemarkup(ModuleMarkup.currentitem, stp * 2, 0)
         Else
-            movemarkups(ModuleMarkup.currentitem, stp, 0)
+            resizemarkup(ModuleMarkup.currentitem, stp, 0)
             ModuleMain.frmImage.PictureBox1.Refresh()
         End If
     End Sub
@@ -706,11 +706,11 @@ Public Class FormResize
     End Sub
 
     ''' <summary>
-    ''' movemarkups resizes rather than moves. It keeps the top-left corner of the current bounds,
+    ''' Resizes markup item it: it keeps the top-left corner of the current bounds,
     ''' adds w to the width and h to the height, and rebuilds the path from scratch. Images ignore h
     ''' and keep their own aspect ratio, so 200 x 100 with w = 4 becomes 204 x 102.
     ''' </summary>
-    Sub movemarkups(ByVal it As Integer, ByVal w As Integer, ByVal h As Integer)
+    Sub resizemarkup(ByVal it As Integer, ByVal w As Integer, ByVal h As Integer)
         Try
             ModuleMain.frmImage.PanelResize.Visible = False
             Dim rectf As RectangleF = ModuleMarkup.mPaths(it).GetBounds

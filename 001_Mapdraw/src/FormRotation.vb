@@ -224,7 +224,7 @@ Public Class FormRotation
     ''' Preset buttons set the angle, reset column 12 to 0 for curved text, redraw and close the
     ''' dialog.
     ''' </summary>
-    Private Sub ButtonRotate90_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button90.Click
+    Private Sub Button90_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button90.Click
         Try
             If mOptions(currentitem) = "curved text" Then
                 TextBox1.Text = 90

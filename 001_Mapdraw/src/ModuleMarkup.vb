@@ -99,14 +99,14 @@ Module ModuleMarkup
             Dim backcolor As Color
             Dim counterclockwise As Boolean
             Dim avglettersize As Single
-            Dim txtheight As Single
+            Dim degreesperletter As Single
             Dim diameter As Single
             Dim angle As Single
             Dim fnt As Font
             Dim stl As FontStyle
             Dim ftfam As String
             Dim gpt As Graphics
-            Dim moment As Single
+            Dim fontsize As Single
             Dim letter_distance As Single
             Dim totall As Single
             Dim sns As SizeF
@@ -120,7 +120,7 @@ Module ModuleMarkup
             Dim clr As Color
             Dim rectsrc As Rectangle
             Dim destRect As Rectangle
-            Dim increment As Integer
+            Dim dpi As Integer
             Dim angl As Single
             Dim bmpt As Bitmap
             Dim i As Integer
@@ -161,21 +161,21 @@ Module ModuleMarkup
 
             ' Everything is sized in pixels of the base bitmap. At 300 dpi a diameter of 3 becomes
             ' 900 px, and the work bitmap is 1080 px square (1.2 times).
-            increment = CInt(bmp.HorizontalResolution)
-            diameter *= increment
+            dpi = CInt(bmp.HorizontalResolution)
+            diameter *= dpi
             ftfam = frmcurved.Textbox1.Font.Name
 
             If frmcurved.Textbox1.Font.Style = FontStyle.Bold Then stl = FontStyle.Bold Else stl = FontStyle.Regular
-            moment = frmcurved.Textbox1.Font.Size
+            fontsize = frmcurved.Textbox1.Font.Size
 
             ' The font is drawn at twice the dpi-scaled size: 12 pt at 300 dpi gives 72. The
             ' SetResolution call at the end doubles the dpi to compensate.
-            moment = moment * increment / 100 * 2
+            fontsize = fontsize * dpi / 100 * 2
 
-            fnt = New Font(ftfam, moment, stl)
+            fnt = New Font(ftfam, fontsize, stl)
             ' Grid step for the crop scans, 5 px per 100 dpi (15 px at 300 dpi); the crop margins
             ' are whole multiples of it.
-            resolution_increment = CInt(5 * increment / 100)
+            resolution_increment = CInt(5 * dpi / 100)
             ''Create bitmap with current textbox parameters
             bmpcurvedtext = New Bitmap(CInt(diameter * 1.2), CInt(diameter * 1.2), PixelFormat.Format24bppRgb)
 
@@ -192,7 +192,7 @@ Module ModuleMarkup
                 'Count real letters size (Monotypes cannot measure real letters, so they are built on a max size not fitting the shape of the letters
                 sns = gpt.MeasureString(s, fnt)
                 Dim auxstringLength As Integer = s.Length
-                Dim moment2 As Single = 0
+                Dim textwidth As Single = 0
                 stletter = gpt.MeasureString("5", fnt)
                 charwidth = stletter.Width
                 '-------
@@ -200,27 +200,27 @@ Module ModuleMarkup
                 For k As Integer = 0 To auxstringLength - 1
                     st = s.Substring(k, 1)
                     stletter = gpt.MeasureString(st, fnt)
-                    moment2 += stletter.Width
+                    textwidth += stletter.Width
                 Next
                 ' Average letter width as a fraction of the width of "5"; 0.8 means letters are on
                 ' average 80% as wide. This divides by the text length, so the text must not be
                 ' empty, which completecurvedtext checks first.
-                letter_distance = moment2 / (auxstringLength * charwidth)
+                letter_distance = textwidth / (auxstringLength * charwidth)
 
-                txtheight = 0
+                degreesperletter = 0
 
                 If Not counterclockwise Then 'CLOCKWISE
                     letter_spacing_ratio = 1.4F
                     ' Degrees of arc taken by a letter of average width, shrinking as the diameter
-                    ' grows. Example: moment 72, diameter 900 and ratio 1 give 72 / (900 / 168) *
+                    ' grows. Example: fontsize 72, diameter 900 and ratio 1 give 72 / (900 / 168) *
                     ' 0.65, about 8.7 degrees.
-                    txtheight = CSng(moment / (diameter / 168) * letter_distance * 0.65)
+                    degreesperletter = CSng(fontsize / (diameter / 168) * letter_distance * 0.65)
                 Else                  'COUNTERCLOCKWISE
                     letter_spacing_ratio = 1.55F
-                    txtheight = CSng(moment / (diameter / 168) * letter_distance * 0.71)
+                    degreesperletter = CSng(fontsize / (diameter / 168) * letter_distance * 0.71)
                 End If
 
-                avglettersize = moment2 / auxstringLength
+                avglettersize = textwidth / auxstringLength
 
                 totall = 0
                 i = 0
@@ -243,7 +243,7 @@ Module ModuleMarkup
                     ' take more arc.
                     gpt.TranslateTransform(stletter.Width / letter_spacing_ratio, 0)
 
-                    curvaturepoint = (txtheight * stletter.Width) / avglettersize
+                    curvaturepoint = (degreesperletter * stletter.Width) / avglettersize
                     totall += curvaturepoint   'Degrees of arc
 
                     ' Stops before the arc would close on itself. Letters past roughly a full
@@ -354,7 +354,7 @@ Module ModuleMarkup
 
                 ' Doubles the dpi to offset the doubled font size. A 600 px wide result at 600 dpi
                 ' then covers 300 px on a 300 dpi base, as computed in completecurvedtext.
-                bmpcurvedtext.SetResolution(CInt(increment * 2), CInt(increment * 2))
+                bmpcurvedtext.SetResolution(dpi * 2, dpi * 2)
 
                 Return True
 
@@ -372,8 +372,8 @@ Module ModuleMarkup
         Dim origpointsPoints(3) As Point
         Dim bm As Bitmap
         Dim grp As Graphics
-        Dim cDegreesDelta As Single
-        Dim liniInd As Long
+        Dim rotationradians As Single
+        Dim cornerindex As Long
         Dim sinAlpha_D As Single
         Dim cosAlpha_D As Single
         Dim x0 As Single
@@ -394,38 +394,38 @@ Module ModuleMarkup
 
             'go to a coordinate system that has the axis origin in the center of the shape
             'and axis orientation will be dispaced to make all point x,y points into 0 or positive
-            For liniInd = 0 To 3
-                origpointsPoints(liniInd).X = CInt(origpointsPoints(liniInd).X - w / 2)
-                origpointsPoints(liniInd).Y = CInt(origpointsPoints(liniInd).Y - h / 2)
+            For cornerindex = 0 To 3
+                origpointsPoints(cornerindex).X = CInt(origpointsPoints(cornerindex).X - w / 2)
+                origpointsPoints(cornerindex).Y = CInt(origpointsPoints(cornerindex).Y - h / 2)
             Next
 
-            cDegreesDelta = (rotation * Math.PI / 180)
+            rotationradians = (rotation * Math.PI / 180)
 
             'Rotation
-            sinAlpha_D = CSng(Math.Sin(cDegreesDelta))
-            cosAlpha_D = CSng(Math.Cos(cDegreesDelta))
+            sinAlpha_D = CSng(Math.Sin(rotationradians))
+            cosAlpha_D = CSng(Math.Cos(rotationradians))
 
             'rotate original points
-            For liniInd = 0 To 3
-                x0 = origpointsPoints(liniInd).X
-                y0 = origpointsPoints(liniInd).Y
+            For cornerindex = 0 To 3
+                x0 = origpointsPoints(cornerindex).X
+                y0 = origpointsPoints(cornerindex).Y
                 ' With screen y pointing down, a positive angle turns points counterclockwise: at
                 ' 90 degrees (1, 0) goes to (0, -1).
-                origpointsPoints(liniInd).X = CInt(x0 * cosAlpha_D + y0 * sinAlpha_D)
-                origpointsPoints(liniInd).Y = CInt(-x0 * sinAlpha_D + y0 * cosAlpha_D)
+                origpointsPoints(cornerindex).X = CInt(x0 * cosAlpha_D + y0 * sinAlpha_D)
+                origpointsPoints(cornerindex).Y = CInt(-x0 * sinAlpha_D + y0 * cosAlpha_D)
             Next
 
             ' Make all vertices have positive coordinates
             x = origpointsPoints(0).X
             y = origpointsPoints(0).Y
 
-            For liniInd = 1 To 3
-                If x > origpointsPoints(liniInd).X Then x = origpointsPoints(liniInd).X
-                If y > origpointsPoints(liniInd).Y Then y = origpointsPoints(liniInd).Y
+            For cornerindex = 1 To 3
+                If x > origpointsPoints(cornerindex).X Then x = origpointsPoints(cornerindex).X
+                If y > origpointsPoints(cornerindex).Y Then y = origpointsPoints(cornerindex).Y
             Next
-            For liniInd = 0 To 3
-                origpointsPoints(liniInd).X = CInt(origpointsPoints(liniInd).X - x)
-                origpointsPoints(liniInd).Y = CInt(origpointsPoints(liniInd).Y - y)
+            For cornerindex = 0 To 3
+                origpointsPoints(cornerindex).X = CInt(origpointsPoints(cornerindex).X - x)
+                origpointsPoints(cornerindex).Y = CInt(origpointsPoints(cornerindex).Y - y)
             Next
 
             ' The corners are symmetric about the centre, so each size is twice the most negative
@@ -547,11 +547,11 @@ Module ModuleMarkup
     ''' four or more show a warning and return 0.
     ''' </summary>
     Public Function mHit(ByVal ex As Integer, ByVal ey As Integer) As Integer
-        Dim mControl As Integer
+        Dim hitslot As Integer
         Dim mItemcount As Integer
         Try
             mItemcount = 1
-            mControl = 1
+            hitslot = 1
             ' Clears the hit list to zeros. Index 0 is unused, so at most 9 hits fit; later ones
             ' raise inside the inner Try and are dropped.
             ReDim markuphits(9)
@@ -562,8 +562,8 @@ Module ModuleMarkup
                         ' Items without a region throw here; the exception is caught and the item
                         ' is skipped.
                         If mRegions(mItemcount).IsVisible(ex, ey) Then
-                            markuphits(mControl) = mItemcount
-                            mControl += 1
+                            markuphits(hitslot) = mItemcount
+                            hitslot += 1
 
                         End If
 
@@ -703,7 +703,7 @@ Module ModuleMarkup
     ''' when there are no items or the user answers No.
     ''' </summary>
     Public Sub deletecurrentitem(ByVal it As Integer, ByVal warning As Boolean)
-        Dim cnt As String
+        Dim msg As String
         Dim userselection As DialogResult
         Try
 
@@ -711,11 +711,11 @@ Module ModuleMarkup
 
             If warning = True Then
                 If it = mCount Then
-                    cnt = "OK to permanently remove the last inserted object?"
+                    msg = "OK to permanently remove the last inserted object?"
                 Else
-                    cnt = "OK to permanently remove the current object?"
+                    msg = "OK to permanently remove the current object?"
                 End If
-                userselection = MessageBox.Show(cnt, "Delete current item", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                userselection = MessageBox.Show(msg, "Delete current item", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If userselection = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
@@ -748,7 +748,7 @@ Module ModuleMarkup
     ''' within 10 px of startpoint on both axes, so 0 never stands for a real direction.
     ''' </summary>
     Public Function calculateangle(ByVal ex As Integer, ByVal ey As Integer) As Single
-        Dim dbRadians As Single
+        Dim hypotenuse As Single
         Dim dbDegrees As Single
         Dim px As Single
         Dim py As Single
@@ -765,24 +765,24 @@ Module ModuleMarkup
 
                 If (ex - startpoint.X) > 0 Then
                     If (ey - startpoint.Y) > 0 Then
-                        dbRadians = CSng(Sqrt(px * px + py * py))
-                        dbDegrees = CSng(Acos(px / dbRadians) * 180 / PI)
+                        hypotenuse = CSng(Sqrt(px * px + py * py))
+                        dbDegrees = CSng(Acos(px / hypotenuse) * 180 / PI)
                         dbDegrees = 90 + dbDegrees
                     Else
-                        dbRadians = CSng(Sqrt(px * px + py * py))
-                        dbDegrees = CSng(Acos(px / dbRadians) * 180 / PI)
+                        hypotenuse = CSng(Sqrt(px * px + py * py))
+                        dbDegrees = CSng(Acos(px / hypotenuse) * 180 / PI)
                         dbDegrees = 90 - dbDegrees
                     End If
                 Else
                     If (ey - startpoint.Y) > 0 Then
-                        dbRadians = CSng(Sqrt(px * px + py * py))
+                        hypotenuse = CSng(Sqrt(px * px + py * py))
                         ' This quadrant measures from the y axis. Straight down gives acos(1) = 0,
                         ' so 180; an offset of (-1, 1) gives 225.
-                        dbDegrees = CSng(Acos(py / dbRadians) * 180 / PI)
+                        dbDegrees = CSng(Acos(py / hypotenuse) * 180 / PI)
                         dbDegrees = 180 + dbDegrees
                     Else
-                        dbRadians = CSng(Sqrt(px * px + py * py))
-                        dbDegrees = CSng(Acos(px / dbRadians) * 180 / PI)
+                        hypotenuse = CSng(Sqrt(px * px + py * py))
+                        dbDegrees = CSng(Acos(px / hypotenuse) * 180 / PI)
                         dbDegrees = 450 - dbDegrees
                     End If
                 End If
