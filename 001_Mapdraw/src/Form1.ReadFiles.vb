@@ -63,7 +63,7 @@ Partial Public Class Form1
             ' f is indexed (column, row), so r walks columns 0 to nr_columns and c walks the 10
             ' visible rows.
             For r = 0 To nr_columns
-                For c = 0 To 9
+                For c = 0 To nr_rows
                     f(r, c).Text = ""
                 Next c
             Next r

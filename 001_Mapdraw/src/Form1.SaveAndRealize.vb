@@ -109,7 +109,7 @@ Partial Public Class Form1
             Azimuth = True
             ' Column 4 holds the E/W part of a bearing, which azimuth entry does not use, on all
             ' 10 visible rows.
-            For r As Integer = 0 To 9
+            For r As Integer = 0 To nr_rows
                 f(4, r).Enabled = False
             Next
 
@@ -122,7 +122,7 @@ Partial Public Class Form1
 
         Else
             Azimuth = False
-            For r As Integer = 0 To 9
+            For r As Integer = 0 To nr_rows
                 f(4, r).Enabled = True
             Next
             CheckBoxAzimuth.BackColor = BackColor
@@ -182,7 +182,7 @@ Partial Public Class Form1
 
             ' Visible cells of the same rows are converted separately from arr, so both hold the
             ' same converted values.
-            For r = 0 To Math.Min(9, last - VScrollBar1.Value)
+            For r = 0 To Math.Min(nr_rows, last - VScrollBar1.Value)
                 For c = 5 To 7
                     measure = Val(f(c, r).Text)
                     If measure > 0 Then
@@ -470,7 +470,7 @@ Partial Public Class Form1
 
         Try
 
-            For c = 0 To 10
+            For c = 0 To nr_columns
                 f(c, currentrow).Text = ""
                 ' Clears all 11 columns on screen and in arr. Errors are swallowed, so a failed
                 ' clear leaves the row partly emptied.
