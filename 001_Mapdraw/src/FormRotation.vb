@@ -187,7 +187,7 @@ Public Class FormRotation
         Dim rangle As Single = (ang / 180) * Math.PI
         Dim ty As Single = Math.Sin(rangle) * c
         Dim tx As Single = Math.Cos(rangle) * c
-        Dim CxCy As New Point(tx + 80, ty + 80)
+        Dim CxCy As New Point(fixpt.X + tx, fixpt.Y + ty)
         g_rotation.DrawLine(pnx, fixpt, CxCy)
         ' The white left outside the ellipses becomes transparent, so the form colour shows
         ' through.
@@ -369,7 +369,7 @@ Public Class FormRotation
         Dim rangle As Single = (ang / 180.0) * Math.PI
         Dim ty As Single = Math.Sin(rangle) * c
         Dim tx As Single = Math.Cos(rangle) * c
-        Dim CxCy As New Point(tx + 80, ty + 80)
+        Dim CxCy As New Point(fixpt.X + tx, fixpt.Y + ty)
         g_rotation2.DrawLine(pn, fixpt, CxCy)
         Label1.Text = ang & "°" & " click to select"
     End Sub
