@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using System.Text;
 using GARSALIX.Image2PDF;
+using GARSALIX.Image2PDF.Utils;
 
 internal class PDFStreamObject : WritableObject
 {
@@ -107,7 +108,7 @@ internal class PDFStreamObject : WritableObject
 		{
 			// The data is encrypted with this object's number and generation 0. This must run
 			// after base.WriteObject has assigned objectID.
-			byte[] content = global::pdf4net_symbol00.PDFStreamHelper.Encrypt( document.SecurityManager , ( int )objectID , 0 , m_streamData ) ;
+			byte[] content = PDFStreamHelper.Encrypt( document.SecurityManager , ( int )objectID , 0 , m_streamData ) ;
 			writer.Write( content , 0 , content.Length ) ;
 		}
 		
@@ -150,7 +151,7 @@ internal class PDFStreamObject : WritableObject
 
 		if ( m_streamData != null ) 
 		{				
-			byte[] content = global::pdf4net_symbol00.PDFStreamHelper.Encrypt( doc.SecurityManager , ( int )objectID , 0 , m_streamData ) ;
+			byte[] content = PDFStreamHelper.Encrypt( doc.SecurityManager , ( int )objectID , 0 , m_streamData ) ;
 			pdfStream.Write( content , 0 , content.Length ) ;
 		}			
 

@@ -3,7 +3,7 @@ using System.Collections;
 using System.IO;
 using System.Text;
 using System.Globalization;
-using pdf4net_symbol03;
+using GARSALIX.Image2PDF.Contents;
 using GARSALIX.Image2PDF;
 
 internal class Page:PDFObject

@@ -1,7 +1,8 @@
 using System.IO;
 using System.Text;
 using GARSALIX.Image2PDF;
-using pdf4net_symbol00;
+using GARSALIX.Image2PDF.Contents;
+using GARSALIX.Image2PDF.Utils;
 using Xunit;
 
 public class CodecTests
@@ -48,7 +49,7 @@ public class CodecTests
 	[Fact]
 	public void LiteralStringKeepsBalancedParentheses()
 	{
-		byte[] decoded = global::pdf4net_symbol03.PDFDataConverter.DecodeStringLiteral(Encoding.ASCII.GetBytes("(a(b)c)"));
+		byte[] decoded = PDFDataConverter.DecodeStringLiteral(Encoding.ASCII.GetBytes("(a(b)c)"));
 		Assert.Equal("a(b)c", Encoding.ASCII.GetString(decoded));
 	}
 

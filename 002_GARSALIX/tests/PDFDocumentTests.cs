@@ -10,7 +10,8 @@ using System.Threading;
 using GARSALIX.Image2PDF;
 using GARSALIX.Image2PDF.Colors;
 using GARSALIX.Image2PDF.Security;
-using seldenor;
+using GARSALIX.Image2PDF.Images;
+using GARSALIX.Image2PDF.Utils;
 using Xunit;
 
 public class PDFDocumentTests
@@ -213,7 +214,7 @@ public class PDFDocumentTests
 			PDFImageData data = image.CreateImageData(output);
 			Assert.Equal("/DeviceGray", data.ColorSpace);
 			Assert.Equal("[0.0 1.0]", data.Decode);
-			Assert.Equal(4, global::pdf4net_symbol00.PDFStreamHelper.Decode(data.ImageBytes, "/FlateDecode").Length);
+			Assert.Equal(4, PDFStreamHelper.Decode(data.ImageBytes, "/FlateDecode").Length);
 		}
 	}
 
@@ -292,7 +293,7 @@ public class PDFDocumentTests
 		document.GrayscaleOutput = ColorFormat.CMYK;
 		PDFImage image = new PDFImage(document, "", null, bitmap, null, null, null);
 		PDFImageData data = image.CreateImageData(ColorFormat.CMYK);
-		Assert.Equal(new byte[] { 0, 127, 191, 55 }, global::pdf4net_symbol00.PDFStreamHelper.Decode(data.ImageBytes, "/FlateDecode").Take(4));
+		Assert.Equal(new byte[] { 0, 127, 191, 55 }, PDFStreamHelper.Decode(data.ImageBytes, "/FlateDecode").Take(4));
 		Assert.Equal("[0 0 127 127 191 191 55 55]", data.Mask);
 		MemoryStream output = new MemoryStream();
 		int id = 1;

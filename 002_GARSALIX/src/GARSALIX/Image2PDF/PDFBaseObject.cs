@@ -1,6 +1,7 @@
 using System;
 using System.IO;
 using System.Text;
+using GARSALIX.Image2PDF.Utils;
 
 namespace GARSALIX.Image2PDF
 {
@@ -70,7 +71,7 @@ namespace GARSALIX.Image2PDF
 			return filter == SaveAreaFilter.AllObjects || ( filter == SaveAreaFilter.SharedObjects ) == ( firstPageID == 0 ) ;
 		}
 
-		internal virtual void	pdf4net_symbol02( Stream stream , ref int offset )
+		internal virtual void	WriteOperators( Stream stream , ref int offset )
 		{
 		}
 
@@ -89,7 +90,7 @@ namespace GARSALIX.Image2PDF
 		/// </summary>
 		internal void	writeStringToStream( Stream stream , string text )
 		{
-			byte[] bytes = global::pdf4net_symbol00.PDFStreamHelper.ToBytes( text ) ;
+			byte[] bytes = PDFStreamHelper.ToBytes( text ) ;
 			stream.Write( bytes , 0 , bytes.Length ) ;
 		}
 	}

@@ -4,6 +4,8 @@ using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
 using System.Text;
+using GARSALIX.Image2PDF.Contents;
+using GARSALIX.Image2PDF.Elements;
 using GARSALIX.Image2PDF.Security;
 
 namespace GARSALIX.Image2PDF
@@ -66,7 +68,7 @@ namespace GARSALIX.Image2PDF
 				page.Width = options.PageWidth ;
 				page.Height = options.PageHeight ;
 
-				global::pdf4net_symbol02.pdf4net_symbol00 element = new global::pdf4net_symbol02.pdf4net_symbol00( bitmap ) ;
+				PDFImageElement element = new PDFImageElement( bitmap ) ;
 				element.Width = options.PageWidth ;
 				element.Height = options.PageHeight ;
 				element.MinValue = frame ;
@@ -250,7 +252,7 @@ namespace GARSALIX.Image2PDF
 			{
 				sb.AppendFormat( objectOffsets[ id ] > 0 ? "{0:0000000000} 00000 n \n" : "0000000000 00000 f \n" , objectOffsets[ id ] ) ;
 			}
-			string hexID = global::pdf4net_symbol03.PDFDataConverter.ToHexString( documentID ) ;
+			string hexID = PDFDataConverter.ToHexString( documentID ) ;
 			sb.AppendFormat( "trailer\n<<\n/Size {0}\n/Root {1} 0 R\n/Info {2} 0 R\n/ID [{3} {3}]\n" , nextID , catalogID , documentInformation.ObjectID , hexID ) ;
 			if ( securityManager != null )
 				sb.AppendFormat( "/Encrypt {0} 0 R\n" , securityManager.ObjectID ) ;

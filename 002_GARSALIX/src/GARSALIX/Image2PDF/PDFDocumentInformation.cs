@@ -2,7 +2,7 @@ using System;
 using System.Globalization;
 using System.Text;
 using System.IO;
-using pdf4net_symbol00;
+using GARSALIX.Image2PDF.Utils;
 
 namespace GARSALIX.Image2PDF
 {

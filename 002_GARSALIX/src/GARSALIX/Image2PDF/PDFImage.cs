@@ -6,8 +6,8 @@ using System.Text;
 using System.Runtime.InteropServices;
 using System.Globalization;
 using GARSALIX.Image2PDF.Colors;
-using pdf4net_symbol00;
-using seldenor;
+using GARSALIX.Image2PDF.Utils;
+using GARSALIX.Image2PDF.Images;
 
 
 namespace GARSALIX.Image2PDF

@@ -1,6 +1,8 @@
 using System;
 using System.IO;
 using System.Text;
+using GARSALIX.Image2PDF.Contents;
+using GARSALIX.Image2PDF.Utils;
 
 namespace GARSALIX.Image2PDF
 {
@@ -66,12 +68,12 @@ namespace GARSALIX.Image2PDF
 		/// </summary>
 		internal string	encodeStringUnicode( string text , bool unicode )
 		{
-			return encodeByteArrayAsHex( unicode ? Encoding.BigEndianUnicode.GetBytes( text ) : global::pdf4net_symbol00.PDFStreamHelper.ToBytes( text ) ) ;
+			return encodeByteArrayAsHex( unicode ? Encoding.BigEndianUnicode.GetBytes( text ) : PDFStreamHelper.ToBytes( text ) ) ;
 		}
 
 		internal string	encodeByteArrayAsHex( byte[] data )
 		{
-			return global::pdf4net_symbol03.PDFDataConverter.ToHex( data ) ;
+			return PDFDataConverter.ToHex( data ) ;
 		}
 
 		/// <summary>

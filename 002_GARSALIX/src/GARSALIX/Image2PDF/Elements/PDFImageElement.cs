@@ -3,15 +3,16 @@ using System.Drawing;
 using System.IO;
 using System.Text;
 using GARSALIX.Image2PDF;
+using GARSALIX.Image2PDF.Contents;
 
-namespace pdf4net_symbol02
+namespace GARSALIX.Image2PDF.Elements
 {
   /// <summary>
   /// Image element that places a picture on a page, sizes it by the Fit mode and writes its drawing
   /// operators. Exactly one source is normally set: file name, stream or bitmap; MaximumWidth and
   /// MaximumHeight check them in that order.
   /// </summary>
-  internal sealed class pdf4net_symbol00 : global::pdf4net_symbol06.pdf4net_symbol06
+  internal sealed class PDFImageElement : PDFBoxElement
   {
     #region Private fields
     private bool ft = false;
@@ -22,7 +23,7 @@ namespace pdf4net_symbol02
     private RectangleF fv;
     private int fw, fx;
 
-    private dallelor.dallelor fz;
+    private CellSpacing fz;
     private float ga;
     private bool gb;
     private string gc;
@@ -38,7 +39,7 @@ namespace pdf4net_symbol02
     /// <summary>
     /// Initialized a new Image object from an empty string
     /// </summary>
-    public pdf4net_symbol00()
+    public PDFImageElement()
       : base()
     {
       gc = "";
@@ -58,7 +59,7 @@ namespace pdf4net_symbol02
     /// Initialized a new Image object from a file
     /// </summary>
     /// <param name="fileName">Path and file name of image to add</param>
-    public pdf4net_symbol00(string fileName)
+    public PDFImageElement(string fileName)
       : base(0, 0, 0, 0)
     {
       gc = fileName;
@@ -76,7 +77,7 @@ namespace pdf4net_symbol02
     /// Initializes a new Image object from a Stream 
     /// </summary>
     /// <param name="stream">Input stream with image content</param>
-    public pdf4net_symbol00(Stream stream)
+    public PDFImageElement(Stream stream)
       : base(0, 0, 0, 0)
     {
       gc = "";
@@ -94,7 +95,7 @@ namespace pdf4net_symbol02
     /// Initializes a new Image object from an Image derived object
     /// </summary>
     /// <param name="image">Image derived object containing image content</param>
-    public pdf4net_symbol00(Image image)
+    public PDFImageElement(Image image)
       : base(0, 0, 0, 0)
     {
       gc = "";
@@ -215,7 +216,7 @@ namespace pdf4net_symbol02
     /// <summary>
     /// Individual space to individual image cell. Usually have priority over default values defined on table level
     /// </summary>
-    public dallelor.dallelor CellSpacing
+    public CellSpacing CellSpacing
     {
       get
       {

@@ -1,6 +1,7 @@
-namespace pdf4net_symbol03 {
+namespace GARSALIX.Image2PDF.Contents {
     using System;
     using System.Text;
+    using GARSALIX.Image2PDF.Utils;
 
     internal class PDFDataConverter {
 
@@ -164,7 +165,7 @@ namespace pdf4net_symbol03 {
         /// otherwise as single-byte Windows-1252. Null text throws on text.Length.
         /// </summary>
         public static byte[] EncodeText(String text) {
-            bool unicode = global::pdf4net_symbol00.PDFStreamHelper.NeedsUnicode(text);
+            bool unicode = PDFStreamHelper.NeedsUnicode(text);
             byte[] result = null;
             if (unicode) {
                 result = new byte[text.Length * 2 + 2];

@@ -1,4 +1,4 @@
-namespace pdf4net_symbol06
+namespace GARSALIX.Image2PDF.Elements
 {
   /// <summary>
   /// The directions of an element's axes; a factor of -1 flips that axis against PDF's

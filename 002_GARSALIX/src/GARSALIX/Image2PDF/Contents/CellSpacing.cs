@@ -1,11 +1,11 @@
 using GARSALIX.Image2PDF;
 
-namespace dallelor
+namespace GARSALIX.Image2PDF.Contents
 {
   /// <summary>
   /// The spacing around an image cell; it is assigned to the first page with its element.
   /// </summary>
-  internal class dallelor : PDFObject
+  internal class CellSpacing : PDFObject
   {
   }
 }

@@ -2,8 +2,9 @@ using System;
 using System.IO;
 using System.Text;
 using GARSALIX.Image2PDF;
+using GARSALIX.Image2PDF.Utils;
 
-namespace seldenor
+namespace GARSALIX.Image2PDF.Images
 {
   internal class PDFImageData :  PDFBaseObject
   {
@@ -250,7 +251,7 @@ namespace seldenor
 
       // The data is encrypted using the object number and generation 0, which must match the
       // numbers in the object header above.
-      byte[] bytes = global::pdf4net_symbol00.PDFStreamHelper.Encrypt(document.SecurityManager, objID, 0, this.gw);
+      byte[] bytes = PDFStreamHelper.Encrypt(document.SecurityManager, objID, 0, this.gw);
 
       // The size is measured from the stream position, so targetStream must be seekable or at
       // least report its Position.

@@ -1,10 +1,10 @@
-namespace dallelor {
+namespace GARSALIX.Image2PDF.Contents {
     using System.IO.Compression;
 
     /// <summary>
-    /// Settings of the deflater stream pdf4net_symbol03.pdf4net_symbol01.
+    /// Settings of the deflater stream ZlibOutputStream.
     /// </summary>
-    internal class seldenor {
+    internal class DeflaterSettings {
         internal CompressionLevel Level = CompressionLevel.Optimal;
     }
 }

@@ -1,10 +1,11 @@
-namespace dallelor {
+namespace GARSALIX.Image2PDF.Contents {
     using System;
     using System.Collections;
     using System.Text;
     using System.IO;
     using GARSALIX.Image2PDF;
     using System.Drawing;
+    using GARSALIX.Image2PDF.Elements;
 
     internal class PDFPageContent : PDFObject {
         protected bool locked=false;
@@ -61,8 +62,8 @@ namespace dallelor {
             get {
                 int count = 0;
                 for (int i = 0; i < elements.Count; i++) {
-                    global::pdf4net_symbol06.pdf4net_symbol00 element = (global::pdf4net_symbol06.pdf4net_symbol00)elements[i];
-                    if (element.GetType() == typeof(global::pdf4net_symbol02.pdf4net_symbol00)) {
+                    PDFElement element = (PDFElement)elements[i];
+                    if (element.GetType() == typeof(PDFImageElement)) {
                         count++;
                     }
                 }
@@ -110,7 +111,7 @@ namespace dallelor {
         internal PDFImage FindImage(String fileName, String key, Stream stream, Image image, int frame) {
             PDFImage found=null;
             for (int i = 0; i < elements.Count; i++) {
-                global::pdf4net_symbol02.pdf4net_symbol00 element = elements[i] as global::pdf4net_symbol02.pdf4net_symbol00;
+                PDFImageElement element = elements[i] as PDFImageElement;
                 if (element != null && element.ImageElement!=null) {
                     found = element.ImageElement;
                     if (found.CheckImage(fileName, key, stream, image, frame)) return found ;
@@ -119,7 +120,7 @@ namespace dallelor {
             return null;
         }
 
-        internal override void pdf4net_symbol02(Stream stream, ref int offset) {
+        internal override void WriteOperators(Stream stream, ref int offset) {
         }
 
         /// <summary>
@@ -130,9 +131,9 @@ namespace dallelor {
             StringBuilder resources = new StringBuilder("");
             String written = "|";
             for (int i = 0; i < elements.Count; i++) {
-                global::pdf4net_symbol06.pdf4net_symbol00 element = (global::pdf4net_symbol06.pdf4net_symbol00)elements[i];
-                if (element.GetType() == typeof(global::pdf4net_symbol02.pdf4net_symbol00)) {
-                    global::pdf4net_symbol02.pdf4net_symbol00 imageElement = (global::pdf4net_symbol02.pdf4net_symbol00)element;
+                PDFElement element = (PDFElement)elements[i];
+                if (element.GetType() == typeof(PDFImageElement)) {
+                    PDFImageElement imageElement = (PDFImageElement)element;
                     if (written.IndexOf("|"+imageElement.ImageElement.ObjectID + "|") == -1) {
                         resources.AppendFormat("/Image_{0} {1} 0 R\n", imageElement.ImageElement.PDFKey, imageElement.ImageElement.ObjectID);
                         written += imageElement.ImageElement.ObjectID + "|";
@@ -164,7 +165,7 @@ namespace dallelor {
             int offset = 0;
             // offset is shared by reference across elements so each write can advance it.
             for (int i = 0; i < elements.Count; i++) {
-                ((global::pdf4net_symbol06.pdf4net_symbol00)elements[i]).pdf4net_symbol02(pdfStream, ref offset);
+                ((PDFElement)elements[i]).WriteOperators(pdfStream, ref offset);
             }
             WriteObjectToStream(pdfStream, "\nQ");
         }
@@ -177,7 +178,7 @@ namespace dallelor {
             elements = null;
             pageSize = null;
         }
-        internal virtual void AddElement(global::pdf4net_symbol06.pdf4net_symbol00 element) {
+        internal virtual void AddElement(PDFElement element) {
             this.InsertElement(elements.Count, element);
         }
 
@@ -186,12 +187,12 @@ namespace dallelor {
         /// object is reused when FindImage matches; otherwise a new one is created and added to
         /// imageObjects, and the element is then bound to that object.
         /// </summary>
-        internal void InsertElement(int position, global::pdf4net_symbol06.pdf4net_symbol00 element) {
+        internal void InsertElement(int position, PDFElement element) {
             element.Owner = this;
             elements.Insert(position, element);
-            if (element.GetType() == typeof(global::pdf4net_symbol02.pdf4net_symbol00)) {
+            if (element.GetType() == typeof(PDFImageElement)) {
                 PDFImage imageObject = null;
-                global::pdf4net_symbol02.pdf4net_symbol00 imageElement = (global::pdf4net_symbol02.pdf4net_symbol00)element;
+                PDFImageElement imageElement = (PDFImageElement)element;
                 // A masked image first gets its own mask object at quality 100, added before the
                 // main image object.
                 if (imageElement.ImageElement != null && imageElement.ImageElement.SMask is PDFObjectMask) {
@@ -226,8 +227,8 @@ namespace dallelor {
         /// Places a new element that copies the source's image settings at the given position and
         /// size, so the source element itself is never added to this page.
         /// </summary>
-        public void AddImage(global::pdf4net_symbol02.pdf4net_symbol00 source, float x, float y, float width, float height) {
-            global::pdf4net_symbol02.pdf4net_symbol00 copy = new global::pdf4net_symbol02.pdf4net_symbol00("");
+        public void AddImage(PDFImageElement source, float x, float y, float width, float height) {
+            PDFImageElement copy = new PDFImageElement("");
             copy.Left = x;
             copy.Top = y;
             copy.Width = width;

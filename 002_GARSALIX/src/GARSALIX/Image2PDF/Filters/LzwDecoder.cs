@@ -1,12 +1,12 @@
-namespace pdf4net_symbol01 {
+namespace GARSALIX.Image2PDF.Filters {
     using System.IO;
 
     /// <summary>
     /// LZWDecode as PDF defines it with EarlyChange 1: codes of 9 to 12 bits, most significant bit
     /// first, 256 clears the table and 257 ends the data.
     /// </summary>
-    internal class pdf4net_symbol02 {
-        internal byte[] pdf4net_symbol00(byte[] data) {
+    internal class LzwDecoder {
+        internal byte[] Decode(byte[] data) {
             MemoryStream output = new MemoryStream();
             byte[][] table = new byte[4096][];
             for (int i = 0; i < 256; i++) {

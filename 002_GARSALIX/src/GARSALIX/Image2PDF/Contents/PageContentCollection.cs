@@ -8,22 +8,21 @@ using System.Globalization;
 
 using GARSALIX.Image2PDF;
 
-using dallelor;
-using seldenor;
-using pdf4net_symbol06;
+using GARSALIX.Image2PDF.Images;
+using GARSALIX.Image2PDF.Elements;
 
-using pdf4net_symbol00;
+using GARSALIX.Image2PDF.Utils;
 
 #endregion
 
-namespace pdf4net_symbol03
+namespace GARSALIX.Image2PDF.Contents
 {
 	/// <summary>
 	/// Class used to manage the PDFContents object
 	/// PDFContents objects represent a page's contents.
 	/// </summary>
 	/// 
-	internal sealed class PageContentCollection : global::dallelor.PDFPageContent
+	internal sealed class PageContentCollection : PDFPageContent
 	{
 		#region Fields
 
@@ -68,13 +67,13 @@ namespace pdf4net_symbol03
         /// </summary>
         internal string GetContentReferences()
 		{
-			return pdf4net_symbol01()+pdf4net_symbol03();
+			return GetUntypedStreamReferences()+GetTypedStreamReferences();
 		}
 		/// <summary>
 		/// Emits "N 0 R " for each stream whose ObjectType is empty. Returns an empty string
 		/// if there are none.
 		/// </summary>
-		internal string pdf4net_symbol01()
+		internal string GetUntypedStreamReferences()
         {
             StringBuilder result = new StringBuilder();
 
@@ -92,7 +91,7 @@ namespace pdf4net_symbol03
 		/// <summary>
 		/// Counterpart of the method above, for streams whose ObjectType is non-empty.
 		/// </summary>
-		internal string pdf4net_symbol03()
+		internal string GetTypedStreamReferences()
 		{
 			StringBuilder result = new StringBuilder();
 
@@ -127,11 +126,11 @@ namespace pdf4net_symbol03
         /// </summary>
         internal void AssignObjectIDs(int objID, ref long offsetIndex, int index)
         {
-            pdf4net_symbol01(objID, ref offsetIndex, index);
-			pdf4net_symbol03(objID, ref offsetIndex, index);
+            AssignUntypedStreamIDs(objID, ref offsetIndex, index);
+			AssignTypedStreamIDs(objID, ref offsetIndex, index);
         }
 
-		internal void pdf4net_symbol01(int objID, ref long offsetIndex, int index)
+		internal void AssignUntypedStreamIDs(int objID, ref long offsetIndex, int index)
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
@@ -141,7 +140,7 @@ namespace pdf4net_symbol03
 			}
 		}
 
-		internal void pdf4net_symbol03(int objID, ref long offsetIndex, int index)
+		internal void AssignTypedStreamIDs(int objID, ref long offsetIndex, int index)
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
@@ -153,15 +152,15 @@ namespace pdf4net_symbol03
 
 		internal void Save(PDFDocument doc, Stream pdfStream)
         {
-			pdf4net_symbol01(doc, pdfStream);
-			pdf4net_symbol03(doc, pdfStream);
+			SaveUntypedStreams(doc, pdfStream);
+			SaveTypedStreams(doc, pdfStream);
         }
 
 		/// <summary>
 		/// Saves only the empty-ObjectType group. The other group is written by
-		/// pdf4net_symbol03 so the file order matches the ID order.
+		/// SaveTypedStreams so the file order matches the ID order.
 		/// </summary>
-		internal void pdf4net_symbol01(PDFDocument doc, Stream pdfStream)
+		internal void SaveUntypedStreams(PDFDocument doc, Stream pdfStream)
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
@@ -171,7 +170,7 @@ namespace pdf4net_symbol03
 				{
 					if (stream.Filter.Length == 0 && stream.Data != null && stream.Data.Length > 16 && doc.CompressContent)
 					{
-						stream.Data = global::pdf4net_symbol00.PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
+						stream.Data = PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
 						stream.Filter = "/FlateDecode";
 					}
 
@@ -180,7 +179,7 @@ namespace pdf4net_symbol03
 			}
 		}
 
-		internal void pdf4net_symbol03(PDFDocument doc, Stream pdfStream)
+		internal void SaveTypedStreams(PDFDocument doc, Stream pdfStream)
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
@@ -190,7 +189,7 @@ namespace pdf4net_symbol03
 				{
 					if (stream.Filter.Length == 0 && stream.Data != null && stream.Data.Length > 16 && doc.CompressContent)
 					{
-						stream.Data = global::pdf4net_symbol00.PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
+						stream.Data = PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
 						stream.Filter = "/FlateDecode";
 					}
 
@@ -235,7 +234,7 @@ namespace pdf4net_symbol03
 				for (index = 0; index<elements.Count;++index)
 				{
 					int objIndex = 0;
-					((global::pdf4net_symbol06.pdf4net_symbol00)elements[index]).pdf4net_symbol02(pdfStream, ref objIndex);
+					((PDFElement)elements[index]).WriteOperators(pdfStream, ref objIndex);
 				}
 				WriteObjectToStream(pdfStream, "\nQ");
 			}
@@ -274,7 +273,7 @@ namespace pdf4net_symbol03
 
                 writeStringToStream(stream, PageTreeobjInfo.ToString());
                 for (index = 0; index < elements.Count; ++index)
-                     ((global::pdf4net_symbol06.pdf4net_symbol00)elements[index]).pdf4net_symbol02(stream, ref objIndex);
+                     ((PDFElement)elements[index]).WriteOperators(stream, ref objIndex);
                 writeStringToStream(stream,"\nQ");
             }
             if (stream.Length>0)
@@ -342,16 +341,16 @@ namespace pdf4net_symbol03
 		/// Image components are matched against the document's image collection, so an image
 		/// already there is reused instead of added again.
 		/// </summary>
-		internal override void AddElement(global::pdf4net_symbol06.pdf4net_symbol00 compBase)
+		internal override void AddElement(PDFElement compBase)
 		{
 			compBase.Owner = this;
 			elements.Add(compBase);
 
-			if (compBase.GetType() == typeof(global::pdf4net_symbol02.pdf4net_symbol00))
-				image((compBase as global::pdf4net_symbol02.pdf4net_symbol00));
+			if (compBase.GetType() == typeof(PDFImageElement))
+				image((compBase as PDFImageElement));
 		}
 
-		private void image(global::pdf4net_symbol02.pdf4net_symbol00 imageBlock)
+		private void image(PDFImageElement imageBlock)
 		{
 			PDFImage image = null;
 			string name = "";
@@ -436,7 +435,7 @@ namespace pdf4net_symbol03
             imageBlock.ImageElement = image;
 		}
 
-        public void pdf4net_symbol00(global::pdf4net_symbol06.pdf4net_symbol00 cComponent)
+        public void Add(PDFElement cComponent)
         {
             this.AddElement(cComponent);
         }

@@ -1,19 +1,19 @@
-namespace pdf4net_symbol03 {
+namespace GARSALIX.Image2PDF.Contents {
     using System.IO;
     using System.IO.Compression;
 
     /// <summary>
     /// Writes a zlib stream, as /FlateDecode needs: the header 78 9C, the deflate data from
-    /// DeflateStream, and on pdf4net_symbol00() the Adler-32 of the input, big-endian. The output
+    /// DeflateStream, and on Finish() the Adler-32 of the input, big-endian. The output
     /// stream is left open.
     /// </summary>
-    internal class pdf4net_symbol01 : DeflateStream {
+    internal class ZlibOutputStream : DeflateStream {
         private Stream output;
         private int adlerA = 1;
         private int adlerB = 0;
         private bool written = false;
 
-        internal pdf4net_symbol01(Stream output, global::dallelor.seldenor deflater)
+        internal ZlibOutputStream(Stream output, DeflaterSettings deflater)
             : base(WriteHeader(output), deflater.Level, true) {
             this.output = output;
         }
@@ -36,7 +36,7 @@ namespace pdf4net_symbol03 {
         /// <summary>
         /// Ends the deflate data and writes the Adler-32; nothing may be written afterwards.
         /// </summary>
-        internal void pdf4net_symbol00() {
+        internal void Finish() {
             Close();
             // DeflateStream writes no block for empty input, and zlib needs an empty final one.
             if (!written) {

@@ -1,21 +1,21 @@
 using System.IO;
 
-namespace pdf4net_symbol06
+namespace GARSALIX.Image2PDF.Elements
 {
   /// <summary>
   /// An element placed in a box: Left and Top are measured from the page's top left corner,
   /// downward, which orientation turns into PDF's upward axis.
   /// </summary>
-  internal class pdf4net_symbol06 : pdf4net_symbol00
+  internal class PDFBoxElement : PDFElement
   {
     private float left, top, width, height;
     protected ElementOrientation orientation = new ElementOrientation();
 
-    public pdf4net_symbol06()
+    public PDFBoxElement()
     {
     }
 
-    public pdf4net_symbol06(float left, float top, float width, float height)
+    public PDFBoxElement(float left, float top, float width, float height)
     {
       this.left = left;
       this.top = top;
@@ -47,7 +47,7 @@ namespace pdf4net_symbol06
       set { height = value; }
     }
 
-    internal override void pdf4net_symbol02(Stream stream, ref int offset)
+    internal override void WriteOperators(Stream stream, ref int offset)
     {
       writeInternalBytes(stream, ref offset);
     }

@@ -1,8 +1,11 @@
-namespace pdf4net_symbol00 {
+namespace GARSALIX.Image2PDF.Utils {
     using System;
     using System.IO;
     using System.Text;
     using GARSALIX.Image2PDF.Security;
+    using GARSALIX.Image2PDF.Contents;
+    using GARSALIX.Image2PDF.Filters;
+    using GARSALIX.Image2PDF.Images;
 
     internal class PDFStreamHelper {
         internal PDFStreamHelper() {
@@ -48,7 +51,7 @@ namespace pdf4net_symbol00 {
             byte[] result;
             try {
                 MemoryStream output = new MemoryStream();
-                global::seldenor.dallelor inflater = new global::seldenor.dallelor(new MemoryStream(data));
+                ZlibInputStream inflater = new ZlibInputStream(new MemoryStream(data));
                 int count=2048;
                 byte[] buffer=new byte[count];
                 for (; ; )
@@ -70,8 +73,8 @@ namespace pdf4net_symbol00 {
 
         internal static byte[] LzwDecode(byte[] data) {
             if (data == null) return null;
-            global::pdf4net_symbol01.pdf4net_symbol02 decoder = new global::pdf4net_symbol01.pdf4net_symbol02();
-            return decoder.pdf4net_symbol00(data);
+            LzwDecoder decoder = new LzwDecoder();
+            return decoder.Decode(data);
         }
 
         /// <summary>
@@ -118,10 +121,10 @@ namespace pdf4net_symbol00 {
         internal static byte[] DeflateAndEncrypt(byte[] data, PDFSecurityManager security, int objectNumber) {
             if(data==null)return null;
             MemoryStream output = new MemoryStream();
-            global::pdf4net_symbol03.pdf4net_symbol01 deflater=new global::pdf4net_symbol03.pdf4net_symbol01(output,new global::dallelor.seldenor());
+            ZlibOutputStream deflater=new ZlibOutputStream(output,new DeflaterSettings());
             deflater.Write(data, 0, data.Length);
             deflater.Flush();
-            deflater.pdf4net_symbol00();
+            deflater.Finish();
             output.Seek(0, SeekOrigin.Begin);
             byte[] result=output.ToArray();
             result=Encrypt(security,objectNumber,0,result);

@@ -1,4 +1,4 @@
-namespace seldenor {
+namespace GARSALIX.Image2PDF.Images {
     using System.IO;
     using System.IO.Compression;
 
@@ -6,8 +6,8 @@ namespace seldenor {
     /// Reads a zlib stream: the 2-byte header is skipped and DeflateStream inflates the rest; the
     /// Adler-32 after the deflate data is not checked.
     /// </summary>
-    internal class dallelor : DeflateStream {
-        internal dallelor(Stream input) : base(SkipHeader(input), CompressionMode.Decompress) {
+    internal class ZlibInputStream : DeflateStream {
+        internal ZlibInputStream(Stream input) : base(SkipHeader(input), CompressionMode.Decompress) {
         }
 
         private static Stream SkipHeader(Stream input) {
