@@ -9,7 +9,7 @@ internal class PDFStreamObject : WritableObject
 	#region Fields and constructors
 	private	byte[]			m_streamData = null ;
 	private string			m_sFilter = "" ;
-	private string			m_uString = "" ;
+	private string			m_sEncodingName = "" ;
 	private string			m_sType = "" ;
 
 	public	PDFStreamObject() : base() 
@@ -47,11 +47,11 @@ internal class PDFStreamObject : WritableObject
 	{
 		get
 		{
-			return m_uString ;
+			return m_sEncodingName ;
 		}
 		set
 		{
-			m_uString = value ;
+			m_sEncodingName = value ;
 		}
 	}
 

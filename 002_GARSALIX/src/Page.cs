@@ -280,8 +280,7 @@ internal class Page:PDFObject
 	protected internal virtual	void	SavePageDictionary( PDFDocument doc , Stream writer )
 	{
 		StringBuilder		sb = new StringBuilder( 128 ) ;
-		// Despite the name, this holds the content stream references that are placed in /Contents.
-		string				resDictionary = GetContentReferences() ;
+		string				contentReferences = GetContentReferences() ;
 
 		sb.AppendFormat( CultureInfo.InvariantCulture , "{0} 0 obj\n<<\n/Type /Page\n/Parent {1} 0 R\n/Resources {2} 0 R\n/MediaBox [0 0 {3:0.####} {4:0.####}]\n/CropBox [0 0 {3:0.####} {4:0.####}]\n/Contents [{5}]\n" , 
 						objectID , 
@@ -289,7 +288,7 @@ internal class Page:PDFObject
 						resourceObjectNumber , 
 						Width , 
 						Height , 
-						resDictionary) ;
+						contentReferences) ;
 		sb.Append( ">>\nendobj\n");			
 
 		long	nPos1 = writer.Position ;

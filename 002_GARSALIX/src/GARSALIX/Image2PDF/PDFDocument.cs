@@ -71,14 +71,14 @@ namespace GARSALIX.Image2PDF
 				PDFImageElement element = new PDFImageElement( bitmap ) ;
 				element.Width = options.PageWidth ;
 				element.Height = options.PageHeight ;
-				element.MinValue = frame ;
+				element.Frame = frame ;
 				element.Quality = options.ImageQuality ;
 				element.Compression = options.Compression ;
 				element.Renderable = options.Interpolate ;
 				page.Contents.AddElement( element ) ;
 
-				element.ImageElement.CreateImageMask = options.UseEmbeddedAlphaChannel ;
-				element.ImageElement.InvertCCITTImage = options.InvertedCMYK ;
+				element.ImageObject.CreateImageMask = options.UseEmbeddedAlphaChannel ;
+				element.ImageObject.InvertCCITTImage = options.InvertedCMYK ;
 			}
 			return document ;
 		}

@@ -143,12 +143,12 @@ namespace GARSALIX.Image2PDF
         /// Serializes object to byte array.
         /// </summary>
         /// <param name="pdfStream">The pdf stream.</param>
-        /// <param name="position">The position.</param>
-        internal override void SaveObject(Stream pdfStream, ref int position)
+        /// <param name="objectNumber">The next object number.</param>
+        internal override void SaveObject(Stream pdfStream, ref int objectNumber)
         {
             // Calls the base first so the base can record the object's offset and update the
-            // position before any bytes of this object are written.
-            base.SaveObject(pdfStream, ref position);
+            // object number before any bytes of this object are written.
+            base.SaveObject(pdfStream, ref objectNumber);
 
             // The "F" format uses FullDateTimePattern, so setting it here makes ToString("F",
             // dtfi) yield fourteen digits, yyyyMMddHHmmss; 14:25:30 on any day ends in "142530".

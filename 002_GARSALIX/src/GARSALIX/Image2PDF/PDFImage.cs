@@ -427,7 +427,7 @@ namespace GARSALIX.Image2PDF
 		
 			if(smask != null)
 			{
-				string b10 = "";
+				string maskValue = "";
 				if(smask is PDFColorKeyMask)
 				{
 					PDFColorKeyMask colorKeyMask = (PDFColorKeyMask)smask;
@@ -437,14 +437,14 @@ namespace GARSALIX.Image2PDF
 						object[] aobj1 = new object[6] {colorKeyMask.LowColor.Red, colorKeyMask.HighColor.Red,
 						colorKeyMask.LowColor.Green, colorKeyMask.HighColor.Green,
 						colorKeyMask.LowColor.Blue, colorKeyMask.HighColor.Blue};
-						b10 = string.Format(s1, aobj1);
+						maskValue = string.Format(s1, aobj1);
 					}
 					if(colorDeviceString == "/DeviceGray")
 					{
 						string s2 = "[{0} {1}]";
 						// Gray key levels are scaled from 0..1 to 0..255 for an 8 bit component.
 						object[] aobj2 = new object[2] {colorKeyMask.LowColor.Gray * 255f, colorKeyMask.HighColor.Gray * 255f};
-						b10 = string.Format(CultureInfo.InvariantCulture, s2, aobj2);
+						maskValue = string.Format(CultureInfo.InvariantCulture, s2, aobj2);
 					}
 					if(colorDeviceString == "/DeviceCMYK")
 					{
@@ -454,19 +454,19 @@ namespace GARSALIX.Image2PDF
 						(byte)(colorKeyMask.LowColor.Magenta * 255f), (byte)(colorKeyMask.HighColor.Magenta * 255f),
 						(byte)(colorKeyMask.LowColor.Yellow * 255f), (byte)(colorKeyMask.HighColor.Yellow * 255f),
 						(byte)(colorKeyMask.LowColor.Black * 255f), (byte)(colorKeyMask.HighColor.Black * 255f)};
-						b10 = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
+						maskValue = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
 					}
 				}
 				if(smask is PDFObjectMask)
 				{
 					PDFObjectMask objectMask = (PDFObjectMask)smask;
-					b10 = objectMask.MaskObject.ObjectID + " 0 R";
+					maskValue = objectMask.MaskObject.ObjectID + " 0 R";
 				}
 				// Soft masks go under /SMask; color key and object masks go under /Mask.
 				if(smask is PDFSoftMask)
-					imgSectionObjStr.AppendFormat("/SMask {0}\n", b10);
+					imgSectionObjStr.AppendFormat("/SMask {0}\n", maskValue);
 				else
-					imgSectionObjStr.AppendFormat("/Mask {0}\n", b10);
+					imgSectionObjStr.AppendFormat("/Mask {0}\n", maskValue);
 			}
 			else
 			{
@@ -1166,14 +1166,14 @@ namespace GARSALIX.Image2PDF
 		/// An image matches if its key, file name, stream or bitmap is the same, and then only if
 		/// the selected frame is also the same.
 		/// </summary>
-		internal bool CheckImage(string fileName, string systemFileName, Stream rawStream, Image bitmapImage, int tiffFrame)
+		internal bool CheckImage(string key, string fileName, Stream rawStream, Image bitmapImage, int tiffFrame)
 		{
 			bool returnValue = false;
-			if(this.pdfkey == fileName && fileName.Trim() != "")
+			if(this.pdfkey == key && key.Trim() != "")
 			{
 				returnValue = true;
 			}
-			else if(this.imageFile == systemFileName && systemFileName.Trim() != "")
+			else if(this.imageFile == fileName && fileName.Trim() != "")
 			{
 				returnValue = true;
 			}

@@ -33,9 +33,9 @@ namespace GARSALIX.Image2PDF
 			streamOffset = writer.Position ;
 		}
 
-		internal virtual void	SaveObject( Stream pdfStream , ref int position )
+		internal virtual void	SaveObject( Stream pdfStream , ref int nObjectNumber )
 		{
-			WriteObject( pdfStream , ref position ) ;
+			WriteObject( pdfStream , ref nObjectNumber ) ;
 		}
 
 		internal virtual void	SaveInDocument( Stream outStream , ref int currentObjID )
@@ -43,9 +43,9 @@ namespace GARSALIX.Image2PDF
 			WriteObject( outStream , ref currentObjID ) ;
 		}
 
-		internal virtual void	CreatePdfForObject( Stream baseStream , ref int bytesWritten )
+		internal virtual void	CreatePdfForObject( Stream baseStream , ref int nObjectNumber )
 		{
-			WriteObject( baseStream , ref bytesWritten ) ;
+			WriteObject( baseStream , ref nObjectNumber ) ;
 		}
 
 		internal virtual void	WriteCrossReferenceEntry( Stream writer )

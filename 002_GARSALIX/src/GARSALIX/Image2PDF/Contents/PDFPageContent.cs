@@ -108,13 +108,13 @@ namespace GARSALIX.Image2PDF.Contents {
             set { offsetY = value; }
         }
 
-        internal PDFImage FindImage(String fileName, String key, Stream stream, Image image, int frame) {
+        internal PDFImage FindImage(String key, String fileName, Stream stream, Image image, int frame) {
             PDFImage found=null;
             for (int i = 0; i < elements.Count; i++) {
                 PDFImageElement element = elements[i] as PDFImageElement;
-                if (element != null && element.ImageElement!=null) {
-                    found = element.ImageElement;
-                    if (found.CheckImage(fileName, key, stream, image, frame)) return found ;
+                if (element != null && element.ImageObject!=null) {
+                    found = element.ImageObject;
+                    if (found.CheckImage(key, fileName, stream, image, frame)) return found ;
                 }
             }
             return null;
@@ -134,9 +134,9 @@ namespace GARSALIX.Image2PDF.Contents {
                 PDFElement element = (PDFElement)elements[i];
                 if (element.GetType() == typeof(PDFImageElement)) {
                     PDFImageElement imageElement = (PDFImageElement)element;
-                    if (written.IndexOf("|"+imageElement.ImageElement.ObjectID + "|") == -1) {
-                        resources.AppendFormat("/Image_{0} {1} 0 R\n", imageElement.ImageElement.PDFKey, imageElement.ImageElement.ObjectID);
-                        written += imageElement.ImageElement.ObjectID + "|";
+                    if (written.IndexOf("|"+imageElement.ImageObject.ObjectID + "|") == -1) {
+                        resources.AppendFormat("/Image_{0} {1} 0 R\n", imageElement.ImageObject.PDFKey, imageElement.ImageObject.ObjectID);
+                        written += imageElement.ImageObject.ObjectID + "|";
                     }
                 }
             }
@@ -195,8 +195,8 @@ namespace GARSALIX.Image2PDF.Contents {
                 PDFImageElement imageElement = (PDFImageElement)element;
                 // A masked image first gets its own mask object at quality 100, added before the
                 // main image object.
-                if (imageElement.ImageElement != null && imageElement.ImageElement.SMask is PDFObjectMask) {
-                    PDFObjectMask mask = (PDFObjectMask)imageElement.ImageElement.SMask;
+                if (imageElement.ImageObject != null && imageElement.ImageObject.SMask is PDFObjectMask) {
+                    PDFObjectMask mask = (PDFObjectMask)imageElement.ImageObject.SMask;
                     if (imageObject == null) {
                         imageObject = new PDFImage(this.PageSize.Owner, mask.MaskObject.FileName, mask.MaskObject.InputStream, mask.MaskObject.InputImage, null, null, null);
                         imageObject.TiffSelectFrame = 0;
@@ -207,19 +207,19 @@ namespace GARSALIX.Image2PDF.Contents {
                     imageObject.Grayscale = mask is PDFSoftMask;
                     mask.MaskObject = imageObject;
                 }
-                imageObject = FindImage("", imageElement.Filename, imageElement.Stream, (Image)imageElement.ImageFromBitmap, imageElement.MinValue);
+                imageObject = FindImage("", imageElement.Filename, imageElement.Stream, (Image)imageElement.ImageFromBitmap, imageElement.Frame);
                 if (imageObject == null || imageObject.JPEGQuality != imageElement.Quality) {
                     imageObject = new PDFImage(null, imageElement.Filename, imageElement.Stream, imageElement.ThisBitmap, null, null, null);
                     imageObject.JPEGQuality = imageElement.Quality;
                     imageObject.Interpolate = imageElement.Renderable;
-                    imageObject.TiffSelectFrame = imageElement.MinValue;
+                    imageObject.TiffSelectFrame = imageElement.Frame;
                     imageObject.ImageCompression = imageElement.Compression;
                     imageObject.CCITTImageWidth = imageElement.ImageWidth;
                     imageObject.CCITTImageHeight = imageElement.ImageHeight;
                     imageObject.InputBitmap = imageElement.ImageFromBitmap;
                     imageObjects.Add(imageObject);
                 }
-                imageElement.ImageElement = imageObject;
+                imageElement.ImageObject = imageObject;
             }
         }
 
@@ -239,7 +239,7 @@ namespace GARSALIX.Image2PDF.Contents {
             copy.Quality = source.Quality;
             copy.Compression = source.Compression;
             copy.Fit = source.Fit;
-            copy.MinValue = source.MinValue;
+            copy.Frame = source.Frame;
             copy.Angle = source.Angle;
             copy.KeepLowerLeftPosition = source.KeepLowerLeftPosition;
             copy.ImageFromBitmap = source.ImageFromBitmap;

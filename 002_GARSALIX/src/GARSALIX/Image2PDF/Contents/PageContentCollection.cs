@@ -347,16 +347,16 @@ namespace GARSALIX.Image2PDF.Contents
 			elements.Add(compBase);
 
 			if (compBase.GetType() == typeof(PDFImageElement))
-				image((compBase as PDFImageElement));
+				AttachImage(compBase as PDFImageElement);
 		}
 
-		private void image(PDFImageElement imageBlock)
+		private void AttachImage(PDFImageElement imageBlock)
 		{
 			PDFImage image = null;
 			string name = "";
-            if (imageBlock.ImageElement != null && imageBlock.ImageElement.SMask is PDFObjectMask)
+            if (imageBlock.ImageObject != null && imageBlock.ImageObject.SMask is PDFObjectMask)
 			{
-				PDFObjectMask cImage = (PDFObjectMask)imageBlock.ImageElement.SMask;
+				PDFObjectMask cImage = (PDFObjectMask)imageBlock.ImageObject.SMask;
 
 				if (cImage.MaskObject != null)
 				{
@@ -398,15 +398,15 @@ namespace GARSALIX.Image2PDF.Contents
 
 			name="";
 
-			if(imageBlock.ImageElement!=null)
-				name=imageBlock.ImageElement.PDFKey;
+			if(imageBlock.ImageObject!=null)
+				name=imageBlock.ImageObject.PDFKey;
 
 			image = PageSize.Owner.FindImage(
 				name,
                 imageBlock.Filename,
                 imageBlock.Stream,
 				(System.Drawing.Image)imageBlock.ImageFromBitmap,
-				imageBlock.MinValue);
+				imageBlock.Frame);
 
 			// If the image was not found in our collection, then create a new image.
 			if (image == null || image.JPEGQuality != imageBlock.Quality)
@@ -421,7 +421,7 @@ namespace GARSALIX.Image2PDF.Contents
 				image.InputBitmap = imageBlock.ImageFromBitmap;
                 image.JPEGQuality = imageBlock.Quality;
                 image.Interpolate = imageBlock.Renderable;
-                image.TiffSelectFrame = imageBlock.MinValue;
+                image.TiffSelectFrame = imageBlock.Frame;
 				image.ImageCompression = imageBlock.Compression;
 				image.CCITTImageWidth = imageBlock.ImageWidth;
 				
@@ -432,7 +432,7 @@ namespace GARSALIX.Image2PDF.Contents
 			}
             
             // The block is pointed at the shared image, whether found or new.
-            imageBlock.ImageElement = image;
+            imageBlock.ImageObject = image;
 		}
 
         public void Add(PDFElement cComponent)

@@ -15,25 +15,25 @@ namespace GARSALIX.Image2PDF.Elements
   internal sealed class PDFImageElement : PDFBoxElement
   {
     #region Private fields
-    private bool ft = false;
+    private bool renderable = false;
 
-    private PDFImage fu = null;
-    private bool fy = true;
+    private PDFImage imageObject = null;
+    private bool floating = true;
 
-    private RectangleF fv;
-    private int fw, fx;
+    private RectangleF imageBounds;
+    private int imageHeight, imageWidth;
 
-    private CellSpacing fz;
-    private float ga;
-    private bool gb;
-    private string gc;
-    private Stream gd;
-    private Bitmap ge;
-    private Bitmap gf;
-    private long gg;
-    private Int32 gh;
-    private ImageSizeMode gi;
-    private ImageCompression gj;
+    private CellSpacing cellSpacing;
+    private float angle;
+    private bool keepLowerLeftPosition;
+    private string filename;
+    private Stream stream;
+    private Bitmap thisBitmap;
+    private Bitmap imageFromBitmap;
+    private long quality;
+    private Int32 frame;
+    private ImageSizeMode fit;
+    private ImageCompression compression;
     #endregion
     #region Public constructors
     /// <summary>
@@ -42,18 +42,18 @@ namespace GARSALIX.Image2PDF.Elements
     public PDFImageElement()
       : base()
     {
-      gc = "";
-      ga = 0;
-      gi = ImageSizeMode.KeepNone;
+      filename = "";
+      angle = 0;
+      fit = ImageSizeMode.KeepNone;
       // Default quality is 93. This bypasses the Quality setter, so the 1..100 clamp only applies
       // to later assignments.
-      gg = 93;
-      gh = 0;
-      ge = null;
-      gd = null;
-      gb = true;
-      fu = null;
-      this.gj = ImageCompression.Deflate;
+      quality = 93;
+      frame = 0;
+      thisBitmap = null;
+      stream = null;
+      keepLowerLeftPosition = true;
+      imageObject = null;
+      this.compression = ImageCompression.Deflate;
     }
     /// <summary>
     /// Initialized a new Image object from a file
@@ -62,16 +62,16 @@ namespace GARSALIX.Image2PDF.Elements
     public PDFImageElement(string fileName)
       : base(0, 0, 0, 0)
     {
-      gc = fileName;
-      ga = 0;
-      gi = ImageSizeMode.KeepNone;
-      gg = 93;
-      gh = 0;
-      ge = null;
-      gd = null;
-      gb = true;
-      fu = null;
-      this.gj = ImageCompression.Deflate;
+      filename = fileName;
+      angle = 0;
+      fit = ImageSizeMode.KeepNone;
+      quality = 93;
+      frame = 0;
+      thisBitmap = null;
+      stream = null;
+      keepLowerLeftPosition = true;
+      imageObject = null;
+      this.compression = ImageCompression.Deflate;
     }
     /// <summary>
     /// Initializes a new Image object from a Stream 
@@ -80,16 +80,16 @@ namespace GARSALIX.Image2PDF.Elements
     public PDFImageElement(Stream stream)
       : base(0, 0, 0, 0)
     {
-      gc = "";
-      ga = 0;
-      gi = ImageSizeMode.KeepNone;
-      gg = 93;
-      gh = 0;
-      ge = null;
-      gd = stream;
-      gb = true;
-      fu = null;
-      this.gj = ImageCompression.Deflate;
+      filename = "";
+      angle = 0;
+      fit = ImageSizeMode.KeepNone;
+      quality = 93;
+      frame = 0;
+      thisBitmap = null;
+      this.stream = stream;
+      keepLowerLeftPosition = true;
+      imageObject = null;
+      this.compression = ImageCompression.Deflate;
     }
     /// <summary>
     /// Initializes a new Image object from an Image derived object
@@ -98,32 +98,32 @@ namespace GARSALIX.Image2PDF.Elements
     public PDFImageElement(Image image)
       : base(0, 0, 0, 0)
     {
-      gc = "";
-      ga = 0;
-      gi = ImageSizeMode.KeepNone;
-      gg = 93;
-      gh = 0;
-      gd = null;
-      this.gj = ImageCompression.Deflate;
+      filename = "";
+      angle = 0;
+      fit = ImageSizeMode.KeepNone;
+      quality = 93;
+      frame = 0;
+      stream = null;
+      this.compression = ImageCompression.Deflate;
 
       // A Bitmap is cloned over its full bounds in its own pixel format, so ThisBitmap is a
-      // separate copy. The caller's instance is still kept in gf as ImageFromBitmap.
+      // separate copy. The caller's instance is still kept as ImageFromBitmap.
       if (image is Bitmap)
       {
         Bitmap bmp = (Bitmap)image;
         GraphicsUnit unit = GraphicsUnit.Pixel;
-        ge = (Bitmap)bmp.Clone(bmp.GetBounds(ref unit), bmp.PixelFormat);
+        thisBitmap = (Bitmap)bmp.Clone(bmp.GetBounds(ref unit), bmp.PixelFormat);
 
-        this.gf = (image as Bitmap);
+        this.imageFromBitmap = (image as Bitmap);
       }
       else
       {
         // Other Image types are converted by drawing them into a new Bitmap. ImageFromBitmap stays
         // null in that case.
-        ge = new Bitmap(image);
+        thisBitmap = new Bitmap(image);
       }
-      gb = true;
-      fu = null;
+      keepLowerLeftPosition = true;
+      imageObject = null;
     }
     #endregion
 
@@ -135,26 +135,26 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return this.ft;
+        return this.renderable;
       }
       set
       {
-        this.ft = value;
+        this.renderable = value;
       }
     }
 
     /// <summary>
-    /// Internal reference to image Element
+    /// Internal reference to the image object
     /// </summary>
-    internal PDFImage ImageElement
+    internal PDFImage ImageObject
     {
       get
       {
-        return fu;
+        return imageObject;
       }
       set
       {
-        fu = value;
+        imageObject = value;
       }
     }
     /// <summary>
@@ -164,7 +164,7 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return fv;
+        return imageBounds;
       }
     }
 
@@ -175,11 +175,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return fw;
+        return imageHeight;
       }
       set
       {
-        fw = value;
+        imageHeight = value;
       }
     }
     /// <summary>
@@ -189,11 +189,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return fx;
+        return imageWidth;
       }
       set
       {
-        fx = value;
+        imageWidth = value;
       }
     }
 
@@ -206,11 +206,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return fy;
+        return floating;
       }
       set
       {
-        fy = value;
+        floating = value;
       }
     }
     /// <summary>
@@ -220,11 +220,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return fz;
+        return cellSpacing;
       }
       set
       {
-        fz = value;
+        cellSpacing = value;
       }
     }
     /// <summary>
@@ -234,11 +234,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return ga;
+        return angle;
       }
       set
       {
-        ga = value;
+        angle = value;
       }
     }
     /// <summary>
@@ -248,11 +248,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return gb;
+        return keepLowerLeftPosition;
       }
       set
       {
-        gb = value;
+        keepLowerLeftPosition = value;
       }
     }
     /// <summary>
@@ -262,11 +262,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return gc;
+        return filename;
       }
       set
       {
-        gc = value;
+        filename = value;
       }
     }
     /// <summary>
@@ -276,11 +276,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return gd;
+        return stream;
       }
       set
       {
-        gd = value;
+        stream = value;
       }
     }
     /// <summary>
@@ -290,11 +290,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return ge;
+        return thisBitmap;
       }
       set
       {
-        ge = value;
+        thisBitmap = value;
       }
     }
     /// <summary>
@@ -304,11 +304,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return gf;
+        return imageFromBitmap;
       }
       set
       {
-        gf = value;
+        imageFromBitmap = value;
       }
     }
     /// <summary>
@@ -318,35 +318,35 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return gg;
+        return quality;
       }
       set
       {
         // Out-of-range values are clamped rather than rejected: 0 becomes 1 and 150 becomes 100.
-        gg = value;
+        quality = value;
         // Accepts only values between 1 and 100
-        if (gg < 1)
+        if (quality < 1)
         {
-          gg = 1;
+          quality = 1;
         }
-        if (gg > 100)
+        if (quality > 100)
         {
-          gg = 100;
+          quality = 100;
         }
       }
     }
     /// <summary>
     /// Frame of a multi-frame image passed to the image element.
     /// </summary>
-    public int MinValue
+    public int Frame
     {
       get
       {
-        return gh;
+        return frame;
       }
       set
       {
-        gh = value;
+        frame = value;
       }
     }
     /// <summary>
@@ -356,11 +356,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return gi;
+        return fit;
       }
       set
       {
-        gi = value;
+        fit = value;
       }
     }
     /// <summary>
@@ -370,11 +370,11 @@ namespace GARSALIX.Image2PDF.Elements
     {
       get
       {
-        return gj;
+        return compression;
       }
       set
       {
-        gj = value;
+        compression = value;
       }
     }
     /// <summary>
@@ -521,9 +521,9 @@ namespace GARSALIX.Image2PDF.Elements
       // the same first-page ID.
       base.AssignObjectToFirstPage(firstPageID);
 
-      if (this.ImageElement != null)
+      if (this.ImageObject != null)
       {
-        this.ImageElement.AssignObjectToFirstPage(firstPageID);
+        this.ImageObject.AssignObjectToFirstPage(firstPageID);
       }
       if (this.CellSpacing != null)
       {
@@ -539,7 +539,7 @@ namespace GARSALIX.Image2PDF.Elements
     private void SetImageSize(float aspectRatio, ref float xOffset, ref float yOffset)
     {
       // Read image size
-      float imageAspectRatio = this.ImageElement.AspectRation;
+      float imageAspectRatio = this.ImageObject.AspectRation;
 
       xOffset = this.Width;
       yOffset = this.Height;
@@ -585,7 +585,7 @@ namespace GARSALIX.Image2PDF.Elements
 
       float scaleFactorW = 0f;
       float scaleFactorH = 0f;
-      SetImageSize(this.ImageElement.AspectRation, ref scaleFactorW, ref scaleFactorH);
+      SetImageSize(this.ImageObject.AspectRation, ref scaleFactorW, ref scaleFactorH);
 
       // A rotation matrix is followed by a scale to the fitted size, because the image XObject
       // fills a unit square. The translation is shifted by the rotated fitted height, so the
@@ -596,18 +596,18 @@ namespace GARSALIX.Image2PDF.Elements
          orientation.HorizontalFactor * (base.Left + orientation.HorizontalFactor * scaleFactorH * sin),
          orientation.VerticalFactor * (base.Top - orientation.VerticalFactor * scaleFactorH * cos),
         scaleFactorW, scaleFactorH,
-        this.ImageElement.PDFKey);
+        this.ImageObject.PDFKey);
 
       writeStringToStream(stream, ret.ToString());
 
       // ImageBounds is only valid after this element has been written.
-      fv = this.ImageElement.ImageBounds;
+      imageBounds = this.ImageObject.ImageBounds;
     }
     /// <summary>
     /// Creates an PDFImage object from this Image class 
     /// </summary>
     /// <returns></returns>
-    internal PDFImage GetImageElement()
+    internal PDFImage GetImageObject()
     {
       // The new image object is built from the current source fields, so later changes to
       // Filename, Stream or ThisBitmap do not reach it.
@@ -615,7 +615,7 @@ namespace GARSALIX.Image2PDF.Elements
       newImage.InputBitmap = this.ImageFromBitmap;
       newImage.CCITTImageHeight = this.ImageHeight;
       newImage.CCITTImageWidth = this.ImageWidth;
-      newImage.TiffSelectFrame = this.MinValue;
+      newImage.TiffSelectFrame = this.Frame;
       newImage.JPEGQuality = this.Quality;
       newImage.ImageCompression = this.Compression;
       newImage.Interpolate = this.Renderable;

@@ -16,11 +16,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gl;
+        return this.imageWidth;
       }
       set
       {
-        this.gl = value;
+        this.imageWidth = value;
       }
     }
     /// <summary>
@@ -30,11 +30,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gm;
+        return this.imageHeight;
       }
       set
       {
-        this.gm = value;
+        this.imageHeight = value;
       }
     }
     /// <summary>
@@ -44,11 +44,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gn;
+        return this.bitsPerComponent;
       }
       set
       {
-        this.gn = value;
+        this.bitsPerComponent = value;
       }
     }
     /// <summary>
@@ -58,11 +58,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.go;
+        return this.filter;
       }
       set
       {
-        this.go = value;
+        this.filter = value;
       }
     }
     /// <summary>
@@ -72,11 +72,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gp;
+        return this.decode;
       }
       set
       {
-        this.gp = value;
+        this.decode = value;
       }
     }
     /// <summary>
@@ -86,11 +86,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gq;
+        return this.mask;
       }
       set
       {
-        this.gq = value;
+        this.mask = value;
       }
     }
     /// <summary>
@@ -100,11 +100,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gr;
+        return this.colorSpace;
       }
       set
       {
-        this.gr = value;
+        this.colorSpace = value;
       }
     }
     /// <summary>
@@ -114,11 +114,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gs;
+        return this.decodeParms;
       }
       set
       {
-        this.gs = value;
+        this.decodeParms = value;
       }
     }
     /// <summary>
@@ -128,11 +128,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gt;
+        return this.interpolate;
       }
       set
       {
-        this.gt = value;
+        this.interpolate = value;
       }
     }
     /// <summary>
@@ -142,11 +142,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gu;
+        return this.imageMask;
       }
       set
       {
-        this.gu = value;
+        this.imageMask = value;
       }
     }
     /// <summary>
@@ -156,11 +156,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gv;
+        return this.softMask;
       }
       set
       {
-        this.gv = value;
+        this.softMask = value;
       }
     }
     /// <summary>
@@ -170,11 +170,11 @@ namespace GARSALIX.Image2PDF.Images
     {
       get
       {
-        return this.gw;
+        return this.imageBytes;
       }
       set
       {
-        this.gw = value;
+        this.imageBytes = value;
       }
     }
     #endregion
@@ -187,7 +187,7 @@ namespace GARSALIX.Image2PDF.Images
     /// </summary>
     internal void WriteToStream(int objID, int maskID, int smaskID, PDFDocument document, Stream targetStream)
     {
-      if (this.gv != null)
+      if (this.softMask != null)
       {
         // The soft mask itself is written without a mask or soft mask of its own.
         this.SoftMask.WriteToStream(objID - 1, 0, 0, document, targetStream);
@@ -197,38 +197,38 @@ namespace GARSALIX.Image2PDF.Images
       // /Length is the length of the unencrypted bytes. This assumes EncryptData does not change
       // the length of the data.
       sbXObject.AppendFormat("{0} 0 obj\n<</Type /XObject\n/Subtype /Image\n/Width {1}\n/Height {2}\n/BitsPerComponent {3}\n/Length {4}\n",
-        objID, this.gl, this.gm, this.gn, this.gw.Length);
+        objID, this.imageWidth, this.imageHeight, this.bitsPerComponent, this.imageBytes.Length);
 
       // Empty strings are the "not set" marker for these optional keys. A null value would throw
       // here, since Length is read directly.
-      if (go.Length > 0)
+      if (filter.Length > 0)
       {
-        sbXObject.AppendFormat("/Filter {0}\n", go);
+        sbXObject.AppendFormat("/Filter {0}\n", filter);
       }
-      if (gp.Length > 0)
+      if (decode.Length > 0)
       {
-        sbXObject.AppendFormat("/Decode {0}\n", gp);
+        sbXObject.AppendFormat("/Decode {0}\n", decode);
       }
-      if (gt)
+      if (interpolate)
       {
         sbXObject.Append("/Interpolate true\n");
       }
-      if (gu)
+      if (imageMask)
       {
         sbXObject.Append("/ImageMask true\n");
       }
 
-      if (gs.Length > 0)
+      if (decodeParms.Length > 0)
       {
-        sbXObject.AppendFormat("/DecodeParms {0}\n", gs);
+        sbXObject.AppendFormat("/DecodeParms {0}\n", decodeParms);
       }
-      if (gr.Length > 0)
+      if (colorSpace.Length > 0)
       {
-        sbXObject.AppendFormat("/ColorSpace {0}\n", gr);
+        sbXObject.AppendFormat("/ColorSpace {0}\n", colorSpace);
       }
-      if (gq.Length > 0)
+      if (mask.Length > 0)
       {
-        sbXObject.AppendFormat("/Mask {0}\n", gq);
+        sbXObject.AppendFormat("/Mask {0}\n", mask);
       }
 
       // If Mask is a string and maskID is also positive, both /Mask entries are written. The same
@@ -242,7 +242,7 @@ namespace GARSALIX.Image2PDF.Images
         sbXObject.AppendFormat("/SMask {0} 0 R\n", smaskID);
       }
 
-      if (this.gv != null)
+      if (this.softMask != null)
       {
         sbXObject.AppendFormat("/SMask {0} 0 R\n", objID - 1);
       }
@@ -251,7 +251,7 @@ namespace GARSALIX.Image2PDF.Images
 
       // The data is encrypted using the object number and generation 0, which must match the
       // numbers in the object header above.
-      byte[] bytes = PDFStreamHelper.Encrypt(document.SecurityManager, objID, 0, this.gw);
+      byte[] bytes = PDFStreamHelper.Encrypt(document.SecurityManager, objID, 0, this.imageBytes);
 
       // The size is measured from the stream position, so targetStream must be seekable or at
       // least report its Position.
@@ -269,18 +269,18 @@ namespace GARSALIX.Image2PDF.Images
     #endregion
 
     #region Private Members
-    private int gl;
-    private int gm;
-    private int gn;
-    private string go = "";
-    private string gp = "";
-    private string gq = "";
-    private string gr = "";
-    private string gs = "";
-    private bool gt;
-    private bool gu;
-    private PDFImageData gv;
-    private byte[] gw;
+    private int imageWidth;
+    private int imageHeight;
+    private int bitsPerComponent;
+    private string filter = "";
+    private string decode = "";
+    private string mask = "";
+    private string colorSpace = "";
+    private string decodeParms = "";
+    private bool interpolate;
+    private bool imageMask;
+    private PDFImageData softMask;
+    private byte[] imageBytes;
     #endregion
 
   }

@@ -515,9 +515,9 @@ namespace GARSALIX.Image2PDF.Security
 		/// <summary>
 		/// Creates the Pdf Text for the encryption object
 		/// </summary>
-		internal override void CreatePdfForObject(Stream baseStream, ref int bytesWritten)
+		internal override void CreatePdfForObject(Stream baseStream, ref int objectNumber)
 		{
-			base.CreatePdfForObject (baseStream, ref bytesWritten);
+			base.CreatePdfForObject (baseStream, ref objectNumber);
 			int keyBits, encReversion, pwReversion;
 			if (this.m_enmKeySize ==EncryptionKeySize.Use128BitKey)
 			{

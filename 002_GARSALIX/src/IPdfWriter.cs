@@ -10,7 +10,7 @@ internal interface IPdfWriter
 {
 	long				Position { get ; }
 	void							Flush();
-	void							WriteByte( int p0 );
-	void							Write( byte[] p0 );
-	void							Write( byte[] p0 , int p1 , int p2 ) ;
+	void							WriteByte( int value );
+	void							Write( byte[] buffer );
+	void							Write( byte[] buffer , int offset , int count ) ;
 }
