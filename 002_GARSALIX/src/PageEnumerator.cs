@@ -55,7 +55,7 @@ internal sealed class PageEnumerator : IEnumerator, IEnumerable
 	public IEnumerator GetEnumerator()
 	{
 		Reset() ;
-		return ( IEnumerator )this ;
+		return this ;
 	}
 
 	internal void Add( PageCatalog pdfPage )

@@ -59,7 +59,7 @@ internal sealed class PagesCollection : PDFObject, IEnumerable, IEnumerator
 		{
 			// The collection serves as its own enumerator, so nested or concurrent enumerations
 			// share one cursor.
-			return ( object )m_arList[m_iterator] ;
+			return m_arList[m_iterator] ;
 		}
 	}
 
@@ -84,7 +84,7 @@ internal sealed class PagesCollection : PDFObject, IEnumerable, IEnumerator
 	// Implementation of IEnumerable
 	public IEnumerator GetEnumerator()
 	{
-		return ( IEnumerator )this ;
+		return this ;
 	}
 	#endregion
 

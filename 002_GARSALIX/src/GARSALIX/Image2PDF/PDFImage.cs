@@ -754,9 +754,9 @@ namespace GARSALIX.Image2PDF
 							{
 								PDFColorKeyMask pdfc = (PDFColorKeyMask)smask;
 								shadecolor = System.Drawing.Color.FromArgb(
-									(int)pdfc.LowColor.Red,
-									(int)pdfc.LowColor.Green, 
-									(int)pdfc.LowColor.Blue);
+									pdfc.LowColor.Red,
+									pdfc.LowColor.Green, 
+									pdfc.LowColor.Blue);
 							}
 							else
 							{
@@ -825,9 +825,9 @@ namespace GARSALIX.Image2PDF
 								{
 									PDFColorKeyMask pdfc = (PDFColorKeyMask)smask;
 									shadecolor = System.Drawing.Color.FromArgb(
-										(int)pdfc.LowColor.Red,
-										(int)pdfc.LowColor.Green, 
-										(int)pdfc.LowColor.Blue);
+										pdfc.LowColor.Red,
+										pdfc.LowColor.Green, 
+										pdfc.LowColor.Blue);
 								}
 								else
 								{
@@ -947,9 +947,8 @@ namespace GARSALIX.Image2PDF
 			// image's.
 			imageData = PDFStreamHelper.DeflateAndEncrypt(imageData, pdfDocument.SecurityManager, currentImageSMaskObjectID);
 
-			Stream strm = outStream;
 			string imgObjStr = "{0} 0 obj\n<</Type /XObject\n/Subtype /Image\n/Width {1}\n/Height {2}\n/Filter /FlateDecode\n/BitsPerComponent 8\n/Length {3}\n/Decode [0 1]\n/ColorSpace /DeviceGray\n>>\nstream\n";
-			writeStringToStream(strm, string.Format(imgObjStr, this.currentImageSMaskObjectID, bitmapImage.Width, bitmapImage.Height, imageData.Length));
+			writeStringToStream(outStream, string.Format(imgObjStr, this.currentImageSMaskObjectID, bitmapImage.Width, bitmapImage.Height, imageData.Length));
 			outStream.Write(imageData, 0, imageData.Length);
 			writeStringToStream(outStream, "\nendstream\nendobj\n");
 		}
@@ -1027,8 +1026,7 @@ namespace GARSALIX.Image2PDF
 				
 			FileStream imageStream = new FileStream(this.imageFile,FileMode.Open,FileAccess.Read,FileShare.Read);
 			BinaryReader reader = new BinaryReader(imageStream);
-			int imageMagic = reader.ReadInt32();
-			if(imageMagic == dcxMagic)
+			if(reader.ReadInt32() == dcxMagic)
 			{
 				int[] imagePointers = new int[1024];
 				int imagecount = 0;

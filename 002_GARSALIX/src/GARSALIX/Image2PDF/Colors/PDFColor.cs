@@ -86,7 +86,7 @@ namespace GARSALIX.Image2PDF.Colors
         {
             get
             {
-                return ((float)(this.cyan));
+                return this.cyan;
             }
             set
             {
@@ -110,7 +110,7 @@ namespace GARSALIX.Image2PDF.Colors
         {
             get
             {
-                return ((float)(this.magenta));
+                return this.magenta;
             }
             set
             {
@@ -134,7 +134,7 @@ namespace GARSALIX.Image2PDF.Colors
         {
             get
             {
-                return ((float)(this.yellow));
+                return this.yellow;
             }
             set
             {
@@ -158,7 +158,7 @@ namespace GARSALIX.Image2PDF.Colors
         {
             get
             {
-                return ((float)(this.black));
+                return this.black;
             }
             set
             {

@@ -272,15 +272,15 @@ namespace GARSALIX.Image2PDF.Contents {
                                 switch ((char)data[pos + 1]) {
                                     case 'b':
                                         pos++;
-                                        buffer[length] = (byte)((char)(8));
+                                        buffer[length] = (byte)'\b';
                                         break;
                                     case 'f':
                                         pos++;
-                                        buffer[length] = (byte)((char)(12));
+                                        buffer[length] = (byte)'\f';
                                         break;
                                     case 't':
                                         pos++;
-                                        buffer[length] = (byte)((char)(9));
+                                        buffer[length] = (byte)'\t';
                                         break;
                                     // An unknown escape writes nothing, and the escaped character
                                     // is then copied as an ordinary byte on the next pass.

@@ -207,7 +207,7 @@ namespace GARSALIX.Image2PDF.Contents {
                     imageObject.Grayscale = mask is PDFSoftMask;
                     mask.MaskObject = imageObject;
                 }
-                imageObject = FindImage("", imageElement.Filename, imageElement.Stream, (Image)imageElement.ImageFromBitmap, imageElement.Frame);
+                imageObject = FindImage("", imageElement.Filename, imageElement.Stream, imageElement.ImageFromBitmap, imageElement.Frame);
                 if (imageObject == null || imageObject.JPEGQuality != imageElement.Quality) {
                     imageObject = new PDFImage(null, imageElement.Filename, imageElement.Stream, imageElement.ThisBitmap, null, null, null);
                     imageObject.JPEGQuality = imageElement.Quality;

@@ -81,7 +81,7 @@ namespace GARSALIX.Image2PDF.Contents
             {
                 PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
                 if(stream.ObjectType.Length==0)
-                    result.AppendFormat("{0} 0 R ", ((PDFBaseObject)stream).ObjectID);
+                    result.AppendFormat("{0} 0 R ", stream.ObjectID);
             }
 
             return result.ToString();
@@ -99,7 +99,7 @@ namespace GARSALIX.Image2PDF.Contents
 			{
 				PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
 				if (stream.ObjectType.Length > 0)
-					result.AppendFormat("{0} 0 R ", ((PDFBaseObject)stream).ObjectID);
+					result.AppendFormat("{0} 0 R ", stream.ObjectID);
 			}
 
 			return result.ToString();			
@@ -170,7 +170,7 @@ namespace GARSALIX.Image2PDF.Contents
 				{
 					if (stream.Filter.Length == 0 && stream.Data != null && stream.Data.Length > 16 && doc.CompressContent)
 					{
-						stream.Data = PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
+						stream.Data = PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)stream.ObjectID);
 						stream.Filter = "/FlateDecode";
 					}
 
@@ -189,7 +189,7 @@ namespace GARSALIX.Image2PDF.Contents
 				{
 					if (stream.Filter.Length == 0 && stream.Data != null && stream.Data.Length > 16 && doc.CompressContent)
 					{
-						stream.Data = PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)((PDFBaseObject)stream).ObjectID);
+						stream.Data = PDFStreamHelper.DeflateAndEncrypt(stream.Data, null, (int)stream.ObjectID);
 						stream.Filter = "/FlateDecode";
 					}
 
@@ -405,7 +405,7 @@ namespace GARSALIX.Image2PDF.Contents
 				name,
                 imageBlock.Filename,
                 imageBlock.Stream,
-				(System.Drawing.Image)imageBlock.ImageFromBitmap,
+				imageBlock.ImageFromBitmap,
 				imageBlock.Frame);
 
 			// If the image was not found in our collection, then create a new image.

@@ -114,7 +114,7 @@ namespace GARSALIX.Image2PDF.Elements
         GraphicsUnit unit = GraphicsUnit.Pixel;
         thisBitmap = (Bitmap)bmp.Clone(bmp.GetBounds(ref unit), bmp.PixelFormat);
 
-        this.imageFromBitmap = (image as Bitmap);
+        this.imageFromBitmap = bmp;
       }
       else
       {

@@ -21,8 +21,8 @@ namespace GARSALIX.Image2PDF.Geometry
 
         public PDFPoint(System.Drawing.Point point)
         {
-            this.x = ((float)(point.X));
-            this.y = ((float)(point.Y));
+            this.x = point.X;
+            this.y = point.Y;
         }
 
         public PDFPoint(float x, float y)
@@ -35,7 +35,7 @@ namespace GARSALIX.Image2PDF.Geometry
         {
             get
             {
-                return ((float)(this.x));
+                return this.x;
             }
             set
             {
@@ -47,7 +47,7 @@ namespace GARSALIX.Image2PDF.Geometry
         {
             get
             {
-                return ((float)(this.y));
+                return this.y;
             }
             set
             {

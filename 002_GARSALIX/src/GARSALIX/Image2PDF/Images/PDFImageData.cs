@@ -264,7 +264,7 @@ namespace GARSALIX.Image2PDF.Images
       long endPos = targetStream.Position;
 
       // The recorded size covers the dictionary, the data and the endstream/endobj trailer.
-      document.AddCrossReferenceEntry((long)objID, endPos - startPos);
+      document.AddCrossReferenceEntry(objID, endPos - startPos);
     }
     #endregion
 
