@@ -31,10 +31,10 @@ namespace GARSALIX.Image2PDF
 
 		private ImageCompression imageCompression;
 		private long jpegImageQuality;
-		private int tiffTiffSelectImageFrame;
-		private float aspectRation;
+		private int tiffSelectFrame;
+		private float aspectRatio;
 
-		private RectangleF imageBoundsMM;
+		private RectangleF imageBounds;
 
 		private PDFImageData pdfImageData;
 
@@ -181,13 +181,13 @@ namespace GARSALIX.Image2PDF
 
 		public int TiffSelectFrame
 		{
-			get { return tiffTiffSelectImageFrame; }
-			set { tiffTiffSelectImageFrame = value; }
+			get { return tiffSelectFrame; }
+			set { tiffSelectFrame = value; }
 		}
-		public float AspectRation
+		public float AspectRatio
 		{
-			get { return aspectRation;}
-			set { aspectRation = value; }
+			get { return aspectRatio;}
+			set { aspectRatio = value; }
 		}
 
 		internal bool MaskImage
@@ -198,8 +198,8 @@ namespace GARSALIX.Image2PDF
 	
 		internal RectangleF ImageBounds
 		{
-			get { return imageBoundsMM; }
-			set { imageBoundsMM = value; }
+			get { return imageBounds; }
+			set { imageBounds = value; }
 		}
 
 		/// <summary>
@@ -372,16 +372,16 @@ namespace GARSALIX.Image2PDF
 				{
 					// Frame 0 is already active after loading, so frames are only changed for a
 					// nonzero index.
-					if(tiffTiffSelectImageFrame != 0)
+					if(tiffSelectFrame != 0)
 					{
 						bool frameSet = false;
 						for(int frameLoopIndex = 0;frameLoopIndex < frameDimensions.Length; frameLoopIndex ++)
 						{
 							selectedFrameDimension = new FrameDimension(frameDimensions[frameLoopIndex]);
 							int frameCount = bitmapImage.GetFrameCount(selectedFrameDimension);
-							if(tiffTiffSelectImageFrame < frameCount)
+							if(tiffSelectFrame < frameCount)
 							{
-								bitmapImage.SelectActiveFrame(selectedFrameDimension, tiffTiffSelectImageFrame);	
+								bitmapImage.SelectActiveFrame(selectedFrameDimension, tiffSelectFrame);	
 								frameSet = true;
 								break;
 							}
@@ -405,7 +405,7 @@ namespace GARSALIX.Image2PDF
 			}
 
 			// The aspect ratio is width over height; e.g. 800 by 600 gives about 1.33.
-			aspectRation = (float)bitmapImage.Width / (float)bitmapImage.Height;
+			aspectRatio = (float)bitmapImage.Width / (float)bitmapImage.Height;
 
 			base.SaveInDocument(outStream, ref currentObjID);
 			
@@ -506,7 +506,7 @@ namespace GARSALIX.Image2PDF
 			writeStringToStream(outStream, "\nendstream\nendobj\n");
 
 			GraphicsUnit unit = GraphicsUnit.Pixel;
-			this.imageBoundsMM = bitmapImage.GetBounds(ref unit);
+			this.imageBounds = bitmapImage.GetBounds(ref unit);
 
 			// Only bitmaps created here from a file or stream are disposed; a caller supplied
 			// image stays owned by the caller.
@@ -958,7 +958,7 @@ namespace GARSALIX.Image2PDF
 			// For CCITT, raw and JPEG byte sources the size comes from the CCITTImageWidth and
 			// CCITTImageHeight properties, which must be set first; a zero height gives an
 			// infinite or NaN ratio.
-			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
+			this.aspectRatio = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 	
 			base.SaveInDocument (outStream, ref currentObjID);	
 			StringBuilder imgSectionObjStr = new StringBuilder(64);
@@ -987,7 +987,7 @@ namespace GARSALIX.Image2PDF
 
 		private void SaveAsRawData(Stream outStream, ref int currentObjID)
 		{
-			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
+			this.aspectRatio = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 	
 			base.SaveInDocument (outStream, ref currentObjID);	
 			byte[] rawImgData = PDFStreamHelper.DeflateAndEncrypt(this.rawImage, this.pdfDocument.SecurityManager, (int)ObjectID);			
@@ -1004,7 +1004,7 @@ namespace GARSALIX.Image2PDF
 
 		private void SaveAsJPEGData(Stream outStream, ref int currentObjID)
 		{
-			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
+			this.aspectRatio = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 	
 			base.SaveInDocument (outStream, ref currentObjID);	
 			byte[] rawImgData = PDFStreamHelper.Encrypt(this.pdfDocument.SecurityManager, (int)ObjectID, 0, this.jpegRawImage);			
@@ -1039,13 +1039,13 @@ namespace GARSALIX.Image2PDF
 					imagePointer = reader.ReadInt32();
 				}
 
-				if(this.tiffTiffSelectImageFrame < 0)
-					this.tiffTiffSelectImageFrame = 0;
+				if(this.tiffSelectFrame < 0)
+					this.tiffSelectFrame = 0;
 				// A frame index past the last page is clamped to the last page.
-				if(this.tiffTiffSelectImageFrame >= imagecount)
-					this.tiffTiffSelectImageFrame = Math.Max(imagecount - 1, 0);
+				if(this.tiffSelectFrame >= imagecount)
+					this.tiffSelectFrame = Math.Max(imagecount - 1, 0);
 
-				reader.BaseStream.Seek(imagePointers[this.tiffTiffSelectImageFrame],SeekOrigin.Begin);
+				reader.BaseStream.Seek(imagePointers[this.tiffSelectFrame],SeekOrigin.Begin);
 				reader.ReadByte();reader.ReadByte();reader.ReadByte();reader.ReadByte();
 				int MinX = reader.ReadInt16();
 				int MinY = reader.ReadInt16();
@@ -1182,7 +1182,7 @@ namespace GARSALIX.Image2PDF
 			//For tif files check the image frame.
 			if(returnValue == true)
 			{
-				if(this.tiffTiffSelectImageFrame != tiffFrame)
+				if(this.tiffSelectFrame != tiffFrame)
 					returnValue = false;
 			}
 
@@ -1383,16 +1383,16 @@ namespace GARSALIX.Image2PDF
 				FrameDimension selectedFrameDimension = null;
 
 				// Frame 0 is left as loaded; other indexes try each frame dimension in turn.
-				if(frameDimensions != null && tiffTiffSelectImageFrame != 0)
+				if(frameDimensions != null && tiffSelectFrame != 0)
 				{
 					bool frameSet = false;
 					for(int frameLoopIndex = 0;frameLoopIndex < frameDimensions.Length; frameLoopIndex ++)
 					{
 						selectedFrameDimension = new FrameDimension(frameDimensions[frameLoopIndex]);
 						int frameCount = bitmapImage.GetFrameCount(selectedFrameDimension);
-						if(tiffTiffSelectImageFrame < frameCount)
+						if(tiffSelectFrame < frameCount)
 						{
-							bitmapImage.SelectActiveFrame(selectedFrameDimension, tiffTiffSelectImageFrame);	
+							bitmapImage.SelectActiveFrame(selectedFrameDimension, tiffSelectFrame);	
 							frameSet = true;
 							break;
 						}
@@ -1421,7 +1421,7 @@ namespace GARSALIX.Image2PDF
 
 			imageData.ImageWidth = bitmapImage.Width;
 			imageData.ImageHeight = bitmapImage.Height;
-			aspectRation = (float)imageData.ImageWidth / (float)imageData.ImageHeight;
+			aspectRatio = (float)imageData.ImageWidth / (float)imageData.ImageHeight;
 
 			// A color key mask found while converting pixels becomes the /Mask range, in the units
 			// of the final color space.
@@ -1464,7 +1464,7 @@ namespace GARSALIX.Image2PDF
 			}
 
 			GraphicsUnit unit = GraphicsUnit.Pixel;
-			this.imageBoundsMM = bitmapImage.GetBounds(ref unit);
+			this.imageBounds = bitmapImage.GetBounds(ref unit);
 
 			if(image == null)
 				bitmapImage.Dispose();
@@ -1492,12 +1492,12 @@ namespace GARSALIX.Image2PDF
 					imagePointer = reader.ReadInt32();
 				}
 
-				if(this.tiffTiffSelectImageFrame < 0)
-					this.tiffTiffSelectImageFrame = 0;
-				if(this.tiffTiffSelectImageFrame >= imagecount)
-					this.tiffTiffSelectImageFrame = Math.Max(imagecount - 1, 0);
+				if(this.tiffSelectFrame < 0)
+					this.tiffSelectFrame = 0;
+				if(this.tiffSelectFrame >= imagecount)
+					this.tiffSelectFrame = Math.Max(imagecount - 1, 0);
 
-				reader.BaseStream.Seek(imagePointers[this.tiffTiffSelectImageFrame],SeekOrigin.Begin);
+				reader.BaseStream.Seek(imagePointers[this.tiffSelectFrame],SeekOrigin.Begin);
 				reader.ReadByte();reader.ReadByte();reader.ReadByte();reader.ReadByte();
 				int MinX = reader.ReadInt16();
 				int MinY = reader.ReadInt16();
@@ -1576,7 +1576,7 @@ namespace GARSALIX.Image2PDF
 
 		private PDFImageData CreateCCITTImageData()
 		{
-			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
+			this.aspectRatio = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 
 			PDFImageData ccittImageData = new PDFImageData();
 			ccittImageData.ImageWidth = this.ccittImageWidth;
@@ -1592,7 +1592,7 @@ namespace GARSALIX.Image2PDF
 
 		private PDFImageData CreateRawImageData()
 		{
-			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
+			this.aspectRatio = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 
 			PDFImageData rawImageData = new PDFImageData();
 			rawImageData.ImageWidth = this.ccittImageWidth;
@@ -1607,7 +1607,7 @@ namespace GARSALIX.Image2PDF
 
 		private PDFImageData CreateJPEGImageData()
 		{
-			this.aspectRation = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
+			this.aspectRatio = (float)this.ccittImageWidth / (float)this.ccittImageHeight;
 
 			PDFImageData jpegImageData = new PDFImageData();
 			jpegImageData.ImageWidth = this.ccittImageWidth;

@@ -122,31 +122,31 @@ namespace GARSALIX.Image2PDF.Contents
         
         /// <summary>
         /// IDs are assigned in two passes, in the same order as GetContentReferences and the save methods.
-        /// offsetIndex is passed by ref so it keeps advancing across both passes.
+        /// pdfObjectID is passed by ref so it keeps advancing across both passes.
         /// </summary>
-        internal void AssignObjectIDs(int objID, ref long offsetIndex, int index)
+        internal void AssignObjectIDs(int saveSessionID, ref long pdfObjectID, int assignMode)
         {
-            AssignUntypedStreamIDs(objID, ref offsetIndex, index);
-			AssignTypedStreamIDs(objID, ref offsetIndex, index);
+            AssignUntypedStreamIDs(saveSessionID, ref pdfObjectID, assignMode);
+			AssignTypedStreamIDs(saveSessionID, ref pdfObjectID, assignMode);
         }
 
-		internal void AssignUntypedStreamIDs(int objID, ref long offsetIndex, int index)
+		internal void AssignUntypedStreamIDs(int saveSessionID, ref long pdfObjectID, int assignMode)
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
 				PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
 				if (stream.ObjectType.Length == 0)
-					stream.AssignObjectID(objID, ref offsetIndex, index);
+					stream.AssignObjectID(saveSessionID, ref pdfObjectID, assignMode);
 			}
 		}
 
-		internal void AssignTypedStreamIDs(int objID, ref long offsetIndex, int index)
+		internal void AssignTypedStreamIDs(int saveSessionID, ref long pdfObjectID, int assignMode)
 		{
 			for (int i = 0; i < pdfContentsArray.Count; ++i)
 			{
 				PDFStreamObject stream = pdfContentsArray[i] as PDFStreamObject;
 				if (stream.ObjectType.Length>0)
-					stream.AssignObjectID(objID, ref offsetIndex, index);
+					stream.AssignObjectID(saveSessionID, ref pdfObjectID, assignMode);
 			}
 		}
 

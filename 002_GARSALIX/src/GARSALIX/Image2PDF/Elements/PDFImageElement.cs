@@ -534,37 +534,37 @@ namespace GARSALIX.Image2PDF.Elements
     /// Internal method to resize image to fit an specific area
     /// </summary>
     /// <param name="aspectRatio"></param>
-    /// <param name="xOffset"></param>
-    /// <param name="yOffset"></param>
-    private void SetImageSize(float aspectRatio, ref float xOffset, ref float yOffset)
+    /// <param name="width"></param>
+    /// <param name="height"></param>
+    private void SetImageSize(float aspectRatio, ref float width, ref float height)
     {
       // Read image size
-      float imageAspectRatio = this.ImageObject.AspectRation;
+      float imageAspectRatio = this.ImageObject.AspectRatio;
 
-      xOffset = this.Width;
-      yOffset = this.Height;
+      width = this.Width;
+      height = this.Height;
 
       if (this.Fit == ImageSizeMode.KeepWidth)
       {
-        yOffset = this.Width / imageAspectRatio;
+        height = this.Width / imageAspectRatio;
       }
 
       if (this.Fit == ImageSizeMode.KeepHeight)
       {
-        xOffset = this.Height * imageAspectRatio;
+        width = this.Height * imageAspectRatio;
       }
 
       // For example, with aspect 2 in a 100 x 40 box, width 100 gives height 50, which exceeds 40,
       // so the size becomes 80 x 40.
       if (this.Fit == ImageSizeMode.KeepBoth)
       {
-        xOffset = this.Width;
-        yOffset = this.Width / imageAspectRatio;
+        width = this.Width;
+        height = this.Width / imageAspectRatio;
 
-        if (yOffset > this.Height)
+        if (height > this.Height)
         {
-          yOffset = this.Height;
-          xOffset = this.Height * imageAspectRatio;
+          height = this.Height;
+          width = this.Height * imageAspectRatio;
         }
       }
     }
@@ -585,7 +585,7 @@ namespace GARSALIX.Image2PDF.Elements
 
       float scaleFactorW = 0f;
       float scaleFactorH = 0f;
-      SetImageSize(this.ImageObject.AspectRation, ref scaleFactorW, ref scaleFactorH);
+      SetImageSize(this.ImageObject.AspectRatio, ref scaleFactorW, ref scaleFactorH);
 
       // A rotation matrix is followed by a scale to the fitted size, because the image XObject
       // fills a unit square. The translation is shifted by the rotated fitted height, so the

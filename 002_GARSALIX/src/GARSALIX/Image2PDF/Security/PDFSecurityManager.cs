@@ -396,9 +396,9 @@ namespace GARSALIX.Image2PDF.Security
 		/// Generates the Key sequence with the key
 		/// </summary>
 		/// <param name="key">the key</param>
-		/// <param name="intDataLen">the offset of the key</param>
-		/// <param name="intSeqLen">the length of the key</param>
-		internal void prepareKey(byte[] key, int intDataLen, int intSeqLen) 
+		/// <param name="keyOffset">the offset of the key</param>
+		/// <param name="keyLength">the length of the key</param>
+		internal void prepareKey(byte[] key, int keyOffset, int keyLength) 
 		{
 			int intSeqIndex = 0;
 			int intKeyIndex = 0;
@@ -412,12 +412,12 @@ namespace GARSALIX.Image2PDF.Security
 			byte m_tmp;
 			for (int i = 0; i < 256; i++) 
 			{
-				intKeyIndex = (key[intSeqIndex + intDataLen] +
+				intKeyIndex = (key[intSeqIndex + keyOffset] +
 					m_objECBCode[i] + intKeyIndex) & 0xFF;
 				m_tmp = m_objECBCode[i];
 				m_objECBCode[i] = m_objECBCode[intKeyIndex];
 				m_objECBCode[intKeyIndex] = m_tmp;
-				intSeqIndex = (intSeqIndex + 1) % intSeqLen;    
+				intSeqIndex = (intSeqIndex + 1) % keyLength;    
 			}
 		}
 
