@@ -433,28 +433,28 @@ namespace GARSALIX.Image2PDF
 					PDFColorKeyMask colorKeyMask = (PDFColorKeyMask)smask;
 					if(colorDeviceString == "/DeviceRGB")
 					{
-						string s1 = "[{0} {1} {2} {3} {4} {5}]";
-						object[] aobj1 = new object[6] {colorKeyMask.LowColor.Red, colorKeyMask.HighColor.Red,
+						string format = "[{0} {1} {2} {3} {4} {5}]";
+						object[] values = new object[6] {colorKeyMask.LowColor.Red, colorKeyMask.HighColor.Red,
 						colorKeyMask.LowColor.Green, colorKeyMask.HighColor.Green,
 						colorKeyMask.LowColor.Blue, colorKeyMask.HighColor.Blue};
-						maskValue = string.Format(s1, aobj1);
+						maskValue = string.Format(format, values);
 					}
 					if(colorDeviceString == "/DeviceGray")
 					{
-						string s2 = "[{0} {1}]";
+						string format = "[{0} {1}]";
 						// Gray key levels are scaled from 0..1 to 0..255 for an 8 bit component.
-						object[] aobj2 = new object[2] {colorKeyMask.LowColor.Gray * 255f, colorKeyMask.HighColor.Gray * 255f};
-						maskValue = string.Format(CultureInfo.InvariantCulture, s2, aobj2);
+						object[] values = new object[2] {colorKeyMask.LowColor.Gray * 255f, colorKeyMask.HighColor.Gray * 255f};
+						maskValue = string.Format(CultureInfo.InvariantCulture, format, values);
 					}
 					if(colorDeviceString == "/DeviceCMYK")
 					{
-						string s3 = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
+						string format = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
 						// Cut to whole bytes like the CMYK pixel bytes, so the key matches them.
-						object[] aobj3 = new object[8] {(byte)(colorKeyMask.LowColor.Cyan * 255f), (byte)(colorKeyMask.HighColor.Cyan * 255f),
+						object[] values = new object[8] {(byte)(colorKeyMask.LowColor.Cyan * 255f), (byte)(colorKeyMask.HighColor.Cyan * 255f),
 						(byte)(colorKeyMask.LowColor.Magenta * 255f), (byte)(colorKeyMask.HighColor.Magenta * 255f),
 						(byte)(colorKeyMask.LowColor.Yellow * 255f), (byte)(colorKeyMask.HighColor.Yellow * 255f),
 						(byte)(colorKeyMask.LowColor.Black * 255f), (byte)(colorKeyMask.HighColor.Black * 255f)};
-						maskValue = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
+						maskValue = string.Format(CultureInfo.InvariantCulture, format, values);
 					}
 				}
 				if(smask is PDFObjectMask)
@@ -1431,11 +1431,11 @@ namespace GARSALIX.Image2PDF
 				string maskValue = "";
 				if(imageData.ColorSpace == "/DeviceRGB")
 				{
-					string s1 = "[{0} {1} {2} {3} {4} {5}]";
-					object[] aobj1 = new object[6] {colorKeyMask.LowColor.Red, colorKeyMask.HighColor.Red,
+					string format = "[{0} {1} {2} {3} {4} {5}]";
+					object[] values = new object[6] {colorKeyMask.LowColor.Red, colorKeyMask.HighColor.Red,
 					colorKeyMask.LowColor.Green, colorKeyMask.HighColor.Green,
 					colorKeyMask.LowColor.Blue, colorKeyMask.HighColor.Blue};
-					maskValue = string.Format(s1, aobj1);
+					maskValue = string.Format(format, values);
 				}
 				if(imageData.ColorSpace == "/DeviceGray")
 				{
@@ -1443,13 +1443,13 @@ namespace GARSALIX.Image2PDF
 				}
 				if(imageData.ColorSpace == "/DeviceCMYK")
 				{
-					string s3 = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
+					string format = "[{0} {1} {2} {3} {4} {5} {6} {7}]";
 					// Cut to whole bytes like the CMYK pixel bytes, so the key matches them.
-					object[] aobj3 = new object[8] {(byte)(colorKeyMask.LowColor.Cyan * 255f), (byte)(colorKeyMask.HighColor.Cyan * 255f),
+					object[] values = new object[8] {(byte)(colorKeyMask.LowColor.Cyan * 255f), (byte)(colorKeyMask.HighColor.Cyan * 255f),
 					(byte)(colorKeyMask.LowColor.Magenta * 255f), (byte)(colorKeyMask.HighColor.Magenta * 255f),
 					(byte)(colorKeyMask.LowColor.Yellow * 255f), (byte)(colorKeyMask.HighColor.Yellow * 255f),
 					(byte)(colorKeyMask.LowColor.Black * 255f), (byte)(colorKeyMask.HighColor.Black * 255f)};
-					maskValue = string.Format(CultureInfo.InvariantCulture, s3, aobj3);
+					maskValue = string.Format(CultureInfo.InvariantCulture, format, values);
 				}
 				imageData.Mask = maskValue;
 			}

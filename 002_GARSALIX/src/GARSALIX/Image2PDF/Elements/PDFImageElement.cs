@@ -390,9 +390,9 @@ namespace GARSALIX.Image2PDF.Elements
         // null, because Trim is called on it.
         if (this.Filename.Trim() != "")
         {
-          FileInfo f = new FileInfo(this.Filename);
+          FileInfo file = new FileInfo(this.Filename);
 
-          if (!f.Exists)
+          if (!file.Exists)
           {
             throw new Exception(string.Format("File '{0}' does not exist.", this.Filename));
           }
@@ -426,23 +426,23 @@ namespace GARSALIX.Image2PDF.Elements
           aspectRatio = 1;
         }
         // Calculate proportions
-        float x = this.Width;
+        float maxWidth = this.Width;
         if (this.Fit == ImageSizeMode.KeepHeight)
         {
-          x = this.Height * aspectRatio;
+          maxWidth = this.Height * aspectRatio;
         }
         // KeepBoth scales to the box width first and falls back to the box height only if the
         // resulting height overflows.
         if (this.Fit == ImageSizeMode.KeepBoth)
         {
-          x = this.Width;
+          maxWidth = this.Width;
           float newHeight = this.Width / aspectRatio;
           if (newHeight > this.Height)
           {
-            x = this.Height * aspectRatio;
+            maxWidth = this.Height * aspectRatio;
           }
         }
-        return x;
+        return maxWidth;
       }
     }
     /// <summary>
@@ -456,9 +456,9 @@ namespace GARSALIX.Image2PDF.Elements
 
         if (this.Filename.Trim() != "")
         {
-          FileInfo f = new FileInfo(this.Filename);
+          FileInfo file = new FileInfo(this.Filename);
 
-          if (!f.Exists)
+          if (!file.Exists)
           {
             throw new Exception(string.Format("File '{0}' does not exist.", this.Filename));
           }
@@ -491,21 +491,21 @@ namespace GARSALIX.Image2PDF.Elements
           aspectRatio = 1;
         }
         // Calculate proportions
-        float x = this.Height;
+        float maxHeight = this.Height;
         if (this.Fit == ImageSizeMode.KeepWidth)
         {
-          x = this.Width / aspectRatio;
+          maxHeight = this.Width / aspectRatio;
         }
         if (this.Fit == ImageSizeMode.KeepBoth)
         {
-          x = this.Height;
+          maxHeight = this.Height;
           float newWidth = this.Height * aspectRatio;
           if (newWidth > this.Width)
           {
-            x = this.Width / aspectRatio;
+            maxHeight = this.Width / aspectRatio;
           }
         }
-        return x;
+        return maxHeight;
       }
     }
     #endregion
